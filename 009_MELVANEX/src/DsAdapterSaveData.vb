@@ -1,0 +1,19 @@
+''' <summary>
+''' 儲存表單資料的能力
+''' </summary>
+Public Enum DsAdapterSaveData
+    ''' <summary>
+    ''' 可儲存單一資料表
+    ''' </summary>
+    SaveTable
+
+    ''' <summary>
+    ''' 該物件不需儲存
+    ''' </summary>
+    NotSaveTable
+
+    ''' <summary>
+    ''' 無法儲存
+    ''' </summary>
+    UnSaveAble
+End Enum
