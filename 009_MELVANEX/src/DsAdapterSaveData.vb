@@ -16,4 +16,14 @@ Public Enum DsAdapterSaveData
     ''' 無法儲存
     ''' </summary>
     UnSaveAble
+
+    ''' <summary>
+    ''' 固定的資料表
+    ''' </summary>
+    SAVE_FIXED_TABLE
+
+    ''' <summary>
+    ''' 先刪除再新增
+    ''' </summary>
+    DeleteInsert
 End Enum

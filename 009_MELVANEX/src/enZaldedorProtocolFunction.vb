@@ -4,4 +4,5 @@
 Public Enum enZaldedorProtocolFunction
     RREG
     WREG
+    BrowseHw
 End Enum
