@@ -15,4 +15,4 @@ trap '[ -n "$XVFB" ] && kill $XVFB' EXIT
 export MONO_IOMAP=all
 RUNNER="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 cd bin
-mono "$RUNNER" GARVEFEN.Tests.dll
+mono "$RUNNER" GARVEFEN.Tests.dll -noshadow

@@ -299,6 +299,7 @@ Public Class bpGarveFen
 
             Dim tDsa As New dsaRegData(tDC)
             Dim tResp As DataTable = tDsa.GetRegData
+            If tResp Is Nothing Then mErrMessage = tDsa.ErrMessage
             ' Closing here releases the Access file once the table has been read.
             If tDsa.DaConn.ActiveConnection.State = ConnectionState.Open Then
                 tDsa.DaConn.ActiveConnection.Close()
