@@ -15,4 +15,7 @@ trap '[ -n "$XVFB" ] && kill $XVFB' EXIT
 export MONO_IOMAP=all
 RUNNER="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 cd bin
-mono "$RUNNER" GARVEFEN.Tests.dll -noshadow
+# Every test assembly, each run from bin/ where the data files and plug-ins lie.
+for t in GARVEFEN.Tests.dll; do
+  mono "$RUNNER" $t -noshadow
+done
