@@ -1,6 +1,19 @@
 #!/bin/bash
-# Starts GARVEFEN.exe from the output folder under Mono (run tests/run.sh or
-# `dotnet build GARVEFEN.slnx` first).
-cd "$(dirname "$0")/bin"
-export MONO_IOMAP=all
-exec mono GARVEFEN.exe "$@"
+# Starts the stand-ins of stubs/ and then GARVEFEN.exe from bin/ under Mono (build first:
+# bash tests/run.sh, or dotnet build GARVEFEN.slnx). Arguments choose the simulated modules and
+# go to stubs/device.py; the default is below. GARVEFEN_RUN names the folder for the serial
+# ports, the Mono registry and the serial shim.
+cd "$(dirname "$0")"
+RUN=${GARVEFEN_RUN:-/tmp/garvefen}
+mkdir -p "$RUN"
+gcc -shared -fPIC -o "$RUN/ptyshim.so" stubs/ptyshim.c -ldl || exit 1
+DEVICES=("$@")
+[ ${#DEVICES[@]} -eq 0 ] && DEVICES=(--com XY99:1,XY99:2 --usb XY99 --lan XY99 --lan XY99)
+python3 stubs/device.py --devdir "$RUN" --registry "$RUN/reg" --lan-base 127.0.0.1 "${DEVICES[@]}" &
+DEVICE=$!
+trap 'kill $DEVICE' EXIT
+# The LAN search sends its browse request to the stand-in instead of the broadcast address.
+sed -i '/name="LanBroadcastAddress"/{n;s|<value>.*</value>|<value>127.0.0.1</value>|}' bin/GARVEFEN.exe.config
+sleep 1
+cd bin
+MONO_IOMAP=all MONO_REGISTRY_PATH="$RUN/reg" LD_PRELOAD="$RUN/ptyshim.so" mono GARVEFEN.exe

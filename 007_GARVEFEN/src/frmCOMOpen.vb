@@ -166,10 +166,6 @@ Public Class frmCOMOpen
             Exit Sub
         End If
         mGarveFen.AddChannel(mChannel)
-        If Not mChannel.Connect Then
-            MsgBox(mChannel.ErrMessage)
-            Exit Sub
-        End If
         xScanHw = New bcScanSerialHw
         Dim xHwConfig As HwConfigBase
         ' Only checked rows are used, in ascending station order. A failing station shows a

@@ -90,11 +90,6 @@ Public Class frmCOMScanHw
             btnStop.Enabled = False
             btnOk.Enabled = True
             btnCancel.Enabled = True
-            If mChannel IsNot Nothing Then
-                If mChannel.Connected Then
-                    mChannel.Disconnect()
-                End If
-            End If
             Exit Sub
 
         Else

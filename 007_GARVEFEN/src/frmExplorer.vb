@@ -569,7 +569,7 @@ Public Class frmExplorer
                 ' longer refers to the port that is about to close.
                 hwconfig.CurrentChannel = Nothing
 
-                mGarveFen.HwConfigs.Remove(hwconfig.ConfigID)
+                mGarveFen.HwConfigs.Remove(hwconfig.ConfigID.ToString)
 
 
             Next
@@ -843,7 +843,7 @@ ScanFinished:
             End If
 
             mLanPort = New bcChannelUDP
-            mLanPort.IPAddress = "255.255.255.255"
+            mLanPort.IPAddress = My.Settings.LanBroadcastAddress
             mLanPort.PortNo = 8888
 
 

@@ -996,8 +996,27 @@ L_MainExit:
     End Function
 
 
+    ''' <summary>
+    ''' Sends the reboot command (REST) to the module; True when it answers REST&gt;OK. The module
+    ''' is silent while it restarts.
+    ''' </summary>
     Public Function RebootHardware() As Boolean
+        If mChannel Is Nothing Then
+            mErrMessage = mErr_ChannelIsNothing
+            Return False
+        End If
 
+        If Not mChannel.SendMessage(Encoding.ASCII.GetBytes("#" & CByte(StationNo).ToString("X2") & "REST" & vbCr)) Then
+            mErrMessage = mChannel.ErrMessage
+            Return False
+        End If
+
+        Dim lReply() As Byte = mChannel.GetByteData()
+        If lReply Is Nothing OrElse Not Encoding.ASCII.GetString(lReply).Contains("REST>OK") Then
+            mErrMessage = "Reboot is not accepted."
+            Return False
+        End If
+        Return True
     End Function
 
     Public Function SetToDefaultConfig() As Boolean
