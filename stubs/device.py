@@ -13,7 +13,9 @@ Transports:
       the frames for the other modules and they answer from their own address.
 
 Commands: RREG, WREG and REST here; the command sets of each model live in stubs/device_*.py,
-loaded at start, each with a register(commands) function adding handler(module, args) -> reply.
+loaded at start, each with a register(commands) function adding handler(module, args) -> reply
+(a str, or a list of str sent one after another) under 'CMD', or under ('MODEL', 'CMD') for a
+model's own form of a command.
 
   python3 stubs/device.py --devdir /tmp/garvefen --registry /tmp/garvefen/reg \
       --com CL32:1,XY99:2 --usb CL32 --lan CL32 --lan RC34
@@ -131,7 +133,7 @@ def handle(module, frame):
         return None
     if station not in (module.station, 0xFF) or time.time() < module.booting_until:
         return None
-    handler = COMMANDS.get(frame[3:7])
+    handler = COMMANDS.get((module.model, frame[3:7])) or COMMANDS.get(frame[3:7])
     if handler is None:
         return 'ERR=1\r'
     with LOCK:
