@@ -11,7 +11,9 @@ DEVICES=("$@")
 [ ${#DEVICES[@]} -eq 0 ] && DEVICES=(--com XY99:1,XY99:2 --usb XY99 --lan XY99 --lan XY99)
 python3 stubs/device.py --devdir "$RUN" --registry "$RUN/reg" --lan-base 127.0.0.1 "${DEVICES[@]}" &
 DEVICE=$!
-trap 'kill $DEVICE' EXIT
+python3 stubs/webserver.py --port 8090 &
+WEBSERVER=$!
+trap 'kill $DEVICE $WEBSERVER' EXIT
 # The LAN search sends its browse request to the stand-in instead of the broadcast address.
 sed -i '/name="LanBroadcastAddress"/{n;s|<value>.*</value>|<value>127.0.0.1</value>|}' bin/GARVEFEN.exe.config
 sleep 1

@@ -10,7 +10,9 @@ Transports:
       Mono registry folder (--registry) that bpGarveFen.CreateCOMPortList reads.
   LAN: UDP port 8888; module k listens on <lan-base> with the last octet raised by k. A datagram
       may start with "*<MAC 12 hex>*" (FFFFFFFFFFFF for all); the module at lan-base also takes
-      the frames for the other modules and they answer from their own address.
+      the frames for the other modules and they answer from their own address. A model's handler
+      under (MODEL, 'LAN') is called with (module, address) when its LAN module starts, and one
+      under (MODEL, 8889) answers the raw text that comes to that module's UDP port 8889.
 
 Commands: RREG, WREG and REST here; the command sets of each model live in stubs/device_*.py,
 loaded at start, each with a register(commands) function adding handler(module, args) -> reply
@@ -59,6 +61,7 @@ class Module:
         self.state = {}
         self.booting_until = 0.0
         self.on_reboot = None
+        self.address = None
         self.load_template(os.path.join(bin_dir, model, model + '.rgt'))
         self.set_text(0, 12, model)
         self.set_text(12, 8, fw)
@@ -214,11 +217,30 @@ class LanModule(threading.Thread):
         self.sock = socket.socket(socket.AF_INET, socket.SOCK_DGRAM)
         self.sock.setsockopt(socket.SOL_SOCKET, socket.SO_REUSEADDR, 1)
         self.sock.bind((address, 8888))
+        module.address = address
+        if (module.model, 'LAN') in COMMANDS:
+            COMMANDS[(module.model, 'LAN')](module, address)
+        self.console = None
+        if (module.model, 8889) in COMMANDS:
+            self.console = socket.socket(socket.AF_INET, socket.SOCK_DGRAM)
+            self.console.setsockopt(socket.SOL_SOCKET, socket.SO_REUSEADDR, 1)
+            self.console.bind((address, 8889))
+            threading.Thread(target=self.serve_console, daemon=True).start()
 
     def answer(self, text, sender):
         for data in replies(handle(self.module, text)):
             self.sock.sendto(data, sender)
             time.sleep(0.01)
+
+    def serve_console(self):
+        """UDP 8889: raw text for the model's console, answered by its handler under (MODEL, 8889)."""
+        while True:
+            datagram, sender = self.console.recvfrom(65536)
+            with LOCK:
+                reply = COMMANDS[(self.module.model, 8889)](self.module, datagram.decode('latin-1'))
+            for data in replies(reply):
+                self.console.sendto(data, sender)
+                time.sleep(0.01)
 
     def run(self):
         while True:

@@ -18,6 +18,9 @@ if [ -z "$DISPLAY" ]; then
   PIDS="$PIDS $!"
 fi
 export GARVEFEN_TEST_LAN=${GARVEFEN_TEST_LAN:-127.0.0.1}
+# The remote-config web server stand-in, at the Host/Port/Path of bin/httpClientConfig.xml.
+python3 stubs/webserver.py --port 8090 > "$RUN/webserver.log" 2>&1 &
+PIDS="$PIDS $!"
 gcc -shared -fPIC -o "$RUN/ptyshim.so" stubs/ptyshim.c -ldl
 export MONO_IOMAP=all MONO_REGISTRY_PATH="$RUN/reg"
 RUNNER="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"

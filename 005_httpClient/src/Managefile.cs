@@ -54,7 +54,7 @@ namespace httpClient
 		}
 		/**************************************
 		 * Save file to specify folder which is read from Initial file.
-		 * If new name is selected, it will be saved to Initial file.
+		 * If new name is selected, its folder will be saved to Initial file.
 		 **************************************/
 		public string saveFile() {
 			SaveFileDialog sDlg = new SaveFileDialog();
@@ -65,7 +65,7 @@ namespace httpClient
 			sDlg.ShowDialog();
 			// The dialog result is not checked; an empty FileName is what signals a cancel.
 			if(sDlg.FileName != string.Empty) {
-				initPath.SavePath = sDlg.FileName;
+				initPath.SavePath = Path.GetDirectoryName(sDlg.FileName);
 				initPath.writeInitialFile();
 				initPath = null;
 			}
@@ -99,7 +99,7 @@ namespace httpClient
 			// returned.
 			if(dlgResult != DialogResult.Cancel) {
 				fname = sDlg.FileName;
-				initPath.SavePath = sDlg.FileName;
+				initPath.SavePath = Path.GetDirectoryName(sDlg.FileName);
 				initPath.writeInitialFile();
 				initPath = null;
 			}else {

@@ -771,14 +771,15 @@ namespace httpClient
         /// Maps an exception message to a dialog title and, for marked errors, trims the marker
         /// from the message. "NETWORK_ERR#" is tested before "CONNECTION_ERR#". Everything after
         /// the first '#' is kept: "NETWORK_ERR#Timed out" becomes title "NETWORK ERROR" and message
-        /// "Timed out". Messages with neither marker keep their text and get "VERIFY ERROR",
-        /// whichever switch case they match.
+        /// "Timed out". Messages with neither marker lose an "APPLICATION_ERR#" marker, keep the
+        /// rest of their text and get "VERIFY ERROR", whichever switch case they match.
         /// </summary>
         private string indicateHeader(ref string exMsg)
         {
             string strheader = "Error";
             if (!exMsg.Contains("CONNECTION_ERR#") && !exMsg.Contains("NETWORK_ERR#"))
             {
+                exMsg = exMsg.Replace(Command.APP_ERR, "");
                 switch (exMsg)
                 {
                     case "Group Key doesn't match.":

@@ -5,7 +5,7 @@ CREATE TABLE IF NOT EXISTS HW_Model (Model_ID TEXT PRIMARY KEY, Model_Name TEXT,
 CREATE TABLE IF NOT EXISTS RegDataType_map (Reg_Datatype TEXT PRIMARY KEY, maptotype TEXT, MapTypeLength INT);
 INSERT OR REPLACE INTO RegDataType_map VALUES
   ('CHAR', 'System.String', 0),
-  ('UINT8', 'System.Byte', 0),
+  ('UINT8', 'System.Int16', 0),
   ('UINT16', 'System.UInt16', 0),
   ('UINT32', 'System.UInt32', 0),
   ('INT32', 'System.Int32', 0),

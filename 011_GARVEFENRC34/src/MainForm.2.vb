@@ -4,7 +4,7 @@ Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
     Public Sub New()
-        mProtocol = New WiscoProtocol()
+        mProtocol = New ZaldedorProtocol()
         ' The InitializeComponent() call is required for Windows Forms designer support.
         Me.InitializeComponent()
     End Sub

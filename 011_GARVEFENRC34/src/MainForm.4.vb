@@ -8,7 +8,10 @@ Partial Public Class MainForm
         '
         ' Variables
         '
+        ' Built from MainForm.2.vb, which holds the full RC34 property.
+#If False Then
         Public Property RC34 As RC34
+#End If
 
         '
         ' Methods
@@ -542,7 +545,8 @@ Partial Public Class MainForm
                 '
                 ' Model Name
                 strTmp = System.Text.Encoding.ASCII.GetString(data, ind, 12)
-                mSystem.Model_Name = strTmp
+                ' The field's zero padding is dropped, or the model checks below match neither model.
+                mSystem.Model_Name = strTmp.TrimEnd(Chr(0))
                 ind += 12
 
                 ' FW Version

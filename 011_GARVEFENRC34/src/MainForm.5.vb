@@ -421,7 +421,7 @@ Partial Public Class MainForm
 
     Private Function OpenConnection() As Boolean
 
-        mLanPort = New bcUDP
+        mLanPort = New bcChannelUDP
         Dim ip As String
         With mLanPort
             ' The target address comes from the four octet boxes, and the UDP port is fixed at

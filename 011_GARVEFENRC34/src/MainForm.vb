@@ -39,7 +39,7 @@ Partial Public Class MainForm
     ''' for it need AddHandler and a matching RemoveHandler, or they outlive the object they were
     ''' attached to.
     ''' </summary>
-    Private mLanPort As bcUDP
+    Private mLanPort As bcChannelUDP
 
     ''' <summary>
     ''' This container is the form's designer components container. Renaming or removing it detaches

@@ -39,7 +39,7 @@ Public Class frmAbout
             ' mSystem, which the model check below needs.
             RefreshAllBindingSource()
             GetFromNonBindingData()
-            Dim xModelIndex As Integer = mHwConfig.CurrentChannel
+            Dim xModelIndex As bcChannel = mHwConfig.CurrentChannel
 
             ' Any other model name keeps the designer text "RC34".
             If mSystem.Model_Name = "RC33" Then

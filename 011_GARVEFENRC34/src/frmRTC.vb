@@ -37,7 +37,7 @@ Public Class frmRTC
             RefreshAllBindingSource()
             GetFromNonBindingData()
 
-            Dim xChannel As iChannel = mHwConfig.CurrentChannel
+            Dim xChannel As bcChannel = mHwConfig.CurrentChannel
         End Set
     End Property
 
