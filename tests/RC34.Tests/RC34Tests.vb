@@ -85,6 +85,46 @@ Public Class RC34Tests
         Assert.True(xConfig.CurrentChannel.SendMessage(lFrame), xConfig.CurrentChannel.ErrMessage)
         Return Encoding.ASCII.GetString(xConfig.CurrentChannel.GetByteData()).Trim
     End Function
+
+    ''' <summary>
+    ''' Runs a handler while a timer answers its modal windows: a message box (Mono's MessageBoxForm)
+    ''' is noted and confirmed, a file dialog gets xPath. Returns the texts of the boxes.
+    ''' </summary>
+    Private Shared Function Answering(xForm As Object, xHandler As String, Optional xPath As String = Nothing) As List(Of String)
+        Dim lBoxes As New List(Of String)
+        Dim lTimer As New Timer With {.Interval = 100}
+        AddHandler lTimer.Tick, Sub()
+            For Each lBox As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal AndAlso f.Visible AndAlso f.Tag Is Nothing).ToList
+                lBox.Tag = "answered"
+                If lBox.GetType.Name = "MessageBoxForm" Then
+                    lBoxes.Add(lBox.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(lBox))
+                Else
+                    lBox.Controls.OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = xPath
+                End If
+                lBox.Controls.OfType(Of Button).First(Function(b) {"OK", "Yes", "Save", "Open"}.Contains(b.Text)).PerformClick()
+            Next
+        End Sub
+        lTimer.Start()
+        Try
+            Run(xForm, xHandler, Nothing, EventArgs.Empty)
+        Finally
+            lTimer.Dispose()
+        End Try
+        Return lBoxes
+    End Function
+
+    ''' <summary>
+    ''' The module's log events (RLOG, a line a datagram), without their times.
+    ''' </summary>
+    Private Shared Function DeviceLog(xConfig As HwConfigBase) As String()
+        Dim lLog As String = Frame(xConfig, "#FFRLOG") & vbCrLf
+        Threading.Thread.Sleep(300)
+        Dim lChannel As bcChannelUDP = xConfig.CurrentChannel
+        Do While lChannel.UdpCntRecv > 0
+            lLog &= Encoding.ASCII.GetString(lChannel.GetByteData())
+        Loop
+        Return lLog.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Substring(20)).ToArray
+    End Function
 #End Region
 
     <Fact>
@@ -328,6 +368,98 @@ Public Class RC34Tests
         Dim lPath As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "\" & xModel & "\Help\" & xModel & " Utility.pdf"
         Assert.True(IO.File.Exists(lPath), lPath)
         Assert.StartsWith("%PDF", IO.File.ReadAllText(lPath))
+    End Sub
+
+    <Fact>
+    Public Sub Reboot_RestartsTheModuleAndReloadsTheWindow()
+        Dim lConfig As RC34Config = Reopen("RC34")
+        Dim lForm As MainForm = lConfig.MainDisp
+        Assert.Equal("CLOG>OK", Frame(lConfig, "#FFCLOG"))
+        lForm.txtDevice1.Text = "edited"
+        Assert.Equal({"Do you want to reboot this module?", "Reboot module completely"}, Answering(lForm, "tsBtnReboot_Click"))
+        Assert.Equal({"Reboot"}, DeviceLog(lConfig))
+        Assert.Equal(lConfig.GetPageDT("Database_Info").Rows(0)("Device_Name"), lForm.txtDevice1.Text)
+        lConfig.CurrentChannel.Disconnect()
+    End Sub
+
+    <Fact>
+    Public Sub Write_SavesRebootsAndReadsBack()
+        Dim lConfig As RC34Config = Reopen("RC34")
+        Dim lForm As MainForm = lConfig.MainDisp
+        Assert.Equal("CLOG>OK", Frame(lConfig, "#FFCLOG"))
+        lForm.txtDevice1.Text = "Pump 7"
+        Assert.Equal({"Do you want to write register?", "Save Config OK"}, Answering(lForm, "tsBtnWrite_Click"))
+        Assert.Equal({"Configuration saved", "Reboot"}, DeviceLog(lConfig))
+        Assert.Equal("Pump 7", lForm.txtDevice1.Text)
+        lConfig.CurrentChannel.Disconnect()
+    End Sub
+
+    ''' <summary>
+    ''' The calibration tab's handlers (the tab itself is gated): serial number, then MAC address.
+    ''' </summary>
+    <Fact>
+    Public Sub Calibrate_WritesTheSerialAndTheMac()
+        Dim lConfig As RC34Config = Reopen("RC34")
+        Dim lMac As String = lConfig.Mac_Address
+        lConfig.MainDisp.txtWrSerial.Text = "C7654321"
+        lConfig.MainDisp.txtWrMacAddr.Text = "00-1A-2B-99-88-77"
+        Assert.Equal({"Write Serial Number OK."}, Answering(lConfig.MainDisp, "btnWrSerial_Click"))
+        Assert.Equal({"Write MAC Address OK"}, Answering(lConfig.MainDisp, "btnWrMacAddr_Click"))
+        lConfig.CurrentChannel.Disconnect()
+        lConfig = Reopen("RC34")
+        Try
+            Assert.Equal("C7654321", lConfig.Serial_Number)
+            Assert.Equal("00-1A-2B-99-88-77", lConfig.Mac_Address)
+        Finally
+            Frame(lConfig, "#FFWMAC" & lMac.Replace("-", ""))
+            lConfig.CurrentChannel.Disconnect()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Modem_SetupSavesAndSetsUpTheAccessPoint()
+        Dim lConfig As RC34Config = Reopen("RC34")
+        Assert.Equal("CLOG>OK", Frame(lConfig, "#FFCLOG"))
+        lConfig.ModemFrm.Show()
+        lConfig.ModemFrm.txtAccessPoint.Text = "setup.example"
+        Assert.Equal({"Do you want to setup modem?", "Complete"}, Answering(lConfig.ModemFrm, "btnSetup_Click"))
+        lConfig.ModemFrm.Hide()
+        Assert.Equal({"Configuration saved", "Access point setup.example"}, DeviceLog(lConfig))
+        lConfig.CurrentChannel.Disconnect()
+    End Sub
+
+    <Fact>
+    Public Sub RTC_WritesTheChosenTimeThenSyncs()
+        Dim lConfig As RC34Config = Reopen("RC34")
+        lConfig.RTCFrm.Show()
+        lConfig.RTCFrm.dtModule.Value = New DateTime(2021, 6, 7, 8, 9, 10)
+        Dim lWrite As List(Of String) = Answering(lConfig.RTCFrm, "btnWrTime_Click")
+        Dim lWritten As String = Frame(lConfig, "#FFRRTC")
+        Dim lSync As List(Of String) = Answering(lConfig.RTCFrm, "btnSync_Click")
+        Dim lSynced As String = Frame(lConfig, "#FFRRTC")
+        lConfig.RTCFrm.Hide()
+        lConfig.CurrentChannel.Disconnect()
+        Assert.Equal({"Do you want to write module time?"}, lWrite)
+        Assert.StartsWith("RRTC>07E50607010809", lWritten)
+        Assert.Equal({"Do you want to module time?"}, lSync)
+        Assert.StartsWith(String.Format("RRTC>{0:X4}{1:X2}{2:X2}", Now.Year, Now.Month, Now.Day), lSynced)
+    End Sub
+
+    <Fact>
+    Public Sub ExportThenImport_BringsTheSettingsBack()
+        Dim lConfig As RC34Config = Reopen("RC34")
+        Dim lForm As MainForm = lConfig.MainDisp
+        Dim lDir As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString("N"))).FullName
+        lForm.svRec.InitialDirectory = lDir
+        lForm.opnRec.InitialDirectory = lDir
+        lForm.txtDevice1.Text = "Pump 9"
+        Assert.Equal({"Export config file complete"}, Answering(lForm, "mnExport_Click", lDir & "/pump.cfg"))
+        Assert.Equal(640, New IO.FileInfo(lDir & "/pump.cfg").Length)
+        lForm.txtDevice1.Text = "edited"
+        Assert.Equal({"Import config file complete"}, Answering(lForm, "mnImport_Click", lDir & "/pump.cfg"))
+        Assert.Equal("Pump 9", lForm.txtDevice1.Text)
+        IO.Directory.Delete(lDir, True)
+        lConfig.CurrentChannel.Disconnect()
     End Sub
 
 End Class
