@@ -3,7 +3,8 @@
 # test project folder holds devices.txt, the simulated modules of its own device stand-in
 # (stubs/device.py, LAN at GARVEFEN_TEST_LAN), started for its tests alone. Needs a display for
 # the tests that make forms: without DISPLAY it starts its own Xvfb. TESTS=<project names> runs
-# only those, NOBUILD=1 skips the build.
+# only those, NOBUILD=1 skips the build. Test classes run one at a time: WinForms under Mono
+# is not safe to use from several threads.
 set -e
 cd "$(dirname "$0")/.."
 ROOT=$PWD
@@ -33,7 +34,7 @@ for project in tests/*/; do
     $(cat "$project/devices.txt" 2>/dev/null) > "$RUN/device.log" &
   DEVICE=$!
   sleep 1
-  (cd bin && LD_PRELOAD="$RUN/ptyshim.so" mono "$RUNNER" "$name.dll" -noshadow)
+  (cd bin && LD_PRELOAD="$RUN/ptyshim.so" mono "$RUNNER" "$name.dll" -noshadow -parallel none)
   kill $DEVICE; wait $DEVICE 2>/dev/null || true
   DEVICE=""
 done

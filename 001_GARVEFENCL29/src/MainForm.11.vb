@@ -9,7 +9,6 @@ Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
 #Region "Extern Class-Object"
-    Public Property CL29 As CL29
 #End Region
 
 #Region "Form control"
@@ -237,7 +236,7 @@ Partial Public Class MainForm
     ''' Checks that upload slot 2 does not start before upload slot 1 stops, both measured from slot
     ''' 1's start on one rotated day. Unlike the recording checks, no chart is redrawn.
     ''' </summary>
-    Private Sub tmUplStart2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStart2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart2.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 2 Then Return
 
@@ -291,7 +290,7 @@ Partial Public Class MainForm
     ''' Same check as upload slot 2: slot 3's start against slot 2's stop, skipped unless at least
     ''' three upload slots are in use.
     ''' </summary>
-    Private Sub tmUplStart3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStart3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart3.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 3 Then Return
 
@@ -335,7 +334,7 @@ Partial Public Class MainForm
     ''' Same check: slot 4's start against slot 3's stop, skipped unless at least four upload slots
     ''' are in use.
     ''' </summary>
-    Private Sub tmUplStart4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStart4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart4.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 4 Then Return
 
@@ -379,7 +378,7 @@ Partial Public Class MainForm
     ''' Same check: slot 5's start against slot 4's stop, skipped unless at least five upload slots
     ''' are in use.
     ''' </summary>
-    Private Sub tmUplStart5_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStart5_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart5.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 5 Then Return
 
@@ -423,7 +422,7 @@ Partial Public Class MainForm
     ''' Same check: slot 6's start against slot 5's stop, skipped unless at least six upload slots
     ''' are in use.
     ''' </summary>
-    Private Sub tmUplStart6_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStart6_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart6.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 6 Then Return
 
@@ -467,7 +466,7 @@ Partial Public Class MainForm
     ''' Checks that upload slot 2 stops no earlier than it starts, on the day rotated to upload slot
     ''' 1's start. This is the same rule as the recording stop check, without the redraw.
     ''' </summary>
-    Private Sub tmUplStop2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStop2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop2.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 2 Then Return
 
@@ -511,7 +510,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same stop check for upload slot 3, skipped unless at least three upload slots are in use.
     ''' </summary>
-    Private Sub tmUplStop3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStop3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop3.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 3 Then Return
 
@@ -554,7 +553,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same stop check for upload slot 4, skipped unless at least four upload slots are in use.
     ''' </summary>
-    Private Sub tmUplStop4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStop4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop4.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 4 Then Return
 
@@ -597,7 +596,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same stop check for upload slot 5, skipped unless at least five upload slots are in use.
     ''' </summary>
-    Private Sub tmUplStop5_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStop5_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop5.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 5 Then Return
 
@@ -640,7 +639,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same stop check for upload slot 6, skipped unless at least six upload slots are in use.
     ''' </summary>
-    Private Sub tmUplStop6_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStop6_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop6.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 6 Then Return
 
@@ -709,7 +708,7 @@ Partial Public Class MainForm
     ''' Process.Start uses the file's default handler here, so a missing file or missing PDF viewer
     ''' raises an exception that is caught below.
     ''' </summary>
-    Private Sub mnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnHelp.Click
         Try
             Dim monhn As New Process()
             ' Model_Name is read late-bound through DataSource, so a wrong or absent member fails
@@ -737,7 +736,7 @@ Partial Public Class MainForm
     ''' The About box gets a model label only for the two known model names; any other name leaves
     ''' the label as AboutForm sets it.
     ''' </summary>
-    Private Sub mnAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnAbout.Click
         Dim abf As New AboutForm
         If BscSystemInfo.DataSource.Model_Name = "CL29" Then
             abf.lbModelName.Text = "CL29"

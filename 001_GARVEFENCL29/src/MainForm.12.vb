@@ -6,7 +6,7 @@ Imports GARVEFEN.CL29.CL29.DataLine
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub mnRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnRead.Click
         If (mHwConfig.CurrentChannel Is Nothing) Then
             MessageBox.Show("USB Port is disconnected", "Utility")
             Return
@@ -85,7 +85,7 @@ Partial Public Class MainForm
         End Try
     End Sub
 
-    Private Sub mnWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnWrite.Click
         If (mHwConfig.CurrentChannel Is Nothing) Then
             MessageBox.Show("USB Port is disconnected", "Utility")
             Return
@@ -186,7 +186,7 @@ Partial Public Class MainForm
         End Try
     End Sub
 
-    Private Sub mnImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnImport.Click, tsBtnImport.Click
         Import_Config_File()
 
         ' draw table record
@@ -195,11 +195,11 @@ Partial Public Class MainForm
         brushItvRec(bmp)
     End Sub
 
-    Private Sub mnExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnExport.Click, tsBtnExport.Click
         Export_Config_File()
     End Sub
 
-    Private Sub mnRemote_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsBtnRemote.Click
+    Private Sub mnRemote_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsBtnRemote.Click, mnRemote.Click
         'Get port number
         Dim portnum As Decimal = numPort.Value
         Dim ClientOne As httpClient.Client
@@ -235,15 +235,15 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub mnRTC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnRTC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnRTC.Click
         mHwConfig.RTCDisp.ShowDialog()
     End Sub
 
-    Private Sub mnAiComp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnAiComp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnAiComp.Click
         mHwConfig.CompDisp.ShowDialog()
     End Sub
 
-    Private Sub tmrShowSt_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmrShowSt_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrShowSt.Tick
         ' One-shot timer: clears the status text, then stops itself.
         tlsLabel.Text = ""
         tmrShowSt.Enabled = False
@@ -322,11 +322,11 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tsBtnRTC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tsBtnRTC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsBtnRTC.Click
         mHwConfig.RTCDisp.ShowDialog()
     End Sub
 
-    Private Sub btnGenClk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnGenClk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGenClk.Click
         If (mHwConfig.CurrentChannel Is Nothing) Then
             MessageBox.Show("USB Port is disconnected", "Utility")
             Return
@@ -382,7 +382,7 @@ Partial Public Class MainForm
         End Try
     End Sub
 
-    Private Sub btnRdCalRtc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnRdCalRtc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRdCalRtc.Click
         If (mHwConfig.CurrentChannel Is Nothing) Then
             MessageBox.Show("USB Port is disconnected", "Utility")
             Return
@@ -438,7 +438,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub btnCalRtc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnCalRtc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCalRtc.Click
         If (mHwConfig.CurrentChannel Is Nothing) Then
             MessageBox.Show("USB Port is disconnected", "Utility")
             Return
@@ -513,7 +513,7 @@ Partial Public Class MainForm
         End Try
     End Sub
 
-    Private Sub btnSvRtc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSvRtc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSvRtc.Click
         If (MessageBox.Show("Do you want to save register into flash?", "Utility", MessageBoxButtons.YesNo) = System.Windows.Forms.DialogResult.No) Then
             Return
         End If

@@ -178,7 +178,7 @@ Partial Class MainForm
         Me.gpbAi2Input.Controls.Add(Me.Label48)
         Me.gpbAi2Input.Controls.Add(Me.txtAi2Name)
         Me.gpbAi2Input.ForeColor = System.Drawing.Color.Black
-        Me.gpbAi2Input.Location = New System.Drawing.Point(272, 18)
+        Me.gpbAi2Input.Location = New System.Drawing.Point(272, 7)
         Me.gpbAi2Input.Name = "gpbAi2Input"
         Me.gpbAi2Input.Size = New System.Drawing.Size(247, 140)
         Me.gpbAi2Input.TabIndex = 13
@@ -307,7 +307,7 @@ Partial Class MainForm
         Me.gpbAi1Input.Controls.Add(Me.Label58)
         Me.gpbAi1Input.Controls.Add(Me.txtAi1Name)
         Me.gpbAi1Input.ForeColor = System.Drawing.Color.Black
-        Me.gpbAi1Input.Location = New System.Drawing.Point(8, 18)
+        Me.gpbAi1Input.Location = New System.Drawing.Point(8, 7)
         Me.gpbAi1Input.Name = "gpbAi1Input"
         Me.gpbAi1Input.Size = New System.Drawing.Size(247, 140)
         Me.gpbAi1Input.TabIndex = YHEIGH

@@ -191,7 +191,7 @@ Partial Class MainForm
         Me.GroupBox10.Controls.Add(Me.btnClrLog)
         Me.GroupBox10.Controls.Add(Me.btnRdLog)
         Me.GroupBox10.Controls.Add(Me.txtLogger)
-        Me.GroupBox10.Location = New System.Drawing.Point(8, 336)
+        Me.GroupBox10.Location = New System.Drawing.Point(9, 380)
         Me.GroupBox10.Name = "GroupBox10"
         Me.GroupBox10.Size = New System.Drawing.Size(510, 216)
         Me.GroupBox10.TabIndex = 42
@@ -233,7 +233,7 @@ Partial Class MainForm
         Me.grpModem.Controls.Add(Me.txtSignal)
         Me.grpModem.Controls.Add(Me.Label61)
         Me.grpModem.Controls.Add(Me.Label60)
-        Me.grpModem.Location = New System.Drawing.Point(9, 274)
+        Me.grpModem.Location = New System.Drawing.Point(9, 318)
         Me.grpModem.Name = "grpModem"
         Me.grpModem.Size = New System.Drawing.Size(510, 56)
         Me.grpModem.TabIndex = 41
@@ -301,7 +301,7 @@ Partial Class MainForm
         Me.GroupBox8.Controls.Add(Me.txtMaxRec)
         Me.GroupBox8.Controls.Add(Me.txtNumRec)
         Me.GroupBox8.Controls.Add(Me.Label57)
-        Me.GroupBox8.Location = New System.Drawing.Point(7, 130)
+        Me.GroupBox8.Location = New System.Drawing.Point(9, 161)
         Me.GroupBox8.Name = "GroupBox8"
         Me.GroupBox8.Size = New System.Drawing.Size(512, 48)
         Me.GroupBox8.TabIndex = 38
@@ -372,7 +372,7 @@ Partial Class MainForm
         '
         'btnRefresh
         '
-        Me.btnRefresh.Location = New System.Drawing.Point(194, 17)
+        Me.btnRefresh.Location = New System.Drawing.Point(194, 13)
         Me.btnRefresh.Name = "btnRefresh"
         Me.btnRefresh.Size = New System.Drawing.Size(128, 23)
         Me.btnRefresh.TabIndex = 2
@@ -389,7 +389,7 @@ Partial Class MainForm
         Me.GroupBox7.Controls.Add(Me.Label63)
         Me.GroupBox7.Controls.Add(Me.txtModName)
         Me.GroupBox7.Controls.Add(Me.Label54)
-        Me.GroupBox7.Location = New System.Drawing.Point(9, 184)
+        Me.GroupBox7.Location = New System.Drawing.Point(9, 221)
         Me.GroupBox7.Name = "GroupBox7"
         Me.GroupBox7.Size = New System.Drawing.Size(510, 84)
         Me.GroupBox7.TabIndex = 1
@@ -501,9 +501,9 @@ Partial Class MainForm
         Me.GroupBox6.Controls.Add(Me.txtAi3Value)
         Me.GroupBox6.Controls.Add(Me.txtAi2Value)
         Me.GroupBox6.Controls.Add(Me.txtAi1Value)
-        Me.GroupBox6.Location = New System.Drawing.Point(9, 46)
+        Me.GroupBox6.Location = New System.Drawing.Point(9, 44)
         Me.GroupBox6.Name = "GroupBox6"
-        Me.GroupBox6.Size = New System.Drawing.Size(510, 78)
+        Me.GroupBox6.Size = New System.Drawing.Size(510, 107)
         Me.GroupBox6.TabIndex = 0
         Me.GroupBox6.TabStop = False
         Me.GroupBox6.Text = "Input Value"

@@ -628,6 +628,7 @@ Partial Class MainForm
         CType(Me.BscCalibrateInfo2, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.BscCalibrateInfo3, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.BscCalibrateInfo4, System.ComponentModel.ISupportInitialize).EndInit()
+        InitializeComponentPart6()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

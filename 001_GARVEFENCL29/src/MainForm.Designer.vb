@@ -602,9 +602,9 @@ Partial Class MainForm
         Me.gpbDi1Input.Controls.Add(Me.Label43)
         Me.gpbDi1Input.Controls.Add(Me.txtDi1Name)
         Me.gpbDi1Input.ForeColor = System.Drawing.Color.Black
-        Me.gpbDi1Input.Location = New System.Drawing.Point(8, 346)
+        Me.gpbDi1Input.Location = New System.Drawing.Point(8, 305)
         Me.gpbDi1Input.Name = "gpbDi1Input"
-        Me.gpbDi1Input.Size = New System.Drawing.Size(247, 195)
+        Me.gpbDi1Input.Size = New System.Drawing.Size(247, 213)
         Me.gpbDi1Input.TabIndex = 16
         Me.gpbDi1Input.TabStop = False
         Me.gpbDi1Input.Text = "DI1"
@@ -788,7 +788,7 @@ Partial Class MainForm
         Me.gpbAi4Input.Controls.Add(Me.Label72)
         Me.gpbAi4Input.Controls.Add(Me.txtAi4Name)
         Me.gpbAi4Input.ForeColor = System.Drawing.Color.Black
-        Me.gpbAi4Input.Location = New System.Drawing.Point(272, 181)
+        Me.gpbAi4Input.Location = New System.Drawing.Point(272, 155)
         Me.gpbAi4Input.Name = "gpbAi4Input"
         Me.gpbAi4Input.Size = New System.Drawing.Size(247, 139)
         Me.gpbAi4Input.TabIndex = 15
@@ -920,7 +920,7 @@ Partial Class MainForm
         Me.gpbAi3Input.Controls.Add(Me.Label78)
         Me.gpbAi3Input.Controls.Add(Me.txtAi3Name)
         Me.gpbAi3Input.ForeColor = System.Drawing.Color.Black
-        Me.gpbAi3Input.Location = New System.Drawing.Point(8, 181)
+        Me.gpbAi3Input.Location = New System.Drawing.Point(8, 155)
         Me.gpbAi3Input.Name = "gpbAi3Input"
         Me.gpbAi3Input.Size = New System.Drawing.Size(247, 139)
         Me.gpbAi3Input.TabIndex = 14
@@ -1057,9 +1057,9 @@ Partial Class MainForm
         Me.gpbDi2Input.Controls.Add(Me.Label45)
         Me.gpbDi2Input.Controls.Add(Me.txtDi2Name)
         Me.gpbDi2Input.ForeColor = System.Drawing.Color.Black
-        Me.gpbDi2Input.Location = New System.Drawing.Point(272, 346)
+        Me.gpbDi2Input.Location = New System.Drawing.Point(272, 305)
         Me.gpbDi2Input.Name = "gpbDi2Input"
-        Me.gpbDi2Input.Size = New System.Drawing.Size(247, 195)
+        Me.gpbDi2Input.Size = New System.Drawing.Size(247, 213)
         Me.gpbDi2Input.TabIndex = 17
         Me.gpbDi2Input.TabStop = False
         Me.gpbDi2Input.Text = "DI2"

@@ -4,7 +4,7 @@ Public Class RTCForm
     Private mGarveFen As bpGarveFen
 
     Private mModelConfig As ModelConfig
-    Private WithEvents mHwConfig As CL29
+    Private WithEvents mHwConfig As HwConfigBase
 
     ' Data must be initiated before show form
     Public Function InitData(ByVal xGarvefen As bpGarveFen, _
@@ -14,8 +14,8 @@ Public Class RTCForm
         Return True
     End Function
 
-    Public Property CL29() As CL29
-        Set(ByVal Value As CL29)
+    Public Property CL29() As HwConfigBase
+        Set(ByVal Value As HwConfigBase)
             Me.mHwConfig = Value
         End Set
         Get

@@ -553,6 +553,20 @@ Public Class UploadForm
         Return ""
     End Function
 
+    ''' <summary>
+    ''' Uploads the records of temp.bin to the server set on the main form's Network tab and shows
+    ''' the result.
+    ''' </summary>
+    Private Sub btnUpload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpload.Click
+        btnUpload.Enabled = False
+        Me.Cursor = Cursors.WaitCursor
+        Dim lResult As String = uploadData()
+        ShowMessage(lResult)
+        tlsLabel.Text = lResult
+        Me.Cursor = Cursors.Default
+        btnUpload.Enabled = True
+    End Sub
+
     Private Sub ShowMessage(ByVal str As String)
 
         txtResult.Text = txtResult.Text + ControlChars.CrLf

@@ -678,7 +678,7 @@ Partial Public Class MainForm
     ''' This is the same ordering rule as the record windows, applied to upload windows, with no
     ''' chart redraw.
     ''' </summary>
-    Private Sub tmUplStart2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStart2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart2.Validated
         If UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 2 Then
             Dim iStart1 As Integer = 0
             Dim iStop1 As Integer = 0
@@ -708,7 +708,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tmUplStart3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStart3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart3.Validated
         If UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 3 Then
             Dim iStart1 As Integer = 0
             Dim iStop2 As Integer = 0

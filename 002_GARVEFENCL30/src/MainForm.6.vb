@@ -16,11 +16,11 @@ Partial Public Class MainForm
         picStGPRS.Image = Nothing
         picStServ.Image = Nothing
         picStUp.Image = Nothing
-        If CurrentChannel Is Nothing Then
+        If mHwConfig.CurrentChannel Is Nothing Then
             MsgBox("USB Port is disconnected")
             Exit Sub
         End If
-        If CurrentChannel.Connected = False Then
+        If mHwConfig.CurrentChannel.Connected = False Then
             MsgBox("USB Port is disconnected")
             Exit Sub
         End If
@@ -59,11 +59,11 @@ Partial Public Class MainForm
 
         ' One second is allowed for the OK or BUSY acknowledgement; the progress lines below get
         ' 20 seconds each.
-        CurrentChannel.ReceiveTimeout = 1000
-        If CurrentChannel.SendMessage(dByte) = False Then
-            MsgBox(CurrentChannel.ErrMessage)
+        mHwConfig.CurrentChannel.ReceiveTimeout = 1000
+        If mHwConfig.CurrentChannel.SendMessage(dByte) = False Then
+            MsgBox(mHwConfig.CurrentChannel.ErrMessage)
         End If
-        dByte = CurrentChannel.GetByteData()
+        dByte = mHwConfig.CurrentChannel.GetByteData()
         Dim strResp As String = System.Text.Encoding.ASCII.GetString(dByte)
         ' The controls stay disabled for the whole job. They are enabled again only on a read
         ' failure, END OF or NO DATA TO UPLOAD.
@@ -85,9 +85,9 @@ Partial Public Class MainForm
         ' Step 0 never advances idx, so this loop runs until an Exit For or Exit Sub below. Each
         ' pass waits up to 20 seconds for one progress line.
         For idx = 0 To 1 Step 0
-            CurrentChannel.ReceiveTimeout = 20000
-            If CurrentChannel.ReadMessage() Then
-                dByte = CurrentChannel.GetByteData()
+            mHwConfig.CurrentChannel.ReceiveTimeout = 20000
+            If mHwConfig.CurrentChannel.ReadMessage() Then
+                dByte = mHwConfig.CurrentChannel.GetByteData()
                 strResp = System.Text.Encoding.ASCII.GetString(dByte)
                 ' The first matching substring wins, so a line holding two markers only takes the
                 ' earlier branch. Lines that match none leave the icons as they are but are still
@@ -195,7 +195,7 @@ Partial Public Class MainForm
                 End If
                 ShowMessage(strResp)
             Else
-                MsgBox(CurrentChannel.ErrMessage)
+                MsgBox(mHwConfig.CurrentChannel.ErrMessage)
                 btnStartCmd.Enabled = True
                 tlsControl.Enabled = True
                 Exit For
@@ -290,22 +290,22 @@ Partial Public Class MainForm
     End Function
 
     Private Sub btnRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefresh.Click
-        If CurrentChannel Is Nothing Then
+        If mHwConfig.CurrentChannel Is Nothing Then
             MsgBox("USB Port is disconnected")
             Exit Sub
         End If
-        If CurrentChannel.Connected = False Then
+        If mHwConfig.CurrentChannel.Connected = False Then
             MsgBox("USB Port is disconnected")
             Exit Sub
         End If
         Dim dByte(1) As Byte
         dByte = System.Text.Encoding.ASCII.GetBytes("#FFRINP" & vbCr)
-        CurrentChannel.ReceiveTimeout = 5000
-        If CurrentChannel.SendMessage(dByte) = False Then
-            MsgBox(CurrentChannel.ErrMessage)
+        mHwConfig.CurrentChannel.ReceiveTimeout = 5000
+        If mHwConfig.CurrentChannel.SendMessage(dByte) = False Then
+            MsgBox(mHwConfig.CurrentChannel.ErrMessage)
             Exit Sub
         End If
-        dByte = CurrentChannel.GetByteData()
+        dByte = mHwConfig.CurrentChannel.GetByteData()
         Dim strResp As String = System.Text.Encoding.ASCII.GetString(dByte)
         If strResp.Contains("RINP>") Then
             Dim bytDst() As Byte
@@ -333,12 +333,12 @@ Partial Public Class MainForm
         End If
 
         dByte = System.Text.Encoding.ASCII.GetBytes("#FFRNUM" & vbCr)
-        CurrentChannel.ReceiveTimeout = 1000
-        If CurrentChannel.SendMessage(dByte) = False Then
-            MsgBox(CurrentChannel.ErrMessage)
+        mHwConfig.CurrentChannel.ReceiveTimeout = 1000
+        If mHwConfig.CurrentChannel.SendMessage(dByte) = False Then
+            MsgBox(mHwConfig.CurrentChannel.ErrMessage)
             Exit Sub
         End If
-        dByte = CurrentChannel.GetByteData()
+        dByte = mHwConfig.CurrentChannel.GetByteData()
         strResp = System.Text.Encoding.ASCII.GetString(dByte)
         If strResp.Contains("RNUM>") Then
             Dim bytDst() As Byte
@@ -354,8 +354,8 @@ Partial Public Class MainForm
 
         tlsLabel.Text = "Monitor data completely"
 
-        DoRegProg("ReadSystem", "")
-        UpdateObjectData()
+        mHwConfig.DoRegProg("ReadSystem", "")
+        mHwConfig.UpdateObjectData()
         RefreshAllBindingSource()
         ' Any nonzero Record_Status reads as Enabled.
         If BscSystemInfo.DataSource.Record_Status = 0 Then
@@ -383,12 +383,12 @@ Partial Public Class MainForm
             bytIdx = BitConverter.GetBytes(0)
             ASCII = ConvByteToAscii(bytIdx)
             Dim dByte() As Byte = System.Text.Encoding.ASCII.GetBytes("#FFBINM" & ASCII & vbCr)
-            CurrentChannel.ReceiveTimeout = 1000
-            If CurrentChannel.SendMessage(dByte) = False Then
-                strResp = CurrentChannel.ErrMessage
+            mHwConfig.CurrentChannel.ReceiveTimeout = 1000
+            If mHwConfig.CurrentChannel.SendMessage(dByte) = False Then
+                strResp = mHwConfig.CurrentChannel.ErrMessage
                 Return False
             End If
-            dByte = CurrentChannel.GetByteData()
+            dByte = mHwConfig.CurrentChannel.GetByteData()
             ASCII = System.Text.Encoding.ASCII.GetString(dByte)
             If ASCII.Contains("BINM>ERROR") Then
                 strResp = "Index of record is error"
@@ -436,7 +436,7 @@ Partial Public Class MainForm
 
                 ASCII = dblock.ToString("X4")
                 dByte = System.Text.Encoding.ASCII.GetBytes("#FFRRE2" & ASCII & vbCr)
-                CurrentChannel.ReceiveTimeout = 1000
+                mHwConfig.CurrentChannel.ReceiveTimeout = 1000
                 Dim bytesCount As Integer = CInt(dblock * 31)
 
                 Dim streamReadFlag As Boolean = True
@@ -445,7 +445,7 @@ Partial Public Class MainForm
 
                 ' The block reply is read as raw bytes straight from the serial port. This cast
                 ' throws if the channel is not a bcChannelUSB.
-                Dim tempChannel As bcChannelUSB = CType(CurrentChannel, bcChannelUSB)
+                Dim tempChannel As bcChannelUSB = CType(mHwConfig.CurrentChannel, bcChannelUSB)
 
                 ' Drops stale input so the byte count below covers only this block's reply.
                 If tempChannel.COMPort.BytesToRead > 0 Then tempChannel.COMPort.ReadExisting()

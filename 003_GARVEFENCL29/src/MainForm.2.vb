@@ -352,7 +352,7 @@ Partial Class MainForm
     End Sub
 
 
-    Private Sub RecordMode_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RecordMode_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RecordMode.SelectedIndexChanged
 
         ' The tab pages must be in the same order as the RecordMode items.
         tabRec.SelectedIndex = RecordMode.SelectedIndex
@@ -371,7 +371,7 @@ Partial Class MainForm
         End If
     End Sub
 
-    Private Sub UploadMode_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub UploadMode_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles UploadMode.SelectedIndexChanged
         tabUpl.SelectedIndex = UploadMode.SelectedIndex
 
         If tabUpl.SelectedIndex = 0 Then 'Interval
@@ -388,7 +388,7 @@ Partial Class MainForm
     ''' Row 1 is always enabled; rows 2 to 6 are enabled up to numTotalRec. A value outside 1..6
     ''' leaves rows 2 to 6 as they were.
     ''' </summary>
-    Private Sub numTotalRec_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub numTotalRec_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles numTotalRec.ValueChanged
         lbRec1.Enabled = True
         tmRecStart1.Enabled = True
         tmRecStop1.Enabled = True
@@ -598,7 +598,7 @@ Partial Class MainForm
         brushItvRec(bm)
     End Sub
 
-    Private Sub txtTableName_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtTableName_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTableName.TextChanged
         ' An empty name shows the default "wsv_log_<model>_<serial>", e.g. CL29 with serial 123
         ' gives "wsv_log_CL29_123". Other models leave the label unchanged.
         If txtTableName.Text = "" Then
@@ -618,7 +618,7 @@ Partial Class MainForm
     ''' <summary>
     ''' Same read sequence as tsBtnRead_Click, but with no confirmation and no success message.
     ''' </summary>
-    Private Sub ReadOnLoad()
+    Private Sub ReadOnLoad() Handles Me.Load
         ' Checked before Connected so that Connected is never read on Nothing.
         If mHwConfig.CurrentChannel Is Nothing Then
             MessageBox.Show("USB Port is disconnected", "Utility")
@@ -703,7 +703,7 @@ Partial Class MainForm
 
     End Sub
 
-    Private Sub tsBtnRead_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsBtnRead_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsBtnRead.Click
 
 
         If mHwConfig.CurrentChannel Is Nothing Then

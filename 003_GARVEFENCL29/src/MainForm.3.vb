@@ -53,10 +53,10 @@ Partial Public Class MainForm
         ' A start may touch the previous stop but may not begin before it.
         If time_Check < Int_End Then
             ' On overlap the start is moved to the previous stop's hour and minute, with seconds
-            ' zero and today's date. The Calendar tab is then shown with this picker focused, so
+            ' zero and today's date. The Record tab is then shown with this picker focused, so
             ' the user sees the corrected value before trying again.
             tmRecStart2.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStop1.Value.Hour, tmRecStop1.Value.Minute, 0)
-            Me.tabMain.SelectTab("CalendarTab")
+            Me.tabMain.SelectTab("RecordTab")
             tmRecStart2.Focus()
             Return False
         Else
@@ -71,7 +71,7 @@ Partial Public Class MainForm
             ' holds this stop's offset, which the next window's start is checked against.
             If Int_End < time_Check Then
                 tmRecStop2.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStart2.Value.Hour, tmRecStart2.Value.Minute, 0)
-                Me.tabMain.SelectTab("CalendarTab")
+                Me.tabMain.SelectTab("RecordTab")
                 tmRecStop2.Focus()
                 Return False
             End If
@@ -87,7 +87,7 @@ Partial Public Class MainForm
 
         If time_Check < Int_End Then
             tmRecStart3.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStop2.Value.Hour, tmRecStop2.Value.Minute, 0)
-            Me.tabMain.SelectTab("CalendarTab")
+            Me.tabMain.SelectTab("RecordTab")
             tmRecStart3.Focus()
             Return False
         Else
@@ -100,7 +100,7 @@ Partial Public Class MainForm
 
             If Int_End < time_Check Then
                 tmRecStop3.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStart3.Value.Hour, tmRecStart3.Value.Minute, 0)
-                Me.tabMain.SelectTab("CalendarTab")
+                Me.tabMain.SelectTab("RecordTab")
                 tmRecStop3.Focus()
                 Return False
             End If
@@ -116,7 +116,7 @@ Partial Public Class MainForm
 
         If time_Check < Int_End Then
             tmRecStart4.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStop3.Value.Hour, tmRecStop3.Value.Minute, 0)
-            Me.tabMain.SelectTab("CalendarTab")
+            Me.tabMain.SelectTab("RecordTab")
             tmRecStart4.Focus()
             Return False
         Else
@@ -129,7 +129,7 @@ Partial Public Class MainForm
 
             If Int_End < time_Check Then
                 tmRecStop4.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStart4.Value.Hour, tmRecStart4.Value.Minute, 0)
-                Me.tabMain.SelectTab("CalendarTab")
+                Me.tabMain.SelectTab("RecordTab")
                 tmRecStop4.Focus()
                 Return False
             End If
@@ -145,7 +145,7 @@ Partial Public Class MainForm
 
         If time_Check < Int_End Then
             tmRecStart5.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStop4.Value.Hour, tmRecStop4.Value.Minute, 0)
-            Me.tabMain.SelectTab("CalendarTab")
+            Me.tabMain.SelectTab("RecordTab")
             tmRecStart5.Focus()
             Return False
         Else
@@ -158,7 +158,7 @@ Partial Public Class MainForm
 
             If Int_End < time_Check Then
                 tmRecStop5.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStart5.Value.Hour, tmRecStart5.Value.Minute, 0)
-                Me.tabMain.SelectTab("CalendarTab")
+                Me.tabMain.SelectTab("RecordTab")
                 tmRecStop5.Focus()
                 Return False
             End If
@@ -174,7 +174,7 @@ Partial Public Class MainForm
 
         If time_Check < Int_End Then
             tmRecStart6.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStop5.Value.Hour, tmRecStop5.Value.Minute, 0)
-            Me.tabMain.SelectTab("CalendarTab")
+            Me.tabMain.SelectTab("RecordTab")
             tmRecStart6.Focus()
             Return False
         Else
@@ -187,7 +187,7 @@ Partial Public Class MainForm
 
             If Int_End < time_Check Then
                 tmRecStop6.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStart6.Value.Hour, tmRecStart6.Value.Minute, 0)
-                Me.tabMain.SelectTab("CalendarTab")
+                Me.tabMain.SelectTab("RecordTab")
                 tmRecStop6.Focus()
                 Return False
             End If
@@ -230,7 +230,7 @@ Partial Public Class MainForm
 
         If time_Check < Int_End Then
             tmUplStart2.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStop1.Value.Hour, tmUplStop1.Value.Minute, 0)
-            Me.tabMain.SelectTab("CalendarTab")
+            Me.tabMain.SelectTab("UploadTab")
             tmUplStart2.Focus()
             Return False
         Else
@@ -243,7 +243,7 @@ Partial Public Class MainForm
 
             If Int_End < time_Check Then
                 tmUplStop2.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStart2.Value.Hour, tmUplStart2.Value.Minute, 0)
-                Me.tabMain.SelectTab("CalendarTab")
+                Me.tabMain.SelectTab("UploadTab")
                 tmUplStop2.Focus()
                 Return False
             End If
@@ -259,7 +259,7 @@ Partial Public Class MainForm
 
         If time_Check < Int_End Then
             tmUplStart3.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStop2.Value.Hour, tmUplStop2.Value.Minute, 0)
-            Me.tabMain.SelectTab("CalendarTab")
+            Me.tabMain.SelectTab("UploadTab")
             tmUplStart3.Focus()
             Return False
         Else
@@ -272,7 +272,7 @@ Partial Public Class MainForm
 
             If Int_End < time_Check Then
                 tmUplStop3.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStart3.Value.Hour, tmUplStart3.Value.Minute, 0)
-                Me.tabMain.SelectTab("CalendarTab")
+                Me.tabMain.SelectTab("UploadTab")
                 tmUplStop3.Focus()
                 Return False
             End If
@@ -288,7 +288,7 @@ Partial Public Class MainForm
 
         If time_Check < Int_End Then
             tmUplStart4.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStop3.Value.Hour, tmUplStop3.Value.Minute, 0)
-            Me.tabMain.SelectTab("CalendarTab")
+            Me.tabMain.SelectTab("UploadTab")
             tmUplStart4.Focus()
             Return False
         Else
@@ -301,7 +301,7 @@ Partial Public Class MainForm
 
             If Int_End < time_Check Then
                 tmUplStop4.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStart4.Value.Hour, tmUplStart4.Value.Minute, 0)
-                Me.tabMain.SelectTab("CalendarTab")
+                Me.tabMain.SelectTab("UploadTab")
                 tmUplStop4.Focus()
                 Return False
             End If
@@ -317,7 +317,7 @@ Partial Public Class MainForm
 
         If time_Check < Int_End Then
             tmUplStart5.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStop4.Value.Hour, tmUplStop4.Value.Minute, 0)
-            Me.tabMain.SelectTab("CalendarTab")
+            Me.tabMain.SelectTab("UploadTab")
             tmUplStart5.Focus()
             Return False
         Else
@@ -330,7 +330,7 @@ Partial Public Class MainForm
 
             If Int_End < time_Check Then
                 tmUplStop5.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStart5.Value.Hour, tmUplStart5.Value.Minute, 0)
-                Me.tabMain.SelectTab("CalendarTab")
+                Me.tabMain.SelectTab("UploadTab")
                 tmUplStop5.Focus()
                 Return False
             End If
@@ -346,7 +346,7 @@ Partial Public Class MainForm
 
         If time_Check < Int_End Then
             tmUplStart6.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStop5.Value.Hour, tmUplStop5.Value.Minute, 0)
-            Me.tabMain.SelectTab("CalendarTab")
+            Me.tabMain.SelectTab("UploadTab")
             tmUplStart6.Focus()
             Return False
         Else
@@ -359,7 +359,7 @@ Partial Public Class MainForm
 
             If Int_End < time_Check Then
                 tmUplStop6.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStart6.Value.Hour, tmUplStart6.Value.Minute, 0)
-                Me.tabMain.SelectTab("CalendarTab")
+                Me.tabMain.SelectTab("UploadTab")
                 tmUplStop6.Focus()
                 Return False
             End If
@@ -375,7 +375,7 @@ Partial Public Class MainForm
     ''' Try shows a message box. Finally hides the progress bar, and that also runs on each Exit Sub
     ''' inside the Try.
     ''' </summary>
-    Private Sub tsBtnWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tsBtnWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsBtnWrite.Click
         If mHwConfig.CurrentChannel Is Nothing Then
             MessageBox.Show("USB Port is disconnected", "Utility")
             Exit Sub
@@ -419,12 +419,11 @@ Partial Public Class MainForm
             If sData.Contains("RNUM>") Then
                 Dim bVal() As Byte
                 ' The returned bytes are read as two UInt32 values in the machine's byte order, so
-                ' they must hold at least eight. Bytes 0-3 fill txtNumRec, and bytes 4-7 decide
-                ' whether a clear is offered.
+                ' they must hold at least eight. Bytes 0-3 (the stored record count) fill txtNumRec
+                ' and decide whether a clear is offered; bytes 4-7 hold the maximum.
                 bVal = ConvValueAsciiToByte(sData.Substring(5, 16), 16)
                 tmpInt32 = BitConverter.ToUInt32(bVal, 0)
                 txtNumRec.Text = tmpInt32.ToString
-                tmpInt32 = BitConverter.ToUInt32(bVal, 4)
             End If
 
             If tmpInt32 > 0 Then

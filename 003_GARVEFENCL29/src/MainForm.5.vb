@@ -257,7 +257,8 @@ Partial Public Class MainForm
     End Function
 
     ''' <summary>
-    ''' Downloads total records and writes them as one or more WDA files, starting a new file
+    ''' Downloads total records of __RecSize bytes each (as SaveFileCSV) and writes their first 31
+    ''' bytes, time and the six input values, as one or more WDA files, starting a new file
     ''' whenever the gap between records changes. Returns False with strResp set on any failure.
     ''' Files already finished stay on disk.
     ''' </summary>
@@ -307,7 +308,8 @@ Partial Public Class MainForm
             End If
 
             Dim cntByte As UInt32 = 0
-            Dim total1 As Integer = total * 31
+            __RecSize = gMax_Rec_Size - 4 + 7
+            Dim total1 As Integer = total * __RecSize
             Dim sum As Integer = 0
             Dim remain As Integer = total
             Do
@@ -324,15 +326,15 @@ Partial Public Class MainForm
 
                 mHwConfig.CurrentChannel.ReceiveTimeout = 1000
 
-                Dim iRead As Integer = Start_Count * 31
+                Dim iRead As Integer = Start_Count * __RecSize
                 Dim Flag As Boolean = True
                 Dim iBuffer As Integer = 0
                 Dim USBPort As bcChannelUSB = mHwConfig.CurrentChannel
                 Dim nReadFirst As Integer
                 Dim nBuffFirst As Integer
                 ' Stale bytes are drained first so they are not counted as record data. The reply
-                ' is read straight from the port as raw binary, Start_Count records of 31 bytes
-                ' each.
+                ' is read straight from the port as raw binary, Start_Count records of __RecSize
+                ' bytes each.
                 If (USBPort.COMPort.BytesToRead > 0) Then
                     Dim dummy As String = USBPort.COMPort.ReadExisting
                 End If
@@ -347,8 +349,8 @@ Partial Public Class MainForm
 
                     iBuffer += nBuffFirst
                     sum += nBuffFirst
-                    ' total1 is the whole download in bytes. Example: 1000 records are 31000
-                    ' bytes, so after 15500 bytes a bar with Maximum 100 shows 50.
+                    ' total1 is the whole download in bytes. Example: 1000 records of 31 bytes
+                    ' are 31000 bytes, so after 15500 bytes a bar with Maximum 100 shows 50.
                     progressBar.Value = CInt(sum * progressBar.Maximum / total1)
                     msg = "Download " + sum.ToString + " of " + total1.ToString + " Bytes"
                     tlsLabel.Text = msg
@@ -371,10 +373,10 @@ Partial Public Class MainForm
                     Dim hour As Byte = 0
                     Dim minute As Byte = 0
                     Dim second As Byte = 0
-                    ' Each record is 31 bytes: a 7-byte time stamp (two-byte year, then month,
+                    ' Each record starts with 31 bytes: a 7-byte time stamp (two-byte year, then month,
                     ' day, hour, minute, second) followed by six 4-byte values.
                     Array.Copy(strCmd, p, bytSRecord(2), 0, 31)
-                    p += 31
+                    p += __RecSize
                     year = BitConverter.ToUInt16(bytSRecord(2), 0)
                     month = CType(bytSRecord(2)(2), Byte)
                     day = CType(bytSRecord(2)(3), Byte)

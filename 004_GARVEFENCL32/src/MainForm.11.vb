@@ -6,8 +6,6 @@ Imports System.IO
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Private Property mHwConfig As CL32
-    Public Property CL29 As CL32
 
     ''' <summary>
     ''' This checks that interval 5 starts no earlier than interval 4 stops, measured from start 1.
@@ -267,7 +265,7 @@ Partial Public Class MainForm
     ''' and both are measured as seconds after tmUplStart1 with the same midnight wrap. Unlike the
     ''' record handlers, it does not redraw any chart.
     ''' </summary>
-    Private Sub tmUplStart2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStart2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart2.Validated
         If (UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 2) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -298,7 +296,7 @@ Partial Public Class MainForm
     ''' This is the upload start rule for interval 3 against stop 2. It needs at least three upload
     ''' intervals.
     ''' </summary>
-    Private Sub tmUplStart3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStart3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart3.Validated
         If (UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 3) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -327,7 +325,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' This is the upload start rule for interval 4 against stop 3.
     ''' </summary>
-    Private Sub tmUplStart4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStart4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart4.Validated
         If (UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 4) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -356,7 +354,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' This is the upload start rule for interval 5 against stop 4.
     ''' </summary>
-    Private Sub tmUplStart5_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStart5_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart5.Validated
         If (UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 5) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -385,7 +383,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' This is the upload start rule for interval 6 against stop 5.
     ''' </summary>
-    Private Sub tmUplStart6_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStart6_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart6.Validated
         If (UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 6) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -417,7 +415,7 @@ Partial Public Class MainForm
     ''' This upload stop check requires stop 2 not to fall before start 2, with offsets taken from
     ''' tmUplStart1. A rejected stop is reset to its start.
     ''' </summary>
-    Private Sub tmUplStop2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStop2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop2.Validated
         If (UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 2) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -446,7 +444,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' This is the upload stop rule for interval 3.
     ''' </summary>
-    Private Sub tmUplStop3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStop3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop3.Validated
         If (UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 3) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -475,7 +473,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' This is the upload stop rule for interval 4.
     ''' </summary>
-    Private Sub tmUplStop4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStop4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop4.Validated
         If (UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 4) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -504,7 +502,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' This is the upload stop rule for interval 5.
     ''' </summary>
-    Private Sub tmUplStop5_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStop5_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop5.Validated
         If (UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 5) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -533,7 +531,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' This is the upload stop rule for interval 6.
     ''' </summary>
-    Private Sub tmUplStop6_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmUplStop6_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop6.Validated
         If (UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 6) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0

@@ -8,7 +8,6 @@ Partial Public Class MainForm
 
 #Region " Define variable/constant"
 
-    Private Property mHwConfig As CL32
 
     'declare Binding source()
 

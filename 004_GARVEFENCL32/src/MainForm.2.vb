@@ -80,6 +80,7 @@ Partial Public Class MainForm
     DiPoint = {numDi1Point, numDi2Point}
     TotalValTxt = {txtTotal1Value, txtTotal2Value}
     bdTagInfo = {BscTagInfo1, BscTagInfo2, BscTagInfo3, BscTagInfo4}
+    mnMainTool.DropDownItems.Add("Upload", Nothing, AddressOf mnUpload_Click)
     Return True
 
   End Function

@@ -57,8 +57,8 @@ Partial Public Class MainForm
         ' minute matter to these checks.
         If recIntv2InSec < recIntv1InSec Then
             tmRecStart2.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStop1.Value.Hour, tmRecStop1.Value.Minute, 0)
-            ' "CalendarTab" must match the Name of the tab page that holds these pickers.
-            tabMain.SelectTab("CalendarTab")
+            ' RecordTab is the tab page that holds these pickers.
+            tabMain.SelectTab("RecordTab")
             tmRecStart2.Focus()
             Return False
         End If
@@ -72,7 +72,7 @@ Partial Public Class MainForm
 
         If endPeriodInSec < recIntv2InSec Then
             tmRecStop2.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStart2.Value.Hour, tmRecStart2.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("RecordTab")
             tmRecStop2.Focus()
             Return False
         End If
@@ -93,7 +93,7 @@ Partial Public Class MainForm
         ' be kept.
         If recIntv3InSec < endPeriodInSec Then
             tmRecStart3.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStop2.Value.Hour, tmRecStop2.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("RecordTab")
             tmRecStart3.Focus()
             Return False
         End If
@@ -107,7 +107,7 @@ Partial Public Class MainForm
 
         If endPeriodInSec < recIntv3InSec Then
             tmRecStop3.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStart3.Value.Hour, tmRecStart3.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("RecordTab")
             tmRecStop3.Focus()
             Return False
         End If
@@ -125,7 +125,7 @@ Partial Public Class MainForm
 
         If recIntv4InSec < endPeriodInSec Then
             tmRecStart4.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStop3.Value.Hour, tmRecStop3.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("RecordTab")
             tmRecStart4.Focus()
             Return False
         End If
@@ -139,7 +139,7 @@ Partial Public Class MainForm
 
         If endPeriodInSec < recIntv4InSec Then
             tmRecStop4.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStart4.Value.Hour, tmRecStart4.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("RecordTab")
             tmRecStop4.Focus()
             Return False
         End If
@@ -157,7 +157,7 @@ Partial Public Class MainForm
 
         If recIntv5InSec < endPeriodInSec Then
             tmRecStart5.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStop4.Value.Hour, tmRecStop4.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("RecordTab")
             tmRecStart5.Focus()
             Return False
         End If
@@ -171,7 +171,7 @@ Partial Public Class MainForm
 
         If endPeriodInSec < recIntv5InSec Then
             tmRecStop5.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStart5.Value.Hour, tmRecStart5.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("RecordTab")
             tmRecStop5.Focus()
             Return False
         End If
@@ -189,7 +189,7 @@ Partial Public Class MainForm
 
         If recIntv6InSec < endPeriodInSec Then
             tmRecStart6.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStop5.Value.Hour, tmRecStop5.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("RecordTab")
             tmRecStart6.Focus()
             Return False
         End If
@@ -203,7 +203,7 @@ Partial Public Class MainForm
 
         If endPeriodInSec < recIntv6InSec Then
             tmRecStop6.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStart6.Value.Hour, tmRecStart6.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("RecordTab")
             tmRecStop6.Focus()
             Return False
         End If
@@ -250,7 +250,7 @@ Partial Public Class MainForm
 
         If uplIntv2InSec < uplIntv1InSec Then
             tmUplStart2.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStop1.Value.Hour, tmUplStop1.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("UploadTab")
             tmUplStart2.Focus()
             Return False
         End If
@@ -264,7 +264,7 @@ Partial Public Class MainForm
 
         If endPeriodInSec < uplIntv2InSec Then
             tmUplStop2.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStart2.Value.Hour, tmUplStart2.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("UploadTab")
             tmUplStop2.Focus()
             Return False
         End If
@@ -282,7 +282,7 @@ Partial Public Class MainForm
 
         If uplIntv3InSec < endPeriodInSec Then
             tmUplStart3.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStop2.Value.Hour, tmUplStop2.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("UploadTab")
             tmUplStart3.Focus()
             Return False
         End If
@@ -296,7 +296,7 @@ Partial Public Class MainForm
 
         If endPeriodInSec < uplIntv3InSec Then
             tmUplStop3.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStart3.Value.Hour, tmUplStart3.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("UploadTab")
             tmUplStop3.Focus()
             Return False
         End If
@@ -314,7 +314,7 @@ Partial Public Class MainForm
 
         If uplIntv4InSec < endPeriodInSec Then
             tmUplStart4.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStop3.Value.Hour, tmUplStop3.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("UploadTab")
             tmUplStart4.Focus()
             Return False
         End If
@@ -328,7 +328,7 @@ Partial Public Class MainForm
 
         If endPeriodInSec < uplIntv4InSec Then
             tmUplStop4.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStart4.Value.Hour, tmUplStart4.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("UploadTab")
             tmUplStop4.Focus()
             Return False
         End If
@@ -346,7 +346,7 @@ Partial Public Class MainForm
 
         If uplIntv5InSec < endPeriodInSec Then
             tmUplStart5.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStop4.Value.Hour, tmUplStop4.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("UploadTab")
             tmUplStart5.Focus()
             Return False
         End If
@@ -360,7 +360,7 @@ Partial Public Class MainForm
 
         If endPeriodInSec < uplIntv5InSec Then
             tmUplStop5.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStart5.Value.Hour, tmUplStart5.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("UploadTab")
             tmUplStop5.Focus()
             Return False
         End If
@@ -378,7 +378,7 @@ Partial Public Class MainForm
 
         If uplIntv6InSec < endPeriodInSec Then
             tmUplStart6.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStop5.Value.Hour, tmUplStop5.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("UploadTab")
             tmUplStart6.Focus()
             Return False
         End If
@@ -392,7 +392,7 @@ Partial Public Class MainForm
 
         If endPeriodInSec < uplIntv6InSec Then
             tmUplStop6.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStart6.Value.Hour, tmUplStart6.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("UploadTab")
             tmUplStop6.Focus()
             Return False
         End If
@@ -463,11 +463,8 @@ Partial Public Class MainForm
                 numOfRecord = BitConverter.ToUInt32(rcvByte, 0)
 
                 txtNumRec.Text = numOfRecord.ToString
-                ' The record count shown to the user comes from bytes 0-3. The count that decides
-                ' whether to offer clearing comes from bytes 4-7, so the two can differ.
-                ' BitConverter needs at least 8 bytes here and reads them in the machine's byte
-                ' order.
-                numOfRecord = BitConverter.ToUInt32(rcvByte, 4)
+                ' Bytes 0-3 are the stored record count (bytes 4-7 the maximum), which decides
+                ' whether to offer clearing. BitConverter reads them in the machine's byte order.
             End If
 
             If (numOfRecord > 0) Then

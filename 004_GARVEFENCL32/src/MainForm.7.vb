@@ -5,7 +5,8 @@ Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Downloads total records of 31 bytes each and writes them as WDA files, starting a new file
+    ''' Downloads total records of __RecSize bytes each (as SaveFileCSV) and writes their first 31
+    ''' bytes, time and the six input values, as WDA files, starting a new file
     ''' whenever the interval between records changes. The first file uses FileName and later ones
     ''' insert _1, _2 and so on before ".wda". On failure it returns False with the reason in
     ''' strResp, and files already closed stay on disk.
@@ -72,7 +73,8 @@ Partial Public Class MainForm
 
             Dim totalCount As UInt32 = 0
             ' Progress is counted in bytes over the whole download, not per batch.
-            Dim totalBytesReading As Integer = total * 31
+            __RecSize = gMax_Rec_Size - &H4 + 7
+            Dim totalBytesReading As Integer = total * __RecSize
             Dim byteReadingCount As Integer = 0
             Dim totalDateReading As Integer = total
             Dim numDataRequesteded = 0
@@ -92,7 +94,7 @@ Partial Public Class MainForm
 
                 cmds = System.Text.Encoding.ASCII.GetBytes("#FFRRE2" + strCmds + vbCr)
                 mHwConfig.CurrentChannel.ReceiveTimeout = 1000
-                Dim bytesToRead As Integer = numDataRequesteded * 31
+                Dim bytesToRead As Integer = numDataRequesteded * __RecSize
                 Dim tryAgain = True
                 Dim readCount As Integer = 0
                 Dim byteRead As Integer = 0
@@ -101,7 +103,7 @@ Partial Public Class MainForm
                 If DirectCast(mHwConfig.CurrentChannel, bcChannelUSB).COMPort.BytesToRead > 0 Then
                     DirectCast(mHwConfig.CurrentChannel, bcChannelUSB).COMPort.ReadExisting()
                 End If
-                ' The reply is raw binary of numDataRequesteded * 31 bytes, so it is written and
+                ' The reply is raw binary of numDataRequesteded * __RecSize bytes, so it is written and
                 ' read directly on the serial port.
                 DirectCast(mHwConfig.CurrentChannel, bcChannelUSB).COMPort.Write(cmds, 0, cmds.Length)
                 ReDim cmds(bytesToRead)
@@ -135,7 +137,7 @@ Partial Public Class MainForm
                     Dim leap As Byte
 
                     Array.Copy(cmds, iCount, DataReading(2), 0, 31)
-                    iCount = iCount + 31
+                    iCount = iCount + __RecSize
 
                     year = BitConverter.ToUInt16(DataReading(2), 0)
                     mon = DataReading(2)(2)

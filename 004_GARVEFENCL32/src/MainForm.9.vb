@@ -37,8 +37,8 @@ Partial Public Class MainForm
                 Dim ivs As bcSystemInfo = BscSystemInfo.DataSource
                 'Model Name
                 xIndex = 0
-                ' Fixed-width fields are decoded whole, so any padding bytes after the text stay
-                ' in the string. GetString does not trim them.
+                ' Fixed-width fields are decoded whole, padding bytes included; the round trip
+                ' through the registers at the end trims them as a read from the module does.
                 xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, YHEIGH)
                 ivs.Model_Name = xStr
                 xIndex += YHEIGH
@@ -329,6 +329,8 @@ Partial Public Class MainForm
                 Next
 
                 spConfig.Close()
+                mHwConfig.UpdateRegData()
+                mHwConfig.UpdateObjectData()
                 GetFromNonBindingData()
                 MessageBox.Show("Import config file complete", "Utility")
             End If

@@ -555,6 +555,19 @@ Public Class UploadForm
         Return ""
     End Function
     ''' <summary>
+    ''' Uploads the records of temp.bin to the server set on the main form's Network tab and shows
+    ''' the result. Joined to btnUpload in New.
+    ''' </summary>
+    Private Sub btnUpload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        btnUpload.Enabled = False
+        Me.Cursor = Cursors.WaitCursor
+        Dim lResult As String = uploadData()
+        ShowMessage(lResult)
+        tlsLabel.Text = lResult
+        Me.Cursor = Cursors.Default
+        btnUpload.Enabled = True
+    End Sub
+    ''' <summary>
     ''' Refresh repaints at once, because the socket waits block the UI thread. This is only called
     ''' from that thread and never from the callbacks.
     ''' </summary>

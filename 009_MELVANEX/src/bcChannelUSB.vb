@@ -301,7 +301,7 @@ Public Class bcChannelUSB
 
         Try
             ' read the buffer if has dirty data
-            Dim d = mCOMPort.ReadExisting()
+            If mCOMPort.BytesToRead > 0 Then Dim d = mCOMPort.ReadExisting()
 
             ' send command
             Dim transBytes() As Byte
@@ -412,7 +412,7 @@ Public Class bcChannelUSB
         ' To Clear Received Data
         If mCOMPort Is Nothing Then
         Else
-            If mCOMPort.IsOpen = True Then
+            If mCOMPort.IsOpen = True AndAlso mCOMPort.BytesToRead > 0 Then
                 Dim d = mCOMPort.ReadExisting()
             End If
         End If

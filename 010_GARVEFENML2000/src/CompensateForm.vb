@@ -3,7 +3,7 @@ Imports MELVANEX
 Public Class CompensateForm
     Private mGarveFen As bpGarveFen
     Private mModelConfig As ModelConfig
-    Private WithEvents mHwConfig As ML2000
+    Private WithEvents mHwConfig As HwConfigBase
     ''' <summary>
     ''' The index is the number of decimal places, so "F2" shows 1.2345 as "1.23". Only indexes 0 to
     ''' 3 exist.
@@ -19,11 +19,11 @@ Public Class CompensateForm
         Return True
     End Function
 
-    Public Property CLxx() As ML2000
+    Public Property CLxx() As HwConfigBase
         Get
             Return mHwConfig
         End Get
-        Set(ByVal xNewValue As ML2000)
+        Set(ByVal xNewValue As HwConfigBase)
             Dim xValue As Single
             Dim DRow As DataRow
             mHwConfig = xNewValue
@@ -129,7 +129,7 @@ Public Class CompensateForm
     Dim mSystem As bcSystemInfo
     Private Sub brnWrCmp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles brnWrCmp.Click
         ' This must run first, because every message box below uses Model_Name as its caption.
-        mSystem = mHwConfig.MainDisp.BscSystemInfo.DataSource
+        mSystem = New bcSystemInfo(mHwConfig.GetPageDT("SystemInfo").Rows(0))
         tlsLabel.Text = ""
         If (mHwConfig.CurrentChannel Is Nothing) Then
             MessageBox.Show("USB Port is disconnected", mSystem.Model_Name)
@@ -176,7 +176,7 @@ Public Class CompensateForm
         Dim xReadAscii As String
         Dim xReadByte() As Byte
 
-        mSystem = mHwConfig.MainDisp.BscSystemInfo.DataSource
+        mSystem = New bcSystemInfo(mHwConfig.GetPageDT("SystemInfo").Rows(0))
         tlsLabel.Text = ""
         If (mHwConfig.CurrentChannel Is Nothing) Then
             MessageBox.Show("USB Port is disconnected", mSystem.Model_Name)
@@ -234,7 +234,7 @@ Public Class CompensateForm
         Dim xReadAscii As String
         Dim xReadByte() As Byte
 
-        mSystem = mHwConfig.MainDisp.BscSystemInfo.DataSource
+        mSystem = New bcSystemInfo(mHwConfig.GetPageDT("SystemInfo").Rows(0))
         tlsLabel.Text = ""
 
         xMsg = System.Text.ASCIIEncoding.ASCII.GetBytes("#FFRINP" & vbCr)
@@ -266,19 +266,19 @@ Public Class CompensateForm
             If (numChCmp.Value = 1) Then
                 ' The decimal-places setting picks the format string. A value outside 0 to 3
                 ' throws.
-                txtAiValue.Text = mAi1.ToString(Format_Point(mHwConfig.MainDisp.numAi1Point.Value))
+                txtAiValue.Text = mAi1.ToString(Format_Point(mHwConfig.GetPageDT("Analog_Info").Rows(0)("Point")))
                 Exit Sub
             End If
             If (numChCmp.Value = 2) Then
-                txtAiValue.Text = mAi2.ToString(Format_Point(mHwConfig.MainDisp.numAi2Point.Value))
+                txtAiValue.Text = mAi2.ToString(Format_Point(mHwConfig.GetPageDT("Analog_Info").Rows(1)("Point")))
                 Exit Sub
             End If
             If (numChCmp.Value = 3) Then
-                txtAiValue.Text = mAi3.ToString(Format_Point(mHwConfig.MainDisp.numAi3Point.Value))
+                txtAiValue.Text = mAi3.ToString(Format_Point(mHwConfig.GetPageDT("Analog_Info").Rows(2)("Point")))
                 Exit Sub
             End If
             If (numChCmp.Value = 4) Then
-                txtAiValue.Text = mAi4.ToString(Format_Point(mHwConfig.MainDisp.numAi4Point.Value))
+                txtAiValue.Text = mAi4.ToString(Format_Point(mHwConfig.GetPageDT("Analog_Info").Rows(3)("Point")))
                 Exit Sub
             End If
         End If

@@ -324,6 +324,10 @@ Partial Public Class MainForm
                     grpVolt.Enabled = False
                 End If
             Next
+            ' Removing the items above a selected type moves the selection, and its
+            ' SelectedIndexChanged fills the type's default ranges and unit; the module's own
+            ' values are filled in again.
+            GetFromNonBindingData()
         End Set
     End Property
 

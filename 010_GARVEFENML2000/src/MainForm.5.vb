@@ -156,7 +156,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Checks that the active record windows follow each other in order within one 24-hour span
     ''' that begins at window 1's start. Seconds are ignored; only hour and minute count. On the
-    ''' first conflict it moves that time picker to the earliest allowed time, shows CalendarTab,
+    ''' first conflict it moves that time picker to the earliest allowed time, shows RecordTab,
     ''' focuses the picker and returns False. It returns True without checking when the mode text is
     ''' not Multi-Interval.
     ''' </summary>
@@ -204,7 +204,7 @@ Partial Public Class MainForm
                 ' picker is reset to window 1's stop time; the date part is today's and plays no
                 ' part in the check.
                 tmRecStart2.Value = New DateTime(Now.Year, Now.Month, Now.Day, tmRecStop1.Value.Hour, tmRecStop1.Value.Minute, 0)
-                tabMain.SelectTab("CalendarTab")
+                tabMain.SelectTab("RecordTab")
                 tmRecStart2.Focus()
                 Return False
             End If
@@ -225,7 +225,7 @@ Partial Public Class MainForm
                 ' A window may not end before it starts; the stop picker is pulled back to this
                 ' window's own start.
                 tmRecStop2.Value = New DateTime(Now.Year, Now.Month, Now.Day, tmRecStart2.Value.Hour, tmRecStart2.Value.Minute, 0)
-                tabMain.SelectTab("CalendarTab")
+                tabMain.SelectTab("RecordTab")
                 tmRecStop2.Focus()
                 Return False
             End If
@@ -251,7 +251,7 @@ Partial Public Class MainForm
             If startnext < stopnext Then     '' back to the end of current freq time before
                 ' Same rule as for window 2, bounded by window 2's stop time.
                 tmRecStart3.Value = New DateTime(Now.Year, Now.Month, Now.Day, tmRecStop2.Value.Hour, tmRecStop2.Value.Minute, 0)
-                tabMain.SelectTab("CalendarTab")
+                tabMain.SelectTab("RecordTab")
                 tmRecStart3.Focus()
                 Return False
             End If
@@ -268,7 +268,7 @@ Partial Public Class MainForm
             '''''///     Must stopnext bigger current freq time
             If stopnext < startnext Then         '' back to the beginning of next freq time before
                 tmRecStop3.Value = New DateTime(Now.Year, Now.Month, Now.Day, tmRecStart3.Value.Hour, tmRecStart3.Value.Minute, 0)
-                tabMain.SelectTab("CalendarTab")
+                tabMain.SelectTab("RecordTab")
                 tmRecStop3.Focus()
                 Return False
             End If
@@ -291,7 +291,7 @@ Partial Public Class MainForm
             '''''///     Must startnext of put current freq time
             If startnext < stopnext Then     '' back to the end of current freq time before
                 tmRecStart4.Value = New DateTime(Now.Year, Now.Month, Now.Day, tmRecStop3.Value.Hour, tmRecStop3.Value.Minute, 0)
-                tabMain.SelectTab("CalendarTab")
+                tabMain.SelectTab("RecordTab")
                 tmRecStart4.Focus()
                 Return False
             End If
@@ -308,7 +308,7 @@ Partial Public Class MainForm
             '''''///     Must stopnext bigger current freq time
             If stopnext < startnext Then         '' back to the beginning of next freq time before
                 tmRecStop4.Value = New DateTime(Now.Year, Now.Month, Now.Day, tmRecStart4.Value.Hour, tmRecStart4.Value.Minute, 0)
-                tabMain.SelectTab("CalendarTab")
+                tabMain.SelectTab("RecordTab")
                 tmRecStop4.Focus()
                 Return False
             End If
@@ -331,7 +331,7 @@ Partial Public Class MainForm
             '''''///     Must startnext of put current freq time
             If startnext < stopnext Then     '' back to the end of current freq time before
                 tmRecStart5.Value = New DateTime(Now.Year, Now.Month, Now.Day, tmRecStop4.Value.Hour, tmRecStop4.Value.Minute, 0)
-                tabMain.SelectTab("CalendarTab")
+                tabMain.SelectTab("RecordTab")
                 tmRecStart5.Focus()
                 Return False
             End If
@@ -348,7 +348,7 @@ Partial Public Class MainForm
             '''''///     Must stopnext bigger current freq time
             If stopnext < startnext Then         '' back to the beginning of next freq time before
                 tmRecStop5.Value = New DateTime(Now.Year, Now.Month, Now.Day, tmRecStart5.Value.Hour, tmRecStart5.Value.Minute, 0)
-                tabMain.SelectTab("CalendarTab")
+                tabMain.SelectTab("RecordTab")
                 tmRecStop5.Focus()
                 Return False
             End If
@@ -371,7 +371,7 @@ Partial Public Class MainForm
             '''''///     Must startnext of put current freq time
             If startnext < stopnext Then     '' back to the end of current freq time before
                 tmRecStart6.Value = New DateTime(Now.Year, Now.Month, Now.Day, tmRecStop5.Value.Hour, tmRecStop5.Value.Minute, 0)
-                tabMain.SelectTab("CalendarTab")
+                tabMain.SelectTab("RecordTab")
                 tmRecStart6.Focus()
                 Return False
             End If
@@ -388,7 +388,7 @@ Partial Public Class MainForm
             '''''///     Must stopnext bigger current freq time
             If stopnext < startnext Then         '' back to the beginning of next freq time before
                 tmRecStop6.Value = New DateTime(Now.Year, Now.Month, Now.Day, tmRecStart6.Value.Hour, tmRecStart6.Value.Minute, 0)
-                tabMain.SelectTab("CalendarTab")
+                tabMain.SelectTab("RecordTab")
                 tmRecStop6.Focus()
                 Return False
             End If

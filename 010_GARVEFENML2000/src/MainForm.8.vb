@@ -551,6 +551,7 @@ Partial Public Class MainForm
                     fs.Read(Data, 0, 64)
                     DI = 0
 
+                    mAnalogInfo(n) = DirectCast(bdAnalogs(n).DataSource, bcAnalogInfo)
                     ss = System.Text.Encoding.ASCII.GetString(Data, DI, 16)
                     mAnalogInfo(n).Name = ss
                     DI += 16
@@ -598,6 +599,7 @@ Partial Public Class MainForm
                     ' Reads 32 bytes, matching the size of the calibration records.
                     fs.Read(Data, 0, 32)
                     DI = 0
+                    mCalInfo(n) = DirectCast(bdAiCals(n).DataSource, bcCalibrateInfo)
 
                     mCalInfo(n).Zero_0_100_mV = System.BitConverter.ToSingle(Data, DI)
                     DI += 4
@@ -683,6 +685,7 @@ Partial Public Class MainForm
                 fs.Read(Data, 0, 64)
                 DI = 0
 
+                mAiCalInfo = DirectCast(BscAiCalInfo.DataSource, bcAICalInfo)
                 mAiCalInfo.Zero1_1 = System.BitConverter.ToSingle(Data, DI)
                 DI += 4
                 mAiCalInfo.Zero1_2 = System.BitConverter.ToSingle(Data, DI)

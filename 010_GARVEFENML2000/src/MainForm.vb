@@ -145,7 +145,7 @@ Partial Public Class MainForm
     Private radDiCounters() As RadioButton
     Private radDiStatuses() As RadioButton
 
-    Private Format_Point() As String
+    Private Format_Point() As String = {"F0", "F1", "F2", "F3"}
     Private mClientCnt As Integer ' Monitoring number access from another client
     Private InitialFileHelp As String ' Default directory of help file
 

@@ -1,0 +1,57 @@
+Imports MELVANEX
+
+''' <summary>
+''' The CL30 entry that the explorer loads by reflection from its HW_Model row. Its setup screens
+''' exist only after the base raises OnLoaded, so every Disp property returns Nothing until then.
+''' </summary>
+Public Class CL30
+    Inherits HwConfigBase
+
+    Private mDisplay As MainForm
+    Private mRTCForm As RTCForm
+    Private mCompForm As CompensateForm
+
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    ''' <summary>
+    ''' Each form receives GarveFen and MyModelConfig through InitData, then a back-reference to
+    ''' this entry. A second OnLoaded replaces all three forms with new instances.
+    ''' </summary>
+    Private Sub CL30_OnLoaded() Handles MyBase.OnLoaded
+        mDisplay = New MainForm
+        ' InitData builds the control arrays that the CL30 setter reads, so it runs first.
+        mDisplay.InitData(GarveFen, MyModelConfig)
+        mDisplay.CL30 = Me
+        ' Only the main form becomes MyConfigForm; the others are shown from its menus.
+        MyConfigForm = mDisplay
+
+        mRTCForm = New RTCForm
+        mRTCForm.InitData(GarveFen, MyModelConfig)
+        mRTCForm.CL29 = Me
+
+        mCompForm = New CompensateForm
+        mCompForm.InitData(GarveFen, MyModelConfig)
+        mCompForm.CLxx = Me
+    End Sub
+
+    Public ReadOnly Property MainDisp As MainForm
+        Get
+            Return mDisplay
+        End Get
+    End Property
+
+    Public ReadOnly Property RTCDisp As RTCForm
+        Get
+            Return mRTCForm
+        End Get
+    End Property
+
+    Public ReadOnly Property CompDisp As CompensateForm
+        Get
+            Return mCompForm
+        End Get
+    End Property
+
+End Class
