@@ -9,6 +9,9 @@ Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
 #Region "Extern Class-Object"
+#If False Then ' A repeat of the CL29 property that 003's MainForm.vb holds in full, which is built.
+    Public Property CL29 As CL29
+#End If
 #End Region
 
 #Region "Form control"
