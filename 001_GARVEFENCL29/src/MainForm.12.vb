@@ -6,7 +6,7 @@ Imports GARVEFEN.CL29.CL29.DataLine
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub mnRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnRead.Click
+    Private Sub mnRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If (mHwConfig.CurrentChannel Is Nothing) Then
             MessageBox.Show("USB Port is disconnected", "Utility")
             Return
@@ -85,7 +85,7 @@ Partial Public Class MainForm
         End Try
     End Sub
 
-    Private Sub mnWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnWrite.Click
+    Private Sub mnWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If (mHwConfig.CurrentChannel Is Nothing) Then
             MessageBox.Show("USB Port is disconnected", "Utility")
             Return

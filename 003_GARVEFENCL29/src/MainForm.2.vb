@@ -703,7 +703,7 @@ Partial Class MainForm
 
     End Sub
 
-    Private Sub tsBtnRead_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsBtnRead.Click
+    Private Sub tsBtnRead_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsBtnRead.Click, mnRead.Click
 
 
         If mHwConfig.CurrentChannel Is Nothing Then

@@ -375,7 +375,7 @@ Partial Public Class MainForm
     ''' Try shows a message box. Finally hides the progress bar, and that also runs on each Exit Sub
     ''' inside the Try.
     ''' </summary>
-    Private Sub tsBtnWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsBtnWrite.Click
+    Private Sub tsBtnWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsBtnWrite.Click, mnWrite.Click
         If mHwConfig.CurrentChannel Is Nothing Then
             MessageBox.Show("USB Port is disconnected", "Utility")
             Exit Sub

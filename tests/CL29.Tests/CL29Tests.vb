@@ -11,9 +11,9 @@ Imports Xunit
 
 ''' <summary>
 ''' The CL29 plug-in's jobs as the explorer joins it: a module of the device stand-in (a CL29 on
-''' USB and one on LAN, see devices.txt) or a new CL29 file, its forms made by OnLoaded. Handlers
-''' that ask or tell through a modal box are driven through the methods they run in between; the
-''' Calibrate tab's handlers are called directly, as its gate stays closed.
+''' USB and three on LAN, see devices.txt) or a new CL29 file, its forms made by OnLoaded. Modal
+''' boxes and file dialogs are answered by a timer (Answering); the Calibrate tab's handlers are
+''' called directly, as its gate stays closed.
 ''' </summary>
 Public Class CL29Tests
     Implements IDisposable
@@ -56,8 +56,11 @@ Public Class CL29Tests
         Return Open(lUsb)
     End Function
 
-    Private Function OpenLan() As CL29Config
-        Dim lLan As New bcChannelUDP With {.IPAddress = Environment.GetEnvironmentVariable("GARVEFEN_TEST_LAN"), .PortNo = 8888}
+    ' LAN module xModule of devices.txt: 1 for Write's clear, 2 for the two clears, 0 for the rest.
+    Private Function OpenLan(Optional xModule As Integer = 0) As CL29Config
+        Dim lIP() As String = Environment.GetEnvironmentVariable("GARVEFEN_TEST_LAN").Split("."c)
+        lIP(3) = CStr(CInt(lIP(3)) + xModule)
+        Dim lLan As New bcChannelUDP With {.IPAddress = String.Join(".", lIP), .PortNo = 8888}
         Assert.True(lLan.Connect())
         Return Open(lLan)
     End Function
@@ -85,6 +88,50 @@ Public Class CL29Tests
     Private Shared Sub Click(xForm As Object, xHandler As String)
         Run(xForm, xHandler, Nothing, EventArgs.Empty)
     End Sub
+
+    ''' <summary>
+    ''' Runs a handler while a timer answers each modal window it opens: a message box (its text
+    ''' kept) with OK/Yes, the About box (its model kept) with OK, a file dialog with xPath.
+    ''' </summary>
+    Private Shared Function Answering(xForm As Object, xHandler As String, Optional xPath As String = Nothing) As List(Of String)
+        Dim lBoxes As New List(Of String)
+        Dim lMain As MainForm = TryCast(xForm, MainForm)
+        If lMain IsNot Nothing Then
+            lMain.svRec.InitialDirectory = Path.GetTempPath()
+            lMain.opnRec.InitialDirectory = Path.GetTempPath()
+        End If
+        Dim lAnswered As New List(Of Form)
+        Dim lTimer As New Timer With {.Interval = 100}
+        AddHandler lTimer.Tick, Sub()
+            For Each lBox As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal AndAlso f.Visible AndAlso Not lAnswered.Contains(f)).ToList
+                lAnswered.Add(lBox)
+                If lBox.GetType.Name = "MessageBoxForm" Then
+                    lBoxes.Add(lBox.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(lBox))
+                ElseIf TypeOf lBox Is AboutForm Then
+                    lBoxes.Add("About " & CType(lBox, AboutForm).lbModelName.Text)
+                Else
+                    lBox.Controls.OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = xPath
+                End If
+                lBox.Controls.OfType(Of Button).First(Function(b) {"OK", "Yes", "Save", "Open"}.Contains(b.Text)).PerformClick()
+            Next
+        End Sub
+        lTimer.Start()
+        Try
+            Click(xForm, xHandler)
+        Finally
+            lTimer.Dispose()
+        End Try
+        Return lBoxes
+    End Function
+
+    Private Function Frame(xFrame As String) As String
+        mConfig.CurrentChannel.SendMessage(Text.Encoding.ASCII.GetBytes(xFrame & vbCr))
+        Return Text.Encoding.ASCII.GetString(mConfig.CurrentChannel.GetByteData())
+    End Function
+
+    Private Shared Function TempName(xExtension As String) As String
+        Return Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N") & xExtension)
+    End Function
 
     ''' <summary>
     ''' The module's registers as a fresh read of a new config finds them.
@@ -317,6 +364,107 @@ Public Class CL29Tests
         Assert.False(Run(lForm, "chkRecordInterval"))
         Assert.Same(lForm.RecordTab, lForm.tabMain.SelectedTab)
         Assert.Equal(10, lForm.tmRecStart2.Value.Hour)
+    End Sub
+
+    ' An exported file imported after a change brings the settings back, as a second export shows.
+    <Fact>
+    Public Sub ExportThenImport_BringsTheSettingsBack()
+        Dim lForm As MainForm = OpenLan().MainDisp
+        Dim lFiles() As String = {TempName(".cfg"), TempName(".cfg")}
+        lForm.txtHostName.Text = "server.example"
+        Assert.Equal({"Export config file complete"}, Answering(lForm, "mnExport_Click", lFiles(0)))
+        lForm.txtHostName.Text = "other.example"
+        Run(lForm, "SetToNonBindingData")
+        Assert.Equal({"Import config file complete"}, Answering(lForm, "mnImport_Click", lFiles(0)))
+        Assert.Equal("server.example", mConfig.GetPageDT("Network_Info").Rows(0)("Remote_Host"))
+        Answering(lForm, "mnExport_Click", lFiles(1))
+        Assert.Equal(1088, File.ReadAllBytes(lFiles(0)).Length)
+        Assert.Equal(File.ReadAllBytes(lFiles(0)), File.ReadAllBytes(lFiles(1)))
+        Array.ForEach(lFiles, AddressOf File.Delete)
+    End Sub
+
+    <Fact>
+    Public Sub Write_ClearsTheRecordsWhenAskedThenWritesAndSaves()
+        Dim lForm As MainForm = OpenLan(1).MainDisp
+        lForm.txtDeviceName.Text = "Well 7"
+        Assert.Equal({"Do you want to write register?", "There are some data in module. Do you want to clear them before writing config?", "Save config completely"}, Answering(lForm, "tsBtnWrite_Click"))
+        Assert.StartsWith("RNUM>00000000", Frame("#FFRNUM"))
+        Assert.Equal("Well 7", ReadBack().GetPageDT("Network_Info").Rows(0)("Device_Name"))
+    End Sub
+
+    <Fact>
+    Public Sub NetworkCommand_CreatesTheDeviceAndSavesItsLines()
+        OpenLan()
+        With mConfig.GetPageDT("Network_Info").Rows(0)
+            .Item("Access_Point_Name") = "internet"
+            .Item("Remote_Host") = "server.example"
+            .Item("Group_Name") = "demo"
+        End With
+        Assert.True(mConfig.UpdateRegData() AndAlso mConfig.DoRegProg("WriteNetwork", ""), mConfig.ErrMessage)
+        mConfig.MainDisp.cbxCommand.SelectedIndex = 0
+        Dim lFile As String = TempName(".txt")
+        Assert.Equal({"Do you want to create device?", "Create device completely. Do you want to save it?", "Save file completely"}, Answering(mConfig.MainDisp, "btnStartCmd_Click", lFile))
+        Assert.Contains(">> CREATE DEVICE COMPLETELY", File.ReadAllText(lFile))
+        File.Delete(lFile)
+    End Sub
+
+    <Fact>
+    Public Sub ReadLog_ShowsAndSavesTheFirstEntries()
+        Dim lForm As MainForm = OpenLan().MainDisp
+        Dim lFile As String = TempName(".txt")
+        Assert.Equal({"Read logger state complete. Do you want to save it?", "Save file completely"}, Answering(lForm, "btnRdLog_Click", lFile))
+        Dim lLines() As String = File.ReadAllText(lFile).Split({vbCr(0), vbLf(0)}, StringSplitOptions.RemoveEmptyEntries)
+        Assert.Equal({"POWER ON", "RECORD START"}, lLines.Select(Function(l) l.Substring(20)))
+        File.Delete(lFile)
+    End Sub
+
+    <Fact>
+    Public Sub ClearLog_EmptiesTheModuleLog()
+        Dim lForm As MainForm = OpenLan(2).MainDisp
+        lForm.txtLogger.Text = "old"
+        Assert.Equal({"Do you want to clear all logger state?", "Clear all logger state successful"}, Answering(lForm, "btnClrLog_Click"))
+        Assert.StartsWith("LGNM>00000000", Frame("#FFLGNM"))
+        Assert.Equal("", lForm.txtLogger.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ClearRecords_EmptiesTheModuleRecords()
+        Dim lForm As MainForm = OpenLan(2).MainDisp
+        Assert.Equal({"Do you want to clear all records?", "Clear all records successful"}, Answering(lForm, "btnClrRec_Click"))
+        Assert.StartsWith("RNUM>00000000", Frame("#FFRNUM"))
+        Assert.Equal("0", lForm.txtNumRec.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ModemSignal_ShowsSignalAndNetworkThenTurnsTheModemOff()
+        Dim lForm As MainForm = OpenLan().MainDisp
+        Assert.Equal({"Read modem completely"}, Answering(lForm, "btnRdSignal_Click"))
+        Assert.Equal("21.00", lForm.txtSignal.Text)
+        Assert.Equal("HOME NETWORK", lForm.txtRegist.Text)
+        Assert.StartsWith("CREG>ERROR", Frame("#FFCREG"))
+    End Sub
+
+    <Fact>
+    Public Sub About_ShowsTheModel()
+        Assert.Equal({"About CL29"}, Answering(NewFile().MainDisp, "mnAbout_Click"))
+    End Sub
+
+    ' Help opens "<program folder>\CL29\Help\CL29 Utility.pdf"; Process.Start of it may fail here.
+    <Fact>
+    Public Sub Help_FileLiesWhereTheMenuOpensIt()
+        Answering(NewFile().MainDisp, "mnHelp_Click")
+        Assert.StartsWith("%PDF", File.ReadAllText(MainForm.GetAppPath() & "\CL29\Help\CL29 Utility.pdf"))
+    End Sub
+
+    <Fact>
+    Public Sub RtcForm_WritesTheChosenTimeThenSyncs()
+        Dim lForm As RTCForm = OpenLan().RTCDisp
+        lForm.Show()
+        lForm.dtModule.Value = New Date(2021, 6, 7, 8, 9, 10)
+        Assert.Equal({"Do you want to write module time?"}, Answering(lForm, "btnWrTime_Click"))
+        Assert.StartsWith("RRTC>07E50607010809", Frame("#FFRRTC"))
+        Assert.Equal({"Do you want to write module time?"}, Answering(lForm, "btnSync_Click"))
+        Assert.StartsWith("RRTC>" & Now.Year.ToString("X4") & Now.Month.ToString("X2") & Now.Day.ToString("X2"), Frame("#FFRRTC"))
     End Sub
 
 End Class

@@ -6,6 +6,8 @@ Imports MELVANEX
 Imports GARVEFEN.CL32
 Imports CL32Config = GARVEFEN.CL32.CL32
 Imports Xunit
+Imports Xunit.Abstractions
+Imports Xunit.Sdk
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -13,8 +15,10 @@ Imports Xunit
 ''' The CL32 plug-in's jobs as the explorer joins it: a module of the device stand-in (a CL32 on
 ''' USB and one on LAN, see devices.txt) or a new CL32 file, its forms made by OnLoaded. Handlers
 ''' that ask or tell through a modal box are driven through the methods they run in between; the
-''' Calibrate tab's handlers are called directly, as its gate stays closed.
+''' Calibrate tab's handlers are called directly, as its gate stays closed. Jobs that end in a
+''' modal box or dialog run while a timer answers it (Answering).
 ''' </summary>
+<TestCaseOrderer("CL32.Tests.RecordsClearedLast", "CL32.Tests")>
 Public Class CL32Tests
     Implements IDisposable
 
@@ -131,6 +135,44 @@ Public Class CL32Tests
             .txtGroupKey.Text = "demo123"
         End With
     End Sub
+    ' Runs a handler while a timer answers its modal windows: a message box is recorded, a file
+    ' dialog gets xPath, another form is set by xFill; then its OK/Yes/Save/Open is clicked.
+    Private Shared Function Answering(xForm As Object, xHandler As String, Optional xPath As String = Nothing, Optional xFill As Action(Of Form) = Nothing) As List(Of String)
+        Dim lBoxes As New List(Of String)
+        Dim lTimer As New Timer With {.Interval = 100}
+        AddHandler lTimer.Tick, Sub()
+            For Each lBox As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal AndAlso f.Visible AndAlso f.Tag IsNot lBoxes).ToList
+                lBox.Tag = lBoxes
+                If lBox.GetType.Name = "MessageBoxForm" Then
+                    lBoxes.Add(lBox.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(lBox))
+                ElseIf xFill IsNot Nothing Then
+                    xFill(lBox)
+                Else
+                    lBox.Controls.OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = xPath
+                End If
+                lBox.Controls.OfType(Of Button).First(Function(b) {"OK", "Yes", "Save", "Open"}.Contains(b.Text)).PerformClick()
+            Next
+        End Sub
+        lTimer.Start()
+        Try
+            Click(xForm, xHandler)
+        Finally
+            lTimer.Dispose()
+        End Try
+        Return lBoxes
+    End Function
+
+    ' The module's reply to a command.
+    Private Function Frame(xCommand As String) As String
+        mConfig.CurrentChannel.ReceiveTimeout = 1000
+        mConfig.CurrentChannel.ClearRevBuffer()
+        Assert.True(mConfig.CurrentChannel.SendMessage(Text.Encoding.ASCII.GetBytes("#FF" & xCommand & vbCr)))
+        Return Text.Encoding.ASCII.GetString(mConfig.CurrentChannel.GetByteData())
+    End Function
+
+    Private Shared Function TempFile(xExtension As String) As String
+        Return Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N") & xExtension)
+    End Function
 #End Region
 
     <Fact>
@@ -324,4 +366,135 @@ Public Class CL32Tests
         Assert.Equal(10, lForm.tmRecStart2.Value.Hour)
     End Sub
 
+    ' All pages come back but SystemInfo, the module's own (the file has the model name there).
+    <Fact>
+    Public Sub ExportThenImport_GivesBackTheValues()
+        Dim lForm As MainForm = NewFile().MainDisp
+        Dim lFile As String = TempFile(".cfg")
+        lForm.svRec.InitialDirectory = Path.GetTempPath()
+        lForm.opnRec.InitialDirectory = Path.GetTempPath()
+        lForm.txtHostName.Text = "server.example"
+        Assert.Equal({"Export config file complete"}, Answering(lForm, "mnExport_Click", lFile))
+        Dim lExported As DataSet = mConfig.DS.Copy()
+        mConfig.GetPageDT("Network_Info").Rows(0)("Remote_Host") = "other.example"
+        mConfig.GetPageDT("Record_ITV").Rows(0)("Interval") = 300
+        mConfig.GetPageDT("Digital_Info").Rows(1)("Name") = "Level"
+        Assert.Equal({"Import config file complete"}, Answering(lForm, "mnImport_Click", lFile))
+        File.Delete(lFile)
+        For Each lPage As DataTable In mConfig.DS.Tables.Cast(Of DataTable).Where(Function(t) t.TableName <> "SystemInfo")
+            Assert.Equal(lExported.Tables(lPage.TableName).Rows.Cast(Of DataRow).SelectMany(Function(r) r.ItemArray), lPage.Rows.Cast(Of DataRow).SelectMany(Function(r) r.ItemArray))
+        Next
+        Assert.Equal("server.example", lForm.txtHostName.Text)
+    End Sub
+
+    <Fact>
+    Public Sub Write_ClearsTheRecordsOnRequestThenSaves()
+        Dim lForm As MainForm = OpenUsb().MainDisp
+        lForm.txtDi1Name.Text = "Pump"
+        Assert.Equal({"Do you want to write register?", "There are some data in module. Do you want to clear them before writing config?", "Save config completely"}, Answering(lForm, "tsBtnWrite_Click"))
+        Assert.StartsWith("RNUM>00000000", Frame("RNUM"))
+        Assert.Equal("Pump", ReadBack().GetPageDT("Digital_Info").Rows(0)("Name"))
+    End Sub
+
+    <Fact>
+    Public Sub NetworkCommands_CreateEditAndUploadSaveTheirLogs()
+        Dim lForm As MainForm = OpenLan().MainDisp
+        lForm.svRec.InitialDirectory = Path.GetTempPath()
+        With mConfig.GetPageDT("Network_Info").Rows(0)
+            .Item("Access_Point_Name") = "internet"
+            .Item("Remote_Host") = "server.example"
+            .Item("Group_Name") = "demo"
+        End With
+        Assert.True(mConfig.UpdateRegData() AndAlso mConfig.DoRegProg("WriteNetwork", ""), mConfig.ErrMessage)
+        Dim lJobs() As String = {"Create device", "Edit device", "Upload data"}
+        For i As Integer = 0 To 2
+            lForm.cbxCommand.SelectedIndex = i
+            Dim lFile As String = TempFile(".txt")
+            Assert.Equal({"Do you want to " & lJobs(i).ToLower & "?", lJobs(i) & " completely. Do you want to save it?", "Save file completely"}, Answering(lForm, "btnStartCmd_Click", lFile))
+            Assert.Contains("END OF " & lJobs(i).ToUpper, File.ReadAllText(lFile))
+            File.Delete(lFile)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub MonitorReadLog_ShowsAndSavesTheLog()
+        Dim lForm As MainForm = OpenLan().MainDisp
+        lForm.svRec.InitialDirectory = Path.GetTempPath()
+        Assert.Equal("SVCR>OK", Frame("SVCR").Trim)
+        Dim lFile As String = TempFile(".txt")
+        Assert.Equal({"Read logger state complete. Do you want to save it?", "Save file completely"}, Answering(lForm, "btnRdLog_Click", lFile))
+        Assert.EndsWith(" CONFIG SAVED", File.ReadAllText(lFile).TrimEnd)
+        File.Delete(lFile)
+    End Sub
+
+    <Fact>
+    Public Sub MonitorClearLog_EmptiesTheLog()
+        Assert.Equal({"Do you want to clear all logger state?", "Clear all logger state successful"}, Answering(OpenLan().MainDisp, "btnClrLog_Click"))
+        Assert.StartsWith("LGNM>00000000", Frame("LGNM"))
+    End Sub
+
+    <Fact>
+    Public Sub MonitorClearRecords_ClearsTheRecords()
+        Dim lForm As MainForm = OpenLan().MainDisp
+        Assert.Equal({"Do you want to clear all records?", "Clear all records successful"}, Answering(lForm, "btnClrRec_Click"))
+        Assert.StartsWith("RNUM>00000000", Frame("RNUM"))
+        Assert.Equal("0", lForm.txtNumRec.Text)
+    End Sub
+
+    <Fact>
+    Public Sub MonitorModemSignal_ReadsTheSignalAndTurnsTheModemOff()
+        Dim lForm As MainForm = OpenLan().MainDisp
+        Assert.Equal({"Read modem completely"}, Answering(lForm, "btnRdSignal_Click"))
+        Assert.Equal("HOME NETWORK", lForm.txtRegist.Text)
+        Assert.Equal("21.00", lForm.txtSignal.Text)
+        Assert.Equal("CREG>ERROR", Frame("CREG").Trim)
+    End Sub
+
+    <Fact>
+    Public Sub About_ShowsTheModel()
+        Dim lModel As String = Nothing
+        Assert.Empty(Answering(NewFile().MainDisp, "mnAbout_Click", xFill:=Sub(f) lModel = f.Controls("lbModelName").Text))
+        Assert.Equal("CL32", lModel)
+    End Sub
+
+    ' The handler opens the file from the program's folder, bin (the test runner's is elsewhere).
+    <Fact>
+    Public Sub Help_TheHelpFileIsWhereTheHandlerLooks()
+        Dim lForm As MainForm = NewFile().MainDisp
+        Answering(lForm, "mnHelp_Click")
+        Dim lFile As String = GetType(MainForm).GetField("InitialFileHelp", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(lForm)
+        Assert.True(File.Exists(MainForm.GetAppPath() & "\CL32\Help\" & lFile), lFile)
+    End Sub
+
+    <Fact>
+    Public Sub RtcForm_WritesTheChosenTimeThenSyncs()
+        Dim lForm As RTCForm = OpenLan().RTCDisp
+        lForm.Show()
+        lForm.dtModule.Value = New Date(2031, 5, 6, 7, 8, 9)
+        Assert.Equal({"Do you want to write module time?"}, Answering(lForm, "btnWrTime_Click"))
+        Assert.StartsWith("RRTC>07EF0506020708", Frame("RRTC"))
+        Assert.Equal({"Do you want to write module time?"}, Answering(lForm, "btnSync_Click"))
+        Assert.StartsWith(String.Format("RRTC>{0:X4}{1:X2}{2:X2}", Now.Year, Now.Month, Now.Day), Frame("RRTC"))
+    End Sub
+
+    <Fact>
+    Public Sub TotalizerDataType_WritesTheChosenType()
+        Dim lForm As MainForm = OpenLan().MainDisp
+        Dim lType As String = Frame("RCTY").Substring(5, 2)
+        Try
+            Assert.Equal({"Write Totalized data type have been completed"}, Answering(lForm, "TotalizerDataTypeToolStripMenuItem_Click", xFill:=Sub(f) CType(f, frmDataType).radFloat.Checked = True))
+            Assert.StartsWith("RCTY>01", Frame("RCTY"))
+        Finally
+            Frame("WCTY" & lType)
+        End Try
+    End Sub
+
+End Class
+
+' xunit's own order (by unique id), but the tests that clear a module's records run last.
+Public Class RecordsClearedLast
+    Implements ITestCaseOrderer
+    Public Function OrderTestCases(Of T As ITestCase)(xCases As IEnumerable(Of T)) As IEnumerable(Of T) Implements ITestCaseOrderer.OrderTestCases
+        Return xCases.OrderBy(Function(c) c.TestMethod.Method.Name.Contains("ClearsTheRecords")).ThenBy(Function(c) c.UniqueID, StringComparer.Ordinal).ToList
+    End Function
 End Class
