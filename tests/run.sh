@@ -15,7 +15,9 @@ DEVICE=""
 trap 'kill $PIDS $DEVICE 2>/dev/null; rm -rf "$RUN"' EXIT
 if [ -z "$DISPLAY" ]; then
   export DISPLAY=:97
-  Xvfb $DISPLAY -screen 0 1280x1024x24 >/dev/null 2>&1 &
+  # -noreset: the server does not restart when the last client leaves, so the next test
+  # process does not meet a server that refuses connections while it restarts.
+  Xvfb $DISPLAY -screen 0 1280x1024x24 -noreset >/dev/null 2>&1 &
   PIDS="$PIDS $!"
 fi
 export GARVEFEN_TEST_LAN=${GARVEFEN_TEST_LAN:-127.0.0.1}
