@@ -8,7 +8,7 @@ RUN=${GARVEFEN_RUN:-/tmp/garvefen}
 mkdir -p "$RUN"
 gcc -shared -fPIC -o "$RUN/ptyshim.so" stubs/ptyshim.c -ldl || exit 1
 DEVICES=("$@")
-[ ${#DEVICES[@]} -eq 0 ] && DEVICES=(--com CL32:1,CL30:2,XY99:3 --usb CL29 --usb ML2000 --lan RC34 --lan CL32)
+[ ${#DEVICES[@]} -eq 0 ] && DEVICES=(--com CL32:1 --com CL30:2 --com XY99:1,XY99:3 --usb CL29 --usb ML2000 --lan RC34 --lan CL32)
 python3 stubs/device.py --devdir "$RUN" --registry "$RUN/reg" --lan-base 127.0.0.1 "${DEVICES[@]}" &
 DEVICE=$!
 python3 stubs/webserver.py --port 8090 &

@@ -313,7 +313,7 @@ Partial Class frmCOMOpen
         Me.pn2.Controls.Add(Me.txtTimeOut)
         Me.pn2.Location = New System.Drawing.Point(4, 58)
         Me.pn2.Name = "pn2"
-        Me.pn2.Size = New System.Drawing.Size(446, 32)
+        Me.pn2.Size = New System.Drawing.Size(452, 32)
         Me.pn2.TabIndex = 19
         '
         'Label8
@@ -321,7 +321,7 @@ Partial Class frmCOMOpen
         Me.Label8.Anchor = System.Windows.Forms.AnchorStyles.Left
         Me.Label8.AutoSize = True
         Me.Label8.Location = New System.Drawing.Point(287, 8)
-        Me.Label8.Margin = New System.Windows.Forms.Padding(10, 0, 3, 0)
+        Me.Label8.Margin = New System.Windows.Forms.Padding(8, 0, 3, 0)
         Me.Label8.Name = "Label8"
         Me.Label8.Size = New System.Drawing.Size(80, 13)
         Me.Label8.TabIndex = 15

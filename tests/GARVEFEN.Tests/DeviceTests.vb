@@ -20,6 +20,8 @@ Public Class DeviceTests
         Dim lForm As New frmCOMOpen
         lForm.InitData(xGarveFen)
         lForm.Show()
+        ' The Timeout box stays on the row of the station boxes, in sight.
+        Assert.Equal(lForm.txtToNo.Top, lForm.txtTimeOut.Top)
         lForm.txtFromNo.Text = xFrom
         lForm.txtToNo.Text = xTo
         lForm.txtTimeOut.Text = "300"

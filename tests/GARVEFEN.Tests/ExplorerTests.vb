@@ -54,4 +54,12 @@ Public Class ExplorerTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub About_ShowsTheVersionOfInitialXml()
+        Using lAbout As New frmAbout
+            lAbout.Show()
+            Assert.Equal("Software Version: 1.0.0 (12/03/2015)", lAbout.lbVersion.Text)
+        End Using
+    End Sub
+
 End Class
