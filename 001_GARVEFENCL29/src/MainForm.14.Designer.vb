@@ -1,8 +1,8 @@
 Partial Class MainForm
     Inherits System.Windows.Forms.Form
 
-    'The totalizer and tag controls of the Input and Monitor tabs and the Totalizer Data Type
-    'menu item, laid out as in the CL32 plug-in's form (004_GARVEFENCL32) under the same names.
+    'The totalizer and tag controls of the Input and Monitor tabs, laid out as in the CL32
+    'plug-in's form (004_GARVEFENCL32) under the same names.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponentPart6()
         Me.GroupBox9 = New System.Windows.Forms.GroupBox()
@@ -26,7 +26,6 @@ Partial Class MainForm
         Me.txtTotal2Value = New System.Windows.Forms.TextBox()
         Me.Label27 = New System.Windows.Forms.Label()
         Me.txtTotal1Value = New System.Windows.Forms.TextBox()
-        Me.TotalizerDataTypeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.BscTagInfo4 = New System.Windows.Forms.BindingSource(Me.components)
         Me.BscTagInfo3 = New System.Windows.Forms.BindingSource(Me.components)
         Me.BscTagInfo2 = New System.Windows.Forms.BindingSource(Me.components)
@@ -273,19 +272,6 @@ Partial Class MainForm
         Me.txtTotal1Value.Size = New System.Drawing.Size(95, 20)
         Me.txtTotal1Value.TabIndex = 331
         Me.txtTotal1Value.TabStop = False
-        '
-        'TotalizerDataTypeToolStripMenuItem
-        '
-        '
-        'mnMainTool
-        '
-        Me.mnMainTool.DropDownItems.Add(Me.TotalizerDataTypeToolStripMenuItem)
-        '
-        'TotalizerDataTypeToolStripMenuItem
-        '
-        Me.TotalizerDataTypeToolStripMenuItem.Name = "TotalizerDataTypeToolStripMenuItem"
-        Me.TotalizerDataTypeToolStripMenuItem.Size = New System.Drawing.Size(171, 22)
-        Me.TotalizerDataTypeToolStripMenuItem.Text = "Totalizer Data Type"
         Me.GroupBox9.ResumeLayout(False)
         Me.GroupBox14.ResumeLayout(False)
         Me.GroupBox14.PerformLayout()

@@ -271,6 +271,18 @@ Partial Public Class MainForm
     End Function
 
     ''' <summary>
+    ''' The explorer's Set default and Load data from file replace the config's data; the form
+    ''' shows the new values as after its own Read.
+    ''' </summary>
+    Private Sub mHwConfig_AfterSetRegisterData() Handles mHwConfig.AfterSetRegisterData
+        RefreshAllBindingSource()
+        GetFromNonBindingData()
+        Dim pic As New Bitmap(picBoxRec.Width, picBoxRec.Height)
+        drawTableRec(pic)
+        brushItvRec(pic)
+    End Sub
+
+    ''' <summary>
     ''' Makes every bound control reread the current item. Call this after values are written
     ''' into the data objects directly, so the form shows them.
     ''' </summary>

@@ -135,7 +135,7 @@ Partial Public Class MainForm
             ' Snaps the start to the previous stop on today's date with seconds zeroed. Only the
             ' time part takes part in the check.
             tmRecStart2.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStop1.Value.Hour, tmRecStop1.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("RecordTab")
             tmRecStart2.Focus()
             Return False
         End If
@@ -151,7 +151,7 @@ Partial Public Class MainForm
         ' A stop may equal its own start, giving a zero-length window, but may not fall before it.
         If stopTime < startTimeNext Then
             tmRecStop2.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStart2.Value.Hour, tmRecStart2.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("RecordTab")
             tmRecStop2.Focus()
             Return False
         End If
@@ -167,7 +167,7 @@ Partial Public Class MainForm
         End If
         If startTimeNext < stopTime Then
             tmRecStart3.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStop2.Value.Hour, tmRecStop2.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("RecordTab")
             tmRecStart3.Focus()
             Return False
         End If
@@ -179,7 +179,7 @@ Partial Public Class MainForm
         End If
         If stopTime < startTimeNext Then
             tmRecStop3.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStart3.Value.Hour, tmRecStart3.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("RecordTab")
             tmRecStop3.Focus()
             Return False
         End If
@@ -193,7 +193,7 @@ Partial Public Class MainForm
         End If
         If startTimeNext < stopTime Then
             tmRecStart4.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStop3.Value.Hour, tmRecStop3.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("RecordTab")
             tmRecStart4.Focus()
             Return False
         End If
@@ -205,7 +205,7 @@ Partial Public Class MainForm
         End If
         If stopTime < startTimeNext Then
             tmRecStop4.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStart4.Value.Hour, tmRecStart4.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("RecordTab")
             tmRecStop4.Focus()
             Return False
         End If
@@ -219,7 +219,7 @@ Partial Public Class MainForm
         End If
         If startTimeNext < stopTime Then
             tmRecStart5.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStop4.Value.Hour, tmRecStop4.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("RecordTab")
             tmRecStart5.Focus()
             Return False
         End If
@@ -231,7 +231,7 @@ Partial Public Class MainForm
         End If
         If stopTime < startTimeNext Then
             tmRecStop5.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStart5.Value.Hour, tmRecStart5.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("RecordTab")
             tmRecStop5.Focus()
             Return False
         End If
@@ -245,7 +245,7 @@ Partial Public Class MainForm
         End If
         If startTimeNext < stopTime Then
             tmRecStart6.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStop5.Value.Hour, tmRecStop5.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("RecordTab")
             tmRecStart6.Focus()
             Return False
         End If
@@ -257,7 +257,7 @@ Partial Public Class MainForm
         End If
         If stopTime < startTimeNext Then
             tmRecStop6.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStart6.Value.Hour, tmRecStart6.Value.Minute, 0)
-            tabMain.SelectTab("CalendarTab")
+            tabMain.SelectTab("RecordTab")
             tmRecStop6.Focus()
             Return False
         End If

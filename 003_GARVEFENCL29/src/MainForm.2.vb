@@ -306,6 +306,18 @@ Partial Class MainForm
 
 
     ''' <summary>
+    ''' The explorer's Set default and Load data from file replace the config's data; the form
+    ''' shows the new values as after its own Read.
+    ''' </summary>
+    Private Sub mHwConfig_AfterSetRegisterData() Handles mHwConfig.AfterSetRegisterData
+        RefreshAllBindingSource()
+        GetFromNonBindingData()
+        Dim bm As New Bitmap(picBoxRec.Width, picBoxRec.Height)
+        drawTableRec(bm)
+        brushItvRec(bm)
+    End Sub
+
+    ''' <summary>
     ''' Makes the bound controls reread their current item after the objects behind them were
     ''' replaced. It must run after UpdateObjectData.
     ''' </summary>

@@ -618,7 +618,7 @@ Partial Public Class MainForm
         End If
         tmpForm.ShowDialog()
     End Sub
-    Private Sub mnRead_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnRead.Click
+    Private Sub mnRead_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         ' The Nothing test must come before Connected is read, or a missing channel would throw
         ' instead of showing the message.
         If (mHwConfig.CurrentChannel Is Nothing) Then

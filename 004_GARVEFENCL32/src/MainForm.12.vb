@@ -17,7 +17,7 @@ Partial Public Class MainForm
     '   Function	:   Write the register from PC to CL32 via USB
     '   Called by	:   Event by operator
     '----------------------------------------------------------------------------------------------------------------------------------
-    Private Sub mnWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnWrite.Click
+    Private Sub mnWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         ' Writes the network, digital, analog and calendar register groups in that order, then
         ' saves them with #FFSVCR. The first failure stops the whole sequence.

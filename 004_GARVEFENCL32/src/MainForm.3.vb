@@ -283,6 +283,18 @@ Partial Public Class MainForm
     End Function
 
     ''' <summary>
+    ''' The explorer's Set default and Load data from file replace the config's data; the form
+    ''' shows the new values as after its own Read.
+    ''' </summary>
+    Private Sub mHwConfig_AfterSetRegisterData() Handles mHwConfig.AfterSetRegisterData
+        RefreshAllBindingSource()
+        GetFromNonBindingData()
+        Dim bitMap As New Bitmap(picBoxRec.Width, picBoxRec.Height)
+        drawTableRec(bitMap)
+        brushItvRec(bitMap)
+    End Sub
+
+    ''' <summary>
     ''' Makes every bound control re-read its current object. Without this, controls keep showing
     ''' values from before UpdateObjectData.
     ''' </summary>
@@ -640,7 +652,7 @@ Partial Public Class MainForm
             progressBar.Visible = False
         End Try
     End Sub
-    Private Sub tsBtnRead_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsBtnRead.Click
+    Private Sub tsBtnRead_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsBtnRead.Click, mnRead.Click
         If mHwConfig.CurrentChannel Is Nothing Then
             MessageBox.Show("USB Port is disconnected", "Utility")
             Exit Sub

@@ -402,7 +402,7 @@ Partial Public Class MainForm
 
 #End Region
 
-    Private Sub tsBtnWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsBtnWrite.Click
+    Private Sub tsBtnWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsBtnWrite.Click, mnWrite.Click
 
         ' The null check must come before reading Connected. Both cases return before any prompt
         ' or device traffic.

@@ -558,6 +558,18 @@ Partial Public Class MainForm
         Return samp
     End Function
 
+    ''' <summary>
+    ''' The explorer's Set default and Load data from file replace the config's data; the form
+    ''' shows the new values as after its own Read.
+    ''' </summary>
+    Private Sub mHwConfig_AfterSetRegisterData() Handles mHwConfig.AfterSetRegisterData
+        RefreshAllBindingSource()
+        GetFromNonBindingData()
+        Dim bmpTmp As New Bitmap(picBoxRec.Width, picBoxRec.Height)
+        drawTableRec(bmpTmp)
+        brushItvRec(bmpTmp)
+    End Sub
+
     ' Refresh all binding sourse data
     Private Sub RefreshAllBindingSource()
         ' ResetCurrentItem makes the bound controls re-read every current item after the objects

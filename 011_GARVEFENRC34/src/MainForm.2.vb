@@ -106,6 +106,15 @@ Partial Public Class MainForm
 
 #Region "Private Method"
     ''' <summary>
+    ''' The explorer's Set default and Load data from file replace the config's data; the form
+    ''' shows the new values as after its own Read.
+    ''' </summary>
+    Private Sub mHwConfig_AfterSetRegisterData() Handles mHwConfig.AfterSetRegisterData
+        RefreshAllBindingSource()
+        GetFromNonBindingData()
+    End Sub
+
+    ''' <summary>
     ''' ResetCurrentItem makes the bound controls re-read the current object's values.
     ''' </summary>
     Private Sub RefreshAllBindingSource()

@@ -467,4 +467,15 @@ Public Class CL29Tests
         Assert.StartsWith("RRTC>" & Now.Year.ToString("X4") & Now.Month.ToString("X2") & Now.Day.ToString("X2"), Frame("#FFRRTC"))
     End Sub
 
+    ' The explorer's Set default (or Load data from file) shows the new values in the open window;
+    ' the Tool menu holds only the items that CL29 handles.
+    <Fact>
+    Public Sub SetDefault_ShowsTheDefaultsInTheOpenWindow()
+        Dim lForm As MainForm = NewFile().MainDisp
+        Dim lDefault As String = lForm.txtHostName.Text
+        lForm.txtHostName.Text = "server.example"
+        Assert.True(mConfig.SetToDefaultConfig(), mConfig.ErrMessage)
+        Assert.Equal(lDefault, lForm.txtHostName.Text)
+        Assert.Equal({"Remote", "Modem Advance", "Real time clock", "AI Compensate", "Upload"}, lForm.mnMainTool.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
+    End Sub
 End Class

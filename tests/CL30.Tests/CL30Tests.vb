@@ -272,4 +272,32 @@ Public Class CL30Tests
         End Try
     End Sub
 
+    ' A second record window that starts before the first ends is moved to its end, and the Record
+    ' tab, which holds the pickers, is shown.
+    <Fact>
+    Public Sub RecordWindows_ThatOverlapAreRejectedOnTheRecordTab()
+        Dim lConfig As CL30Config = StartGarveFen().NewHwConfig("CL30-1.00.XX")
+        lConfig.GarveFen.AddHwConfigToList(lConfig)
+        Dim lForm As MainForm = lConfig.MainDisp
+        lForm.RecordMode.SelectedIndex = 0
+        lForm.numTotalRec.Value = 2
+        lForm.tmRecStart1.Value = Date.Today.AddHours(8)
+        lForm.tmRecStop1.Value = Date.Today.AddHours(10)
+        lForm.tmRecStart2.Value = Date.Today.AddHours(9)
+        Assert.False(Run(lForm, "chkRecordInterval"))
+        Assert.Same(lForm.RecordTab, lForm.tabMain.SelectedTab)
+        Assert.Equal(10, lForm.tmRecStart2.Value.Hour)
+    End Sub
+
+    ' The explorer's Set default (or Load data from file) shows the new values in the open window.
+    <Fact>
+    Public Sub SetDefault_ShowsTheDefaultsInTheOpenWindow()
+        Dim lConfig As CL30Config = StartGarveFen().NewHwConfig("CL30-1.00.XX")
+        lConfig.GarveFen.AddHwConfigToList(lConfig)
+        Dim lForm As MainForm = lConfig.MainDisp
+        Dim lDefault As String = lForm.txtAi1Name.Text
+        lForm.txtAi1Name.Text = "Flow"
+        Assert.True(lConfig.SetToDefaultConfig(), lConfig.ErrMessage)
+        Assert.Equal(lDefault, lForm.txtAi1Name.Text)
+    End Sub
 End Class

@@ -137,7 +137,8 @@ Public Class CL32Tests
     End Sub
     ' Runs a handler while a timer answers its modal windows: a message box is recorded, a file
     ' dialog gets xPath, another form is set by xFill; then its OK/Yes/Save/Open is clicked.
-    Private Shared Function Answering(xForm As Object, xHandler As String, Optional xPath As String = Nothing, Optional xFill As Action(Of Form) = Nothing) As List(Of String)
+    ' A menu item given as xItem is clicked instead of running xHandler.
+    Private Shared Function Answering(xForm As Object, xHandler As String, Optional xPath As String = Nothing, Optional xFill As Action(Of Form) = Nothing, Optional xItem As ToolStripItem = Nothing) As List(Of String)
         Dim lBoxes As New List(Of String)
         Dim lTimer As New Timer With {.Interval = 100}
         AddHandler lTimer.Tick, Sub()
@@ -155,7 +156,7 @@ Public Class CL32Tests
         End Sub
         lTimer.Start()
         Try
-            Click(xForm, xHandler)
+            If xItem IsNot Nothing Then xItem.PerformClick() Else Click(xForm, xHandler)
         Finally
             lTimer.Dispose()
         End Try
@@ -387,13 +388,31 @@ Public Class CL32Tests
         Assert.Equal("server.example", lForm.txtHostName.Text)
     End Sub
 
+    ' File > Write and File > Read run the toolbar's Write and Read, tags included.
     <Fact>
-    Public Sub Write_ClearsTheRecordsOnRequestThenSaves()
+    Public Sub FileWrite_ClearsTheRecordsOnRequestThenSavesTheTags_FileReadShowsThem()
         Dim lForm As MainForm = OpenUsb().MainDisp
         lForm.txtDi1Name.Text = "Pump"
-        Assert.Equal({"Do you want to write register?", "There are some data in module. Do you want to clear them before writing config?", "Save config completely"}, Answering(lForm, "tsBtnWrite_Click"))
+        lForm.chkBattEn.Checked = True
+        lForm.txtBattName.Text = "Battery"
+        Assert.Equal({"Do you want to write register?", "There are some data in module. Do you want to clear them before writing config?", "Save config completely"}, Answering(lForm, Nothing, xItem:=lForm.mnWrite))
         Assert.StartsWith("RNUM>00000000", Frame("RNUM"))
-        Assert.Equal("Pump", ReadBack().GetPageDT("Digital_Info").Rows(0)("Name"))
+        Dim lModule As HwConfigBase = ReadBack()
+        Assert.Equal("Pump", lModule.GetPageDT("Digital_Info").Rows(0)("Name"))
+        Assert.Equal("Battery", lModule.GetPageDT("TagInfo").Rows(2)("name"))
+        lForm.chkBattEn.Checked = False
+        Assert.Equal({"Do you want to read register?", "Read config completely"}, Answering(lForm, Nothing, xItem:=lForm.mnRead))
+        Assert.True(lForm.chkBattEn.Checked)
+    End Sub
+
+    ' The explorer's Set default (or Load data from file) shows the new values in the open window.
+    <Fact>
+    Public Sub SetDefault_ShowsTheDefaultsInTheOpenWindow()
+        Dim lForm As MainForm = NewFile().MainDisp
+        Dim lDefault As String = lForm.txtHostName.Text
+        lForm.txtHostName.Text = "server.example"
+        Assert.True(mConfig.SetToDefaultConfig(), mConfig.ErrMessage)
+        Assert.Equal(lDefault, lForm.txtHostName.Text)
     End Sub
 
     <Fact>

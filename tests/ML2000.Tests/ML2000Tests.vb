@@ -348,4 +348,15 @@ Public Class ML2000Tests
         End Try
     End Sub
 
+    ' The explorer's Set default (or Load data from file) shows the new values in the open window.
+    <Fact>
+    Public Sub SetDefault_ShowsTheDefaultsInTheOpenWindow()
+        Dim lConfig As ML2000Config = StartGarveFen().NewHwConfig("ML2000-1.00.XX")
+        lConfig.GarveFen.AddHwConfigToList(lConfig)
+        Dim lForm As MainForm = lConfig.MainDisp
+        Dim lDefault As String = lForm.txtAi1Name.Text
+        lForm.txtAi1Name.Text = "Flow"
+        Assert.True(lConfig.SetToDefaultConfig(), lConfig.ErrMessage)
+        Assert.Equal(lDefault, lForm.txtAi1Name.Text)
+    End Sub
 End Class

@@ -462,4 +462,16 @@ Public Class RC34Tests
         lConfig.CurrentChannel.Disconnect()
     End Sub
 
+    ' The explorer's Set default (or Load data from file) shows the new values in the open window.
+    <Fact>
+    Public Sub SetDefault_ShowsTheDefaultsInTheOpenWindow()
+        Dim lGarveFen As bpGarveFen = StartGarveFen()
+        Dim lConfig As RC34Config = lGarveFen.NewHwConfig("RC34-1.00.XX")
+        lGarveFen.AddHwConfigToList(lConfig)
+        Dim lForm As MainForm = lConfig.MainDisp
+        Dim lDefault As Decimal = lForm.nudLocPort.Value
+        lForm.nudLocPort.Value = lDefault + 1
+        Assert.True(lConfig.SetToDefaultConfig(), lConfig.ErrMessage)
+        Assert.Equal(lDefault, lForm.nudLocPort.Value)
+    End Sub
 End Class
