@@ -26,7 +26,10 @@ python3 stubs/webserver.py --port 8090 > "$RUN/webserver.log" 2>&1 &
 PIDS="$PIDS $!"
 gcc -shared -fPIC -o "$RUN/ptyshim.so" stubs/ptyshim.c -ldl
 export MONO_IOMAP=all MONO_REGISTRY_PATH="$RUN/reg"
-RUNNER="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+# The runner runs from bin/, each test assembly in the runner's own AppDomain: an AppDomain unload
+# at the end can deadlock with Mono's timer thread, and without one the program's code finds its
+# data files beside the entry assembly, which is then the runner in bin/.
+cp "$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/"* bin/
 for project in tests/*/; do
   name=$(basename "$project")
   [ -f "bin/$name.dll" ] || continue
@@ -36,7 +39,7 @@ for project in tests/*/; do
     $(cat "$project/devices.txt" 2>/dev/null) > "$RUN/device.log" &
   DEVICE=$!
   sleep 1
-  (cd bin && LD_PRELOAD="$RUN/ptyshim.so" mono "$RUNNER" "$name.dll" -noshadow -parallel none)
+  (cd bin && LD_PRELOAD="$RUN/ptyshim.so" mono xunit.console.exe "$name.dll" -noshadow -appdomains denied -parallel none)
   kill $DEVICE; wait $DEVICE 2>/dev/null || true
   DEVICE=""
 done
