@@ -203,11 +203,11 @@ namespace httpClient
 
 			// "//" selects the first matching element at any depth in the document.
 			node = doc.SelectSingleNode("//FirmwarePath");
-			node.InnerText = FirmwarePath;
+			if(node != null) node.InnerText = FirmwarePath;
 			node = doc.SelectSingleNode("//ConfigPath");
-			node.InnerText = ConfigFilePath;
+			if(node != null) node.InnerText = ConfigFilePath;
 			node = doc.SelectSingleNode("//SavePath");
-			node.InnerText = SavePath;
+			if(node != null) node.InnerText = SavePath;
 			try {
 				doc.Save(mConfigFilePath);
 			}catch(Exception e) {

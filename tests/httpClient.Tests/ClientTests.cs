@@ -4,6 +4,7 @@ using System.Diagnostics;
 using System.IO;
 using System.Linq;
 using System.Reflection;
+using System.Text.RegularExpressions;
 using System.Windows.Forms;
 using httpClient;
 using Xunit;
@@ -264,6 +265,22 @@ public class ClientTests : IDisposable
         Assert.Empty(well.Nodes[1].Nodes);
         Assert.Empty(well.Nodes[2].Nodes);
         Assert.Equal(3, mBoxes.Count(b => b == "Information|Deleting message have been completed."));
+    }
+
+    [Fact]
+    public void SaveSettings_FileWithoutSavePath_StillSavesTheOtherPaths()
+    {
+        string file = Path.Combine(Path.GetDirectoryName(typeof(InitialCfg).Assembly.Location), "httpClientConfig.xml");
+        string kept = File.ReadAllText(file);
+        try
+        {
+            File.WriteAllText(file, Regex.Replace(kept, @"\s*<SavePath>.*</SavePath>", ""));
+            InitialCfg cfg = ReadCfg();
+            cfg.FirmwarePath = mRoot;
+            cfg.writeInitialFile();
+            Assert.Equal(mRoot, ReadCfg().FirmwarePath);
+        }
+        finally { File.WriteAllText(file, kept); }
     }
 
     [Fact]
