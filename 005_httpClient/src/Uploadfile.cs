@@ -30,11 +30,12 @@ namespace httpClient
             // and a reset placed later would then wait forever. The flag is shared by the whole
             // instance, so only one write can be in flight per instance.
             AsyncWriteComplete = false;
-            s.BeginWrite(buffer, 0, buffLen, callBack, objectState);
+            IAsyncResult ar = s.BeginWrite(buffer, 0, buffLen, callBack, objectState);
             while (!AsyncWriteComplete)
             {
                 Application.DoEvents();
             }
+            s.EndWrite(ar);
             return true;
         }
         public string UploadFilesToRemoteUrl(Uri url, string fileName, string para, updateLabel updateFunc, string indicate)

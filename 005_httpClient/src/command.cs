@@ -198,11 +198,12 @@ namespace httpClient
             // inside BeginWrite. A reset placed after it would wipe that completion, and the loop
             // below would never end.
             AsyncWriteComplete = false;
-            s.BeginWrite(buffer, 0, buffLen, callBack, stateObject);
+            IAsyncResult ar = s.BeginWrite(buffer, 0, buffLen, callBack, stateObject);
             while (AsyncWriteComplete == false)
             {
                 Application.DoEvents();
             }
+            s.EndWrite(ar);
             return true;
         }
 
