@@ -23,6 +23,7 @@ namespace GARVEFEN.RC34 {
         private void btnRefresh_Click(object sender,EventArgs e) {
             tmrStatus.Enabled = false;
             tsStatus.Text = "";
+            try {
             
             if (!mHwConfig.DoRegProg("ReadModem", mSystem.MAC_Address))  {
                 throw new Exception(mHwConfig.ErrMessage);
@@ -53,6 +54,10 @@ namespace GARVEFEN.RC34 {
             }
             else {
                 txtConSt.Text = "Disconnected";
+            }
+            } catch (Exception ex) {
+                tsStatus.Text = ex.Message;
+                tmrStatus.Enabled = true;
             }
 
         }
