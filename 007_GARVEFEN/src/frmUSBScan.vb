@@ -38,7 +38,7 @@ Public Class frmUSBScan
 
         '-------------------------------------------------------------
         Dim hw As HwConfigBase
-        Dim sn As String
+        Dim portName As String
         Dim rows() As DataRow
         Dim row As DataRow
 
@@ -57,10 +57,10 @@ Public Class frmUSBScan
         ' Only ports with a device name, in string order, so COM10 is scanned before COM2.
         rows = mdtCOM.Select("DeviceName<>''", "PortName")
         For Each row In rows
-            sn = row("PortName").ToString
-            '-----2---------------------------------------------------------------
-            If mdtConfig.Rows.Find(sn) Is Nothing Then
-                mScanComs.Add(sn)
+            portName = row("PortName").ToString
+            '---------------------------------------------------------------------
+            If mdtConfig.Rows.Find(portName) Is Nothing Then
+                mScanComs.Add(portName)
             End If
 
         Next
@@ -84,7 +84,7 @@ Public Class frmUSBScan
     End Function
     Private Sub tm_Tick(sender As Object, e As EventArgs) Handles tm.Tick
         ' Stopped during the tick so a slow port read cannot overlap the next tick; it is re-armed
-        ' at 282 only when no exception occurred.
+        ' at the end of the Try only when no exception occurred.
         tm.Enabled = False
         mScaningIndex += 1
         If Me.mFlagStop OrElse mScaningIndex >= mScanComs.Count Then
@@ -113,14 +113,14 @@ Public Class frmUSBScan
                         ' Each register is 4 characters of MessageData, so these slices span
                         ' registers 0-5, 6-9, 13-16 and 21-26. A reply shorter than 108 characters
                         ' makes Substring throw, which ends the whole scan in the Catch.
-                        Dim fw As String = RegDataUtil.AscDataToValue(esRegDataType.CHAR_TYPE, 12, mProtocol.MessageData.Substring(0, 6 * 4))
-                        Dim sw As String = RegDataUtil.AscDataToValue(esRegDataType.CHAR_TYPE, 8, mProtocol.MessageData.Substring(6 * 4, 4 * 4))
-                        Dim sn As String = RegDataUtil.AscDataToValue(esRegDataType.CHAR_TYPE, 8, mProtocol.MessageData.Substring(13 * 4, 4 * 4))
-                        Dim dt As String = RegDataUtil.AscDataToValue(esRegDataType.CHAR_TYPE, 12, mProtocol.MessageData.Substring(21 * 4, 6 * 4))
+                        Dim model As String = RegDataUtil.AscDataToValue(esRegDataType.CHAR_TYPE, 12, mProtocol.MessageData.Substring(0, 6 * 4))
+                        Dim fwVersion As String = RegDataUtil.AscDataToValue(esRegDataType.CHAR_TYPE, 8, mProtocol.MessageData.Substring(6 * 4, 4 * 4))
+                        Dim serialNo As String = RegDataUtil.AscDataToValue(esRegDataType.CHAR_TYPE, 8, mProtocol.MessageData.Substring(13 * 4, 4 * 4))
+                        Dim moduleName As String = RegDataUtil.AscDataToValue(esRegDataType.CHAR_TYPE, 12, mProtocol.MessageData.Substring(21 * 4, 6 * 4))
 
-                        ' Values go in the column order used at 207, with the row checked by
-                        ' default.
-                        mdtScan.Rows.Add(mScanComs(mScaningIndex), fw, sw, sn, dt, True)
+                        ' Values go in the column order of bcScanSerialHw.CreateTable, with the row
+                        ' checked by default.
+                        mdtScan.Rows.Add(mScanComs(mScaningIndex), model, fwVersion, serialNo, moduleName, True)
 
                     End If
 
