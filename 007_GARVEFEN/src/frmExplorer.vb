@@ -60,7 +60,7 @@ Public Class frmExplorer
 
                     If Not hasModel Then
                         Dim ts As ToolStripItem
-                        ts = smuNewFile.DropDownItems.Add(String.Format("{0}", modelEcab.Model_Name))
+                        ts = smuNewFile.DropDownItems.Add(modelEcab.Model_Name)
                         ts.Tag = modelEcab.Model_ID
                         AddHandler ts.Click, AddressOf smuNewFile_Click
                     End If
@@ -791,10 +791,10 @@ ScanFinished:
                         ' positions in the reply's MessageData.
                         Dim model As String = RegDataUtil.AscDataToValue(esRegDataType.CHAR_TYPE, 12, mProtocol.MessageData.Substring(0, 24))
                         Dim Fwversion As String = RegDataUtil.AscDataToValue(esRegDataType.CHAR_TYPE, 8, mProtocol.MessageData.Substring(24, 16))
-                        Dim DepartNO As String = RegDataUtil.AscDataToValue(esRegDataType.CHAR_TYPE, 8, mProtocol.MessageData.Substring(52, 16))
-                        Dim serial_No As String = RegDataUtil.AscDataToValue(esRegDataType.CHAR_TYPE, 12, mProtocol.MessageData.Substring(84, 24))
-                        ' Column order: port, model, firmware, DepartNO, serial, IsSelected.
-                        mdtScan.Rows.Add(mScanComs(mScaningIndex), model, Fwversion, DepartNO, serial_No, True)
+                        Dim serialNumber As String = RegDataUtil.AscDataToValue(esRegDataType.CHAR_TYPE, 8, mProtocol.MessageData.Substring(52, 16))
+                        Dim moduleName As String = RegDataUtil.AscDataToValue(esRegDataType.CHAR_TYPE, 12, mProtocol.MessageData.Substring(84, 24))
+                        ' Column order: port, model, firmware, serial number, module name, IsSelected.
+                        mdtScan.Rows.Add(mScanComs(mScaningIndex), model, Fwversion, serialNumber, moduleName, True)
                     End If
                 End If
 
@@ -825,8 +825,6 @@ ScanFinished:
 
             If mGarveFen.HwConfigs.Count > 0 Then
 
-                Dim Hwtotal As Integer = mGarveFen.HwConfigs.Count
-
                 ' Ids are walked here for the same reason as in the USB scan, so LAN configs can
                 ' be removed during the loop.
                 For s As Integer = 1 To mGarveFen.HwConfigID_RunningNo
@@ -854,7 +852,7 @@ ScanFinished:
 
             mScaningIndex = 0
 
-            Dim temp As String = "*FFFFFFFFFFFF*"
+            Dim macPrefix As String = "*FFFFFFFFFFFF*"
 
             Dim regBytes() As Byte = mProtocol.EncodeRREG(255, 0, 64)
 
@@ -862,10 +860,10 @@ ScanFinished:
             ' fits exactly the 14-character prefix followed by the request.
             ReDim mSendBytes(13 + regBytes.Length)
 
-            Dim ff As Integer = System.Text.Encoding.ASCII.GetBytes(temp, 0, temp.Length, mSendBytes, 0)
+            System.Text.Encoding.ASCII.GetBytes(macPrefix, 0, macPrefix.Length, mSendBytes, 0)
 
-            ' The request is copied in right after the prefix, at offset temp.Length (14).
-            Array.ConstrainedCopy(regBytes, 0, mSendBytes, temp.Length, regBytes.Length)
+            ' The request is copied in right after the prefix, at offset macPrefix.Length (14).
+            Array.ConstrainedCopy(regBytes, 0, mSendBytes, macPrefix.Length, regBytes.Length)
 
             mLanPort.ReceiveTimeout = 3
             If mLanPort.SendMessage(mSendBytes) Then
@@ -913,16 +911,16 @@ ScanFinished:
                         If mProtocol.Decode(byteData) Then
                             Dim model As String = RegDataUtil.AscDataToValue(esRegDataType.CHAR_TYPE, 12, mProtocol.MessageData.Substring(0, 24))
                             Dim Fwversion As String = RegDataUtil.AscDataToValue(esRegDataType.CHAR_TYPE, 8, mProtocol.MessageData.Substring(24, 16))
-                            Dim version As String = RegDataUtil.AscDataToValue(esRegDataType.CHAR_TYPE, 8, mProtocol.MessageData.Substring(52, 16))
+                            Dim serialNumber As String = RegDataUtil.AscDataToValue(esRegDataType.CHAR_TYPE, 8, mProtocol.MessageData.Substring(52, 16))
                             Dim mac_Address As String = RegDataUtil.AscDataToValue(esRegDataType.MAC_TYPE, 6, mProtocol.MessageData.Substring(68, 12))
 
-                            Dim serial_No As String = RegDataUtil.AscDataToValue(esRegDataType.CHAR_TYPE, 12, mProtocol.MessageData.Substring(84, 24))
+                            Dim moduleName As String = RegDataUtil.AscDataToValue(esRegDataType.CHAR_TYPE, 12, mProtocol.MessageData.Substring(84, 24))
 
                             ' scanLanId stays equal to this entry's index, because mScanLans and
                             ' mdtScan only grow together on a successful decode.
                             mScanLans.Add(remoteIP)
 
-                            mdtScan.Rows.Add(mScanLans(scanLanId), model, Fwversion, version, serial_No, mac_Address, True)
+                            mdtScan.Rows.Add(mScanLans(scanLanId), model, Fwversion, serialNumber, moduleName, mac_Address, True)
 
                             scanLanId += 1
 
