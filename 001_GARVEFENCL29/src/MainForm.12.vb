@@ -30,36 +30,36 @@ Partial Public Class MainForm
             ' Each read must succeed before the next one runs. The first failure skips the UI
             ' refresh and shows that step's error message.
             If Not mHwConfig.DoRegProg("ReadSystem", "") Then
-                Throw New Exception(CType(mHwConfig, cNStepBase).ErrMessage)
+                Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.PerformStep()
 
             If Not mHwConfig.DoRegProg("ReadNetwork", "") Then
-                Throw New Exception(CType(mHwConfig, cNStepBase).ErrMessage)
+                Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.Step = 20
             progressBar.PerformStep()
 
             If Not mHwConfig.DoRegProg("ReadDigital", "") Then
-                Throw New Exception(CType(mHwConfig, cNStepBase).ErrMessage)
+                Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.Step = 8
             progressBar.PerformStep()
 
             If Not mHwConfig.DoRegProg("ReadAnalog", "") Then
-                Throw New Exception(CType(mHwConfig, cNStepBase).ErrMessage)
+                Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.Step = 16
             progressBar.PerformStep()
 
             If Not mHwConfig.DoRegProg("ReadCalendar", "") Then
-                Throw New Exception(CType(mHwConfig, cNStepBase).ErrMessage)
+                Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.Step = 8
             progressBar.PerformStep()
 
             If Not mHwConfig.DoRegProg("ReadCalibrate", "") Then
-                Throw New Exception(CType(mHwConfig, cNStepBase).ErrMessage)
+                Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.Step = 16
             progressBar.PerformStep()
@@ -137,25 +137,25 @@ Partial Public Class MainForm
             ' Only network, digital, analog and calendar are written. System and calibration
             ' registers are read but never written here.
             If Not mHwConfig.DoRegProg("WriteNetwork", "") Then
-                Throw New Exception(CType(mHwConfig, cNStepBase).ErrMessage)
+                Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.Step = 20
             progressBar.PerformStep()
 
             If Not mHwConfig.DoRegProg("WriteDigital", "") Then
-                Throw New Exception(CType(mHwConfig, cNStepBase).ErrMessage)
+                Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.Step = 16
             progressBar.PerformStep()
 
             If Not mHwConfig.DoRegProg("WriteAnalog", "") Then
-                Throw New Exception(CType(mHwConfig, cNStepBase).ErrMessage)
+                Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.Step = 20
             progressBar.PerformStep()
 
             If Not mHwConfig.DoRegProg("WriteCalendar", "") Then
-                Throw New Exception(CType(mHwConfig, cNStepBase).ErrMessage)
+                Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.Step = 16
             progressBar.PerformStep()
@@ -165,7 +165,7 @@ Partial Public Class MainForm
             Dim tmpByteData() As Byte = Encoding.ASCII.GetBytes("#FFSVCR" + Chr(13))
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If Not mHwConfig.CurrentChannel.SendMessage(tmpByteData) Then
-                Throw New Exception(CType(mHwConfig, cNStepBase).ErrMessage)
+                Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.PerformStep()
 
@@ -351,7 +351,7 @@ Partial Public Class MainForm
             End If
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If Not mHwConfig.CurrentChannel.SendMessage(tmpByteData) Then
-                Throw New Exception(CType(mHwConfig, cNStepBase).ErrMessage)
+                Throw New Exception(mHwConfig.ErrMessage)
             End If
 
             Dim strHex As String
@@ -404,7 +404,7 @@ Partial Public Class MainForm
             tmpByteData = Encoding.ASCII.GetBytes("#FFTREA" + Chr(13))
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If Not mHwConfig.CurrentChannel.SendMessage(tmpByteData) Then
-                Throw New Exception(CType(mHwConfig, cNStepBase).ErrMessage)
+                Throw New Exception(mHwConfig.ErrMessage)
             End If
 
             Dim strHex As String
@@ -500,7 +500,7 @@ Partial Public Class MainForm
             ' send calibration
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If Not mHwConfig.CurrentChannel.SendMessage(cmdData) Then
-                Throw New Exception(CType(mHwConfig, cNStepBase).ErrMessage)
+                Throw New Exception(mHwConfig.ErrMessage)
             End If
 
             tmpByteData = mHwConfig.CurrentChannel.GetByteData

@@ -447,7 +447,7 @@ Partial Public Class MainForm
                             ' The cursor is reset here because the throw skips the
                             ' setDefaultCursor call at the end of this branch.
                             setDefaultCursor()
-                            Throw New Exception(CType(mHwConfig, cNStepBase).ErrMessage)
+                            Throw New Exception(mHwConfig.ErrMessage)
                         End If
                         progressBar.PerformStep()
                         cmdData = mHwConfig.CurrentChannel.GetByteData()

@@ -257,7 +257,7 @@ Public Class frmScanCOMHw
             xComADD.SourceRow = xRow
             Dim xHw As HwConfigBase = mGarveFen.CreateHwConfig(xComADD.Model_Name & "-" & xComADD.FW_Version)
             If xHw Is Nothing Then
-                MsgBox(CType(mGarveFen, cNStepBase).ErrMessage)
+                MsgBox(mGarveFen.ErrMessage)
                 Continue For
             End If
             Dim xCC = mGarveFen.CreateChannelCOM(xComADD.ComName, xComADD.Baudrate)
@@ -269,7 +269,7 @@ Public Class frmScanCOMHw
             ' The channel must be set before ReadConfig, which reads through it.
             xHw.CurrentChannel = xCC
             If Not xHw.ReadConfig("") Then
-                MsgBox(xHw.Model_ID & vbCrLf & CType(xHw, cNStepBase).ErrMessage)
+                MsgBox(xHw.Model_ID & vbCrLf & xHw.ErrMessage)
                 Continue For
             End If
             mGarveFen.AddHwConfigToList(xHw)

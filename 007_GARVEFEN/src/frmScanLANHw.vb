@@ -124,7 +124,7 @@ Public Class frmScanLANHw
                 ' The config key is model + "-" + firmware, e.g. "ABC" and "1.0" give "ABC-1.0".
                 iHwConf = mGarveFen.CreateHwConfig(bsh.Model_Name + LAN_DELIMETER + bsh.FW_Version)
                 If (iHwConf Is Nothing) Then
-                    MsgBox(CType(mGarveFen, MELVANEX.cNStepBase).ErrMessage)
+                    MsgBox(mGarveFen.ErrMessage)
                     ' A failing module is reported and skipped, and the remaining selected modules
                     ' are still processed.
                     Continue For
@@ -142,7 +142,7 @@ Public Class frmScanLANHw
                     ' A module is added to the project only after its settings were read.
                     mGarveFen.AddHwConfigToList(iHwConf)
                 Else
-                    MsgBox(iHwConf.Model_ID + vbCrLf + CType(iHwConf, MELVANEX.cNStepBase).ErrMessage)
+                    MsgBox(iHwConf.Model_ID + vbCrLf + iHwConf.ErrMessage)
                     Continue For
 
                 End If

@@ -320,10 +320,10 @@ Public Class cDaConn
     ''' </summary>
     Public Function BuildOledbCommandFromSchema(ByRef xda As OleDb.OleDbDataAdapter, ByRef xdtSchema As DataTable) As Boolean
         Dim xdcol As DataColumn
-        Dim xSqlDela As String
-        Dim xSql1 As String
-        Dim xSql2 As String
-        Dim xSql1Val As String
+        Dim xDeleteSql As String
+        Dim xUpdateSql As String
+        Dim xInsertSql As String
+        Dim xInsertValues As String
 
         ' The three commands use the select command's connection and timeout.
         xda.UpdateCommand = New OleDb.OleDbCommand("", xda.SelectCommand.Connection)
@@ -333,10 +333,10 @@ Public Class cDaConn
         xda.DeleteCommand = New OleDb.OleDbCommand("", xda.SelectCommand.Connection)
         xda.DeleteCommand.CommandTimeout = xda.SelectCommand.CommandTimeout
 
-        xSql1 = "Update " & xdtSchema.TableName & " Set "
-        xSql2 = "Insert Into " & xdtSchema.TableName & "("
-        xSqlDela = "Delete from " & xdtSchema.TableName
-        xSql1Val = " Values("
+        xUpdateSql = "Update " & xdtSchema.TableName & " Set "
+        xInsertSql = "Insert Into " & xdtSchema.TableName & "("
+        xDeleteSql = "Delete from " & xdtSchema.TableName
+        xInsertValues = " Values("
         Dim xColName As String
         ' OleDb binds each "?" by position, not by name. Parameters are therefore added in the
         ' order their placeholders appear: SET columns first, then key columns.
@@ -349,15 +349,15 @@ Public Class cDaConn
             End If
             '-- Set Update Command
             If xdcol.AutoIncrement = False Then
-                xSql1 = xSql1 & xColName & "=?,"
-                xda.UpdateCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(CType(xdcol.DataType, System.Type)), 0, xdcol.ColumnName).IsNullable = True
+                xUpdateSql = xUpdateSql & xColName & "=?,"
+                xda.UpdateCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(xdcol.DataType), 0, xdcol.ColumnName).IsNullable = True
             End If
 
             '-- Set Insert Command
             If xdcol.AutoIncrement = False Then
-                xSql2 = xSql2 & xColName & ","
-                xSql1Val = xSql1Val & "?,"
-                xda.InsertCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(CType(xdcol.DataType, System.Type)), 0, xdcol.ColumnName).IsNullable = True
+                xInsertSql = xInsertSql & xColName & ","
+                xInsertValues = xInsertValues & "?,"
+                xda.InsertCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(xdcol.DataType), 0, xdcol.ColumnName).IsNullable = True
             Else
                 '-- Can Update AutoIncrement Value
                 xdcol.AutoIncrementSeed = -1
@@ -366,38 +366,38 @@ Public Class cDaConn
             End If
         Next
         ' Drops the trailing comma. This needs at least one non-AutoIncrement column.
-        xSql1 = xSql1.Remove(xSql1.Length - 1)
-        xSql1 = xSql1 & " Where "
-        xSql2 = xSql2.Remove(xSql2.Length - 1) & ") "
-        xSql2 = xSql2 & xSql1Val.Remove(xSql1Val.Length - 1) & ") "
-        xSqlDela = xSqlDela & " Where "
+        xUpdateSql = xUpdateSql.Remove(xUpdateSql.Length - 1)
+        xUpdateSql = xUpdateSql & " Where "
+        xInsertSql = xInsertSql.Remove(xInsertSql.Length - 1) & ") "
+        xInsertSql = xInsertSql & xInsertValues.Remove(xInsertValues.Length - 1) & ") "
+        xDeleteSql = xDeleteSql & " Where "
         ' The WHERE clause comes only from PrimaryKey, so the schema must carry at least one key
         ' column. Key parameters read the Original version, so a row whose key was edited is still
         ' matched by the key it was read with.
         For Each xdcol In xdtSchema.PrimaryKey
-            xSql1 = xSql1 & " (" & xdcol.ColumnName & "=?) And"
-            xda.UpdateCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(CType(xdcol.DataType, System.Type)), 0, xdcol.ColumnName).SourceVersion = DataRowVersion.Original
+            xUpdateSql = xUpdateSql & " (" & xdcol.ColumnName & "=?) And"
+            xda.UpdateCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(xdcol.DataType), 0, xdcol.ColumnName).SourceVersion = DataRowVersion.Original
 
-            xSqlDela = xSqlDela & " (" & xdcol.ColumnName & "=?) And"
-            xda.DeleteCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(CType(xdcol.DataType, System.Type)), 0, xdcol.ColumnName).SourceVersion = DataRowVersion.Original
+            xDeleteSql = xDeleteSql & " (" & xdcol.ColumnName & "=?) And"
+            xda.DeleteCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(xdcol.DataType), 0, xdcol.ColumnName).SourceVersion = DataRowVersion.Original
         Next
         ' Drops the trailing "And".
-        xSql1 = xSql1.Remove(xSql1.Length - 3)
-        xSqlDela = xSqlDela.Remove(xSqlDela.Length - 3)
+        xUpdateSql = xUpdateSql.Remove(xUpdateSql.Length - 3)
+        xDeleteSql = xDeleteSql.Remove(xDeleteSql.Length - 3)
         ' For table T with AutoIncrement key Id and columns Name, Qty this gives "Update T Set
         ' Name=?,Qty=? Where (Id=?)", "Insert Into T(Name,Qty) Values(?,?)" and "Delete from T
         ' Where (Id=?)".
-        xda.UpdateCommand.CommandText = xSql1
-        xda.InsertCommand.CommandText = xSql2
-        xda.DeleteCommand.CommandText = xSqlDela
+        xda.UpdateCommand.CommandText = xUpdateSql
+        xda.InsertCommand.CommandText = xInsertSql
+        xda.DeleteCommand.CommandText = xDeleteSql
         Return True
     End Function
     Public Function BuildOledbCommand(ByRef xDa As OleDb.OleDbDataAdapter, ByRef xdt As DataTable) As Boolean
         Dim xdcol As DataColumn
-        Dim xSqlDela As String
-        Dim xSql1 As String
-        Dim xSql2 As String
-        Dim xSql1Val As String
+        Dim xDeleteSql As String
+        Dim xUpdateSql As String
+        Dim xInsertSql As String
+        Dim xInsertValues As String
 
         ' A Nothing table is replaced by a new one and, being ByRef, handed back to the caller.
         If xdt Is Nothing Then xdt = New DataTable()
@@ -412,23 +412,23 @@ Public Class cDaConn
         xDa.DeleteCommand = New OleDb.OleDbCommand("", xDa.SelectCommand.Connection)
         xDa.DeleteCommand.CommandTimeout = xDa.SelectCommand.CommandTimeout
 
-        xSql1 = "Update " & xdt.TableName & " Set "
-        xSql2 = "Insert Into " & xdt.TableName & "("
-        xSqlDela = "Delete from " & xdt.TableName
-        xSql1Val = " Values("
+        xUpdateSql = "Update " & xdt.TableName & " Set "
+        xInsertSql = "Insert Into " & xdt.TableName & "("
+        xDeleteSql = "Delete from " & xdt.TableName
+        xInsertValues = " Values("
 
         For Each xdcol In xdt.Columns()
             '-- Set Update Command
             If xdcol.AutoIncrement = False Then
-                xSql1 = xSql1 & xdcol.ColumnName & "=?,"
-                xDa.UpdateCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(CType(xdcol.DataType, System.Type)), 0, xdcol.ColumnName)
+                xUpdateSql = xUpdateSql & xdcol.ColumnName & "=?,"
+                xDa.UpdateCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(xdcol.DataType), 0, xdcol.ColumnName)
             End If
 
             '-- Set Insert Command
             If xdcol.AutoIncrement = False Then
-                xSql2 = xSql2 & xdcol.ColumnName & ","
-                xSql1Val = xSql1Val & "?,"
-                xDa.InsertCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(CType(xdcol.DataType, System.Type)), 0, xdcol.ColumnName)
+                xInsertSql = xInsertSql & xdcol.ColumnName & ","
+                xInsertValues = xInsertValues & "?,"
+                xDa.InsertCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(xdcol.DataType), 0, xdcol.ColumnName)
             Else
                 '-- Can Update AutoIncrement Value
                 xdcol.AutoIncrementSeed = -1
@@ -436,23 +436,23 @@ Public Class cDaConn
                 xdcol.ReadOnly = False
             End If
         Next
-        xSql1 = xSql1.Remove(xSql1.Length - 1)
-        xSql1 = xSql1 & " Where "
-        xSql2 = xSql2.Remove(xSql2.Length - 1) & ") "
-        xSql2 = xSql2 & xSql1Val.Remove(xSql1Val.Length - 1) & ") "
-        xSqlDela = xSqlDela & " Where "
+        xUpdateSql = xUpdateSql.Remove(xUpdateSql.Length - 1)
+        xUpdateSql = xUpdateSql & " Where "
+        xInsertSql = xInsertSql.Remove(xInsertSql.Length - 1) & ") "
+        xInsertSql = xInsertSql & xInsertValues.Remove(xInsertValues.Length - 1) & ") "
+        xDeleteSql = xDeleteSql & " Where "
         For Each xdcol In xdt.PrimaryKey
-            xSql1 = xSql1 & " (" & xdcol.ColumnName & "=?) And"
-            xDa.UpdateCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(CType(xdcol.DataType, System.Type)), 0, xdcol.ColumnName).SourceVersion = DataRowVersion.Original
+            xUpdateSql = xUpdateSql & " (" & xdcol.ColumnName & "=?) And"
+            xDa.UpdateCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(xdcol.DataType), 0, xdcol.ColumnName).SourceVersion = DataRowVersion.Original
 
-            xSqlDela = xSqlDela & " (" & xdcol.ColumnName & "=?) And"
-            xDa.DeleteCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(CType(xdcol.DataType, System.Type)), 0, xdcol.ColumnName).SourceVersion = DataRowVersion.Original
+            xDeleteSql = xDeleteSql & " (" & xdcol.ColumnName & "=?) And"
+            xDa.DeleteCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(xdcol.DataType), 0, xdcol.ColumnName).SourceVersion = DataRowVersion.Original
         Next
-        xSql1 = xSql1.Remove(xSql1.Length - 3)
-        xSqlDela = xSqlDela.Remove(xSqlDela.Length - 3)
-        xDa.UpdateCommand.CommandText = xSql1
-        xDa.InsertCommand.CommandText = xSql2
-        xDa.DeleteCommand.CommandText = xSqlDela
+        xUpdateSql = xUpdateSql.Remove(xUpdateSql.Length - 3)
+        xDeleteSql = xDeleteSql.Remove(xDeleteSql.Length - 3)
+        xDa.UpdateCommand.CommandText = xUpdateSql
+        xDa.InsertCommand.CommandText = xInsertSql
+        xDa.DeleteCommand.CommandText = xDeleteSql
 
         Return True
     End Function
@@ -464,10 +464,10 @@ Public Class cDaConn
         Dim xdt As New DataTable()
         xdt.TableName = xTableName
         Dim xdcol As DataColumn
-        Dim xSqlDela As String
-        Dim xSql1 As String
-        Dim xSql2 As String
-        Dim xSql1Val As String
+        Dim xDeleteSql As String
+        Dim xUpdateSql As String
+        Dim xInsertSql As String
+        Dim xInsertValues As String
 
         xDa.FillSchema(xdt, SchemaType.Source)
 
@@ -478,23 +478,23 @@ Public Class cDaConn
         xDa.DeleteCommand = New OleDb.OleDbCommand("", xDa.SelectCommand.Connection)
         xDa.DeleteCommand.CommandTimeout = xDa.SelectCommand.CommandTimeout
 
-        xSql1 = "Update " & xTableName & " Set "
-        xSql2 = "Insert Into " & xTableName & "("
-        xSqlDela = "Delete from " & xTableName
-        xSql1Val = " Values("
+        xUpdateSql = "Update " & xTableName & " Set "
+        xInsertSql = "Insert Into " & xTableName & "("
+        xDeleteSql = "Delete from " & xTableName
+        xInsertValues = " Values("
 
         For Each xdcol In xdt.Columns()
             '-- Set Update Command
             If xdcol.AutoIncrement = False Then
-                xSql1 = xSql1 & xdcol.ColumnName & "=?,"
-                xDa.UpdateCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(CType(xdcol.DataType, System.Type)), 0, xdcol.ColumnName)
+                xUpdateSql = xUpdateSql & xdcol.ColumnName & "=?,"
+                xDa.UpdateCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(xdcol.DataType), 0, xdcol.ColumnName)
             End If
 
             '-- Set Insert Command
             If xdcol.AutoIncrement = False Then
-                xSql2 = xSql2 & xdcol.ColumnName & ","
-                xSql1Val = xSql1Val & "?,"
-                xDa.InsertCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(CType(xdcol.DataType, System.Type)), 0, xdcol.ColumnName)
+                xInsertSql = xInsertSql & xdcol.ColumnName & ","
+                xInsertValues = xInsertValues & "?,"
+                xDa.InsertCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(xdcol.DataType), 0, xdcol.ColumnName)
             Else
                 '-- Can Update AutoIncrement Value
                 xdcol.AutoIncrementSeed = -1
@@ -502,23 +502,23 @@ Public Class cDaConn
                 xdcol.ReadOnly = False
             End If
         Next
-        xSql1 = xSql1.Remove(xSql1.Length - 1)
-        xSql1 = xSql1 & " Where "
-        xSql2 = xSql2.Remove(xSql2.Length - 1) & ") "
-        xSql2 = xSql2 & xSql1Val.Remove(xSql1Val.Length - 1) & ") "
-        xSqlDela = xSqlDela & " Where "
+        xUpdateSql = xUpdateSql.Remove(xUpdateSql.Length - 1)
+        xUpdateSql = xUpdateSql & " Where "
+        xInsertSql = xInsertSql.Remove(xInsertSql.Length - 1) & ") "
+        xInsertSql = xInsertSql & xInsertValues.Remove(xInsertValues.Length - 1) & ") "
+        xDeleteSql = xDeleteSql & " Where "
         For Each xdcol In xdt.PrimaryKey
-            xSql1 = xSql1 & " (" & xdcol.ColumnName & "=?) And"
-            xDa.UpdateCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(CType(xdcol.DataType, System.Type)), 0, xdcol.ColumnName).SourceVersion = DataRowVersion.Original
+            xUpdateSql = xUpdateSql & " (" & xdcol.ColumnName & "=?) And"
+            xDa.UpdateCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(xdcol.DataType), 0, xdcol.ColumnName).SourceVersion = DataRowVersion.Original
 
-            xSqlDela = xSqlDela & " (" & xdcol.ColumnName & "=?) And"
-            xDa.DeleteCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(CType(xdcol.DataType, System.Type)), 0, xdcol.ColumnName).SourceVersion = DataRowVersion.Original
+            xDeleteSql = xDeleteSql & " (" & xdcol.ColumnName & "=?) And"
+            xDa.DeleteCommand.Parameters.Add("@" & xdcol.ColumnName, ConvertToOleDbType(xdcol.DataType), 0, xdcol.ColumnName).SourceVersion = DataRowVersion.Original
         Next
-        xSql1 = xSql1.Remove(xSql1.Length - 3)
-        xSqlDela = xSqlDela.Remove(xSqlDela.Length - 3)
-        xDa.UpdateCommand.CommandText = xSql1
-        xDa.InsertCommand.CommandText = xSql2
-        xDa.DeleteCommand.CommandText = xSqlDela
+        xUpdateSql = xUpdateSql.Remove(xUpdateSql.Length - 3)
+        xDeleteSql = xDeleteSql.Remove(xDeleteSql.Length - 3)
+        xDa.UpdateCommand.CommandText = xUpdateSql
+        xDa.InsertCommand.CommandText = xInsertSql
+        xDa.DeleteCommand.CommandText = xDeleteSql
 
         Return xdt
     End Function
