@@ -43,7 +43,7 @@ Public Class ModelConfig
     End Function
     Public Function CreateTable_Reg_AddrMap() As DataTable
         ' AutoIncrementSeed and AutoIncrementStep take effect only if AutoIncrement is turned on.
-        Dim xDataTypemapDT As New DataTable("Reg_AddrMap")
+        Dim xTable As New DataTable("Reg_AddrMap")
 
         Dim xCol As New DataColumn("Page_Name", System.Type.GetType("System.String"))
         With xCol
@@ -55,7 +55,7 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         xCol = New DataColumn("Reg_Name", System.Type.GetType("System.String"))
         With xCol
@@ -67,7 +67,7 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
         xCol = New DataColumn("Reg_HexAddr", System.Type.GetType("System.String"))
         With xCol
             .AllowDBNull = True
@@ -78,7 +78,7 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
         xCol = New DataColumn("Reg_FromAddr", System.Type.GetType("System.Int32"))
         With xCol
             .AllowDBNull = True
@@ -88,7 +88,7 @@ Public Class ModelConfig
             .DefaultValue = 0
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
         xCol = New DataColumn("Reg_ToAddr", System.Type.GetType("System.Int32"))
         With xCol
             .AllowDBNull = True
@@ -98,7 +98,7 @@ Public Class ModelConfig
             .DefaultValue = 0
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
         xCol = New DataColumn("Reg_ByteLength", System.Type.GetType("System.Int16"))
         With xCol
             .AllowDBNull = True
@@ -108,7 +108,7 @@ Public Class ModelConfig
             .DefaultValue = 0S
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         xCol = New DataColumn("Reg_DataType", System.Type.GetType("System.String"))
         With xCol
@@ -120,7 +120,7 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         xCol = New DataColumn("Reg_Accessible", System.Type.GetType("System.String"))
         With xCol
@@ -132,7 +132,7 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         xCol = New DataColumn("Reg_EnumName", System.Type.GetType("System.String"))
         With xCol
@@ -144,7 +144,7 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         xCol = New DataColumn("Reg_Min", System.Type.GetType("System.Double"))
         With xCol
@@ -155,7 +155,7 @@ Public Class ModelConfig
             .DefaultValue = 0.0
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         xCol = New DataColumn("Reg_Max", System.Type.GetType("System.Double"))
         With xCol
@@ -166,7 +166,7 @@ Public Class ModelConfig
             .DefaultValue = 0.0
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         xCol = New DataColumn("Reg_Remark", System.Type.GetType("System.String"))
         With xCol
@@ -178,7 +178,7 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
 
         xCol = New DataColumn("Reg_Value", System.Type.GetType("System.String"))
@@ -193,22 +193,22 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         Dim xPK(1) As DataColumn
-        xPK(0) = xDataTypemapDT.Columns("Page_Name")
-        xPK(1) = xDataTypemapDT.Columns("Reg_Name")
+        xPK(0) = xTable.Columns("Page_Name")
+        xPK(1) = xTable.Columns("Reg_Name")
         ' Composite key: a register name is unique only within its page. A fill holding the same
         ' pair twice fails with a constraint error.
-        xDataTypemapDT.PrimaryKey = xPK
-        Return xDataTypemapDT
+        xTable.PrimaryKey = xPK
+        Return xTable
     End Function
     ''' <summary>
     ''' Same columns and key as Reg_AddrMap. Page_Name here holds the defined type's name, and the
     ''' rows are that type's fields.
     ''' </summary>
     Public Function CreateTable_Reg_DefinedType() As DataTable
-        Dim xDataTypemapDT As New DataTable("Reg_DefinedType")
+        Dim xTable As New DataTable("Reg_DefinedType")
 
         Dim xCol As New DataColumn("Page_Name", System.Type.GetType("System.String"))
         With xCol
@@ -220,7 +220,7 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         xCol = New DataColumn("Reg_Name", System.Type.GetType("System.String"))
         With xCol
@@ -232,7 +232,7 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
         xCol = New DataColumn("Reg_HexAddr", System.Type.GetType("System.String"))
         With xCol
             .AllowDBNull = True
@@ -243,7 +243,7 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
         xCol = New DataColumn("Reg_FromAddr", System.Type.GetType("System.Int32"))
         With xCol
             .AllowDBNull = True
@@ -253,7 +253,7 @@ Public Class ModelConfig
             .DefaultValue = 0
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
         xCol = New DataColumn("Reg_ToAddr", System.Type.GetType("System.Int32"))
         With xCol
             .AllowDBNull = True
@@ -263,7 +263,7 @@ Public Class ModelConfig
             .DefaultValue = 0
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
         xCol = New DataColumn("Reg_ByteLength", System.Type.GetType("System.Int16"))
         With xCol
             .AllowDBNull = True
@@ -273,7 +273,7 @@ Public Class ModelConfig
             .DefaultValue = 0S
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         xCol = New DataColumn("Reg_DataType", System.Type.GetType("System.String"))
         With xCol
@@ -285,7 +285,7 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         xCol = New DataColumn("Reg_Accessible", System.Type.GetType("System.String"))
         With xCol
@@ -297,7 +297,7 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         xCol = New DataColumn("Reg_EnumName", System.Type.GetType("System.String"))
         With xCol
@@ -309,7 +309,7 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         xCol = New DataColumn("Reg_Min", System.Type.GetType("System.Double"))
         With xCol
@@ -320,7 +320,7 @@ Public Class ModelConfig
             .DefaultValue = 0.0
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         xCol = New DataColumn("Reg_Max", System.Type.GetType("System.Double"))
         With xCol
@@ -331,7 +331,7 @@ Public Class ModelConfig
             .DefaultValue = 0.0
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         xCol = New DataColumn("Reg_Remark", System.Type.GetType("System.String"))
         With xCol
@@ -343,7 +343,7 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
 
         xCol = New DataColumn("Reg_Value", System.Type.GetType("System.String"))
@@ -356,16 +356,16 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         Dim xPK(1) As DataColumn
-        xPK(0) = xDataTypemapDT.Columns("Page_Name")
-        xPK(1) = xDataTypemapDT.Columns("Reg_Name")
-        xDataTypemapDT.PrimaryKey = xPK
-        Return xDataTypemapDT
+        xPK(0) = xTable.Columns("Page_Name")
+        xPK(1) = xTable.Columns("Reg_Name")
+        xTable.PrimaryKey = xPK
+        Return xTable
     End Function
     Public Function CreateTable_Reg_EnumValue() As DataTable
-        Dim xDataTypemapDT As New DataTable("Reg_EnumValue")
+        Dim xTable As New DataTable("Reg_EnumValue")
 
         Dim xCol As New DataColumn("PropName", System.Type.GetType("System.String"))
         With xCol
@@ -377,7 +377,7 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         xCol = New DataColumn("ValueName", System.Type.GetType("System.String"))
         With xCol
@@ -389,7 +389,7 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         xCol = New DataColumn("PropValue", System.Type.GetType("System.Int32"))
         With xCol
@@ -400,20 +400,20 @@ Public Class ModelConfig
             .DefaultValue = 0
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
 
         Dim xPK(1) As DataColumn
-        xPK(0) = xDataTypemapDT.Columns("PropName")
-        xPK(1) = xDataTypemapDT.Columns("ValueName")
-        xDataTypemapDT.PrimaryKey = xPK
-        Return xDataTypemapDT
+        xPK(0) = xTable.Columns("PropName")
+        xPK(1) = xTable.Columns("ValueName")
+        xTable.PrimaryKey = xPK
+        Return xTable
     End Function
     ''' <summary>
     ''' Register programming steps, grouped by PID.
     ''' </summary>
     Public Function CreateTable_Reg_Prog() As DataTable
-        Dim xDataTypemapDT As New DataTable("Reg_Prog")
+        Dim xTable As New DataTable("Reg_Prog")
 
         Dim xCol As New DataColumn("PID", System.Type.GetType("System.String"))
         With xCol
@@ -425,7 +425,7 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         xCol = New DataColumn("SeqNo", System.Type.GetType("System.Int16"))
         With xCol
@@ -436,7 +436,7 @@ Public Class ModelConfig
             .DefaultValue = 0S
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
 
         xCol = New DataColumn("CmdName", System.Type.GetType("System.String"))
@@ -449,7 +449,7 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
         xCol = New DataColumn("StartAddr", System.Type.GetType("System.Int32"))
         With xCol
             .AllowDBNull = False
@@ -459,7 +459,7 @@ Public Class ModelConfig
             .DefaultValue = 0
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
         xCol = New DataColumn("ByteLength", System.Type.GetType("System.Int16"))
         With xCol
             .AllowDBNull = True
@@ -469,7 +469,7 @@ Public Class ModelConfig
             .DefaultValue = 0S
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         xCol = New DataColumn("WriteValue", System.Type.GetType("System.String"))
         With xCol
@@ -481,7 +481,7 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         xCol = New DataColumn("Remark", System.Type.GetType("System.String"))
         With xCol
@@ -493,22 +493,22 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         ' The key is PID, CmdName and StartAddr. SeqNo is not part of it, so two steps may share a
         ' SeqNo, and GetRegProg orders them by StartAddr within it.
         Dim xPK(2) As DataColumn
-        xPK(0) = xDataTypemapDT.Columns("PID")
-        xPK(1) = xDataTypemapDT.Columns("CmdName")
-        xPK(2) = xDataTypemapDT.Columns("StartAddr")
-        xDataTypemapDT.PrimaryKey = xPK
-        Return xDataTypemapDT
+        xPK(0) = xTable.Columns("PID")
+        xPK(1) = xTable.Columns("CmdName")
+        xPK(2) = xTable.Columns("StartAddr")
+        xTable.PrimaryKey = xPK
+        Return xTable
     End Function
     ''' <summary>
     ''' Per-enum lookup table from numeric value to value name.
     ''' </summary>
     Public Function CreateTable_PropValue() As DataTable
-        Dim xDataTypemapDT As New DataTable("PropValue")
+        Dim xTable As New DataTable("PropValue")
 
         Dim xCol As New DataColumn("PropValue", System.Type.GetType("System.Int32"))
         With xCol
@@ -519,7 +519,7 @@ Public Class ModelConfig
             .DefaultValue = 0
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         xCol = New DataColumn("ValueName", System.Type.GetType("System.String"))
         With xCol
@@ -531,13 +531,13 @@ Public Class ModelConfig
             .DefaultValue = ""
             .ReadOnly = False
         End With
-        xDataTypemapDT.Columns.Add(xCol)
+        xTable.Columns.Add(xCol)
 
         ' Within one enum, each numeric value maps to one name.
         Dim xPK(0) As DataColumn
-        xPK(0) = xDataTypemapDT.Columns("PropValue")
-        xDataTypemapDT.PrimaryKey = xPK
-        Return xDataTypemapDT
+        xPK(0) = xTable.Columns("PropValue")
+        xTable.PrimaryKey = xPK
+        Return xTable
     End Function
     ''' <summary>
     ''' The fills run in order, and the first failure returns False. Tables already refilled keep

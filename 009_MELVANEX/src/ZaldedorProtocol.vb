@@ -38,9 +38,7 @@ Public Class ZaldedorProtocol
         Dim vStr As String = mStartFrameChar & StationNo.ToString("X2") & _
         enZaldedorProtocolFunction.RREG.ToString & StartAddr.ToString("X4") & _
         ByteLength.ToString("X4") & mEndOfFrameChar
-        Dim vByte() As Byte = System.Text.Encoding.ASCII.GetBytes(vStr)
-
-        Return vByte
+        Return System.Text.Encoding.ASCII.GetBytes(vStr)
     End Function
 
     Public Function EncodeWREG(ByVal xStationNo As Byte, _
@@ -88,9 +86,7 @@ Public Class ZaldedorProtocol
         '加上checksum及結尾字元
         vStr.Append(vCheckSum.ToString("X2") & mEndOfFrameChar)
 
-        Dim vByte() As Byte = System.Text.Encoding.ASCII.GetBytes(vStr.ToString)
-
-        Return vByte
+        Return System.Text.Encoding.ASCII.GetBytes(vStr.ToString)
     End Function
 
     Public Function Decode(ByVal xReceivedByte() As Byte) As Boolean
@@ -204,8 +200,6 @@ Public Class ZaldedorProtocol
             Return False
         End If
 
-        Dim vIsOK As Boolean = System.Text.Encoding.ASCII.GetString( _
-            xReceivedByte).StartsWith("REG>OK")
         ResponseResult = System.Text.Encoding.ASCII.GetString( _
             xReceivedByte, 4, 2)
         If ResponseResult <> "OK" Then

@@ -110,7 +110,7 @@ Public Class bcChannelUSB
             ' Get the amount of bytes in the buffer and clear them
             If mCOMPort.BytesToRead > 0 Then
                 ' Discards stale bytes so the reply is not mixed with earlier data.
-                Dim dummy = mCOMPort.ReadExisting()
+                mCOMPort.ReadExisting()
             End If
 
             ' send command
@@ -200,7 +200,7 @@ Public Class bcChannelUSB
         Try
             ' Get the amount of bytes in the buffer and clear them
             If mCOMPort.BytesToRead > 0 Then
-                Dim dummy = mCOMPort.ReadExisting()
+                mCOMPort.ReadExisting()
             End If
 
             ' send command
@@ -301,7 +301,7 @@ Public Class bcChannelUSB
 
         Try
             ' read the buffer if has dirty data
-            If mCOMPort.BytesToRead > 0 Then Dim d = mCOMPort.ReadExisting()
+            If mCOMPort.BytesToRead > 0 Then mCOMPort.ReadExisting()
 
             ' send command
             Dim transBytes() As Byte
@@ -311,8 +311,6 @@ Public Class bcChannelUSB
 
             ' Get time out
             Dim nTimeout = mCOMPort.ReadTimeout
-            Dim strEof As String
-            strEof = eof
             ' Read port until EOF or timeout
             While loopFlag = 0
                 ' wait for 50ms
@@ -331,7 +329,7 @@ Public Class bcChannelUSB
 
                     ' Searches the whole accumulated text, so a terminator split across two reads
                     ' is still found; an empty eof matches the first non-empty chunk.
-                    If (rcvTotal.Contains(strEof) = True) Then endflag = True
+                    If (rcvTotal.Contains(eof) = True) Then endflag = True
 
                     ' end of frame found
                     If (endflag = True) Then
@@ -403,7 +401,6 @@ Public Class bcChannelUSB
     End Function
 
     Public Sub DataReceviedHandler(ByVal sender As Object, ByVal e As SerialDataReceivedEventArgs)
-        Dim com As SerialPort = CType(sender, SerialPort)
 
 
     End Sub
@@ -413,7 +410,7 @@ Public Class bcChannelUSB
         If mCOMPort Is Nothing Then
         Else
             If mCOMPort.IsOpen = True AndAlso mCOMPort.BytesToRead > 0 Then
-                Dim d = mCOMPort.ReadExisting()
+                mCOMPort.ReadExisting()
             End If
         End If
 
