@@ -518,7 +518,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Checks that start 2 does not begin before stop 1 ends.
     ''' </summary>
-    Private Sub tmRecStart2_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStart2.Validated
+    Private Sub tmRecStart2_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStart2.Validated
         mSystem = BscSystemInfo.DataSource
 
         ' This runs on Validated, after the picker loses focus, not on each change. It checks
@@ -571,7 +571,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tmRecStart3_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStart3.Validated
+    Private Sub tmRecStart3_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStart3.Validated
         mSystem = BscSystemInfo.DataSource
 
         If (RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 3) Then
@@ -610,7 +610,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tmRecStart4_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStart4.Validated
+    Private Sub tmRecStart4_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStart4.Validated
         Dim mTimeStartThree As Integer = 0
         Dim mTimeStopThree As Integer = 0
         Dim mTimeStartFour As Integer = 0
@@ -648,7 +648,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tmRecStart5_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStart5.Validated
+    Private Sub tmRecStart5_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStart5.Validated
         mSystem = BscSystemInfo.DataSource
 
         If (RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 5) Then
@@ -686,7 +686,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tmRecStart6_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStart6.Validated
+    Private Sub tmRecStart6_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStart6.Validated
         Dim mTimeStartFive As Integer = 0
         Dim mTimeStopFive As Integer = 0
         Dim mTimeStartSix As Integer = 0
@@ -727,7 +727,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Checks that stop 2 does not come before start 2.
     ''' </summary>
-    Private Sub tmRecStop2_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStop2.Validated
+    Private Sub tmRecStop2_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStop2.Validated
         mSystem = BscSystemInfo.DataSource
 
         If (RecordMode.Text = "Multi-Interval") AndAlso (numTotalRec.Value >= 2) Then
@@ -770,7 +770,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tmRecStop3_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStop3.Validated
+    Private Sub tmRecStop3_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStop3.Validated
         mSystem = BscSystemInfo.DataSource
 
         If (RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 3) Then
@@ -809,7 +809,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tmRecStop4_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStop4.Validated
+    Private Sub tmRecStop4_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStop4.Validated
         mSystem = BscSystemInfo.DataSource
 
         If (RecordMode.Text = "Multi-Interval") AndAlso (numTotalRec.Value >= 4) Then
@@ -847,7 +847,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tmRecStop5_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStop5.Validated
+    Private Sub tmRecStop5_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStop5.Validated
         mSystem = BscSystemInfo.DataSource
 
         If (RecordMode.Text = "Multi-Interval") AndAlso (numTotalRec.Value >= 5) Then

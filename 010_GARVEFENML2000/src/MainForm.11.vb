@@ -8,7 +8,7 @@ Partial Public Class MainForm
     ''' field. Times are seconds since midnight, counted from tmRecStart1 as day start, so a
     ''' schedule may cross midnight and still count as one day.
     ''' </summary>
-    Private Sub tmRecStop6_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop6.Validated
+    Private Sub tmRecStop6_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop6.Validated
         mSystem = BscSystemInfo.DataSource
 
         If RecordMode.Text = "Multi-Interval" Then
@@ -59,7 +59,7 @@ Partial Public Class MainForm
     ''' Upload start 2 must not come before upload stop 1, measured in the same day that begins at
     ''' upload start 1. A bad value is pulled back to stop 1.
     ''' </summary>
-    Private Sub tmUplStart2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart2.Validated
+    Private Sub tmUplStart2_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart2.Validated
         mSystem = BscSystemInfo.DataSource
 
         If UploadMode.Text = "Multi-Interval" Then
@@ -97,7 +97,7 @@ Partial Public Class MainForm
     ''' Same rule as start 2: start 3 must not come before stop 2 within the day that begins at
     ''' upload start 1.
     ''' </summary>
-    Private Sub tmUplStart3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart3.Validated
+    Private Sub tmUplStart3_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart3.Validated
         mSystem = BscSystemInfo.DataSource
 
         If UploadMode.Text = "Multi-Interval" Then
@@ -130,7 +130,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Start 4 must not come before stop 3, on the clock that begins at upload start 1.
     ''' </summary>
-    Private Sub tmUplStart4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart4.Validated
+    Private Sub tmUplStart4_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart4.Validated
         mSystem = BscSystemInfo.DataSource
 
         If UploadMode.Text = "Multi-Interval" Then
@@ -163,7 +163,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Start 5 must not come before stop 4, on the clock that begins at upload start 1.
     ''' </summary>
-    Private Sub tmUplStart5_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart5.Validated
+    Private Sub tmUplStart5_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart5.Validated
         mSystem = BscSystemInfo.DataSource
 
         If UploadMode.Text = "Multi-Interval" Then
@@ -196,7 +196,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Start 6 must not come before stop 5, on the clock that begins at upload start 1.
     ''' </summary>
-    Private Sub tmUplStart6_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart6.Validated
+    Private Sub tmUplStart6_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart6.Validated
         mSystem = BscSystemInfo.DataSource
 
         If UploadMode.Text = "Multi-Interval" Then
@@ -230,7 +230,7 @@ Partial Public Class MainForm
     ''' A stop time is checked against the start of its own interval. Stop 2 must not come before
     ''' start 2. A bad value is reset to start 2, which gives a zero-length interval.
     ''' </summary>
-    Private Sub tmUplStop2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop2.Validated
+    Private Sub tmUplStop2_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop2.Validated
         mSystem = BscSystemInfo.DataSource
 
         If UploadMode.Text = "Multi-Interval" Then
@@ -263,7 +263,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Stop 3 must not come before start 3, on the clock that begins at upload start 1.
     ''' </summary>
-    Private Sub tmUplStop3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop3.Validated
+    Private Sub tmUplStop3_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop3.Validated
         mSystem = BscSystemInfo.DataSource
 
         If UploadMode.Text = "Multi-Interval" Then
@@ -296,7 +296,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Stop 4 must not come before start 4, on the clock that begins at upload start 1.
     ''' </summary>
-    Private Sub tmUplStop4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop4.Validated
+    Private Sub tmUplStop4_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop4.Validated
         mSystem = BscSystemInfo.DataSource
 
         If UploadMode.Text = "Multi-Interval" Then
@@ -329,7 +329,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Stop 5 must not come before start 5, on the clock that begins at upload start 1.
     ''' </summary>
-    Private Sub tmUplStop5_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop5.Validated
+    Private Sub tmUplStop5_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop5.Validated
         mSystem = BscSystemInfo.DataSource
 
         If UploadMode.Text = "Multi-Interval" Then
@@ -362,7 +362,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Stop 6 must not come before start 6, on the clock that begins at upload start 1.
     ''' </summary>
-    Private Sub tmUplStop6_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop6.Validated
+    Private Sub tmUplStop6_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop6.Validated
         mSystem = BscSystemInfo.DataSource
 
         If UploadMode.Text = "Multi-Interval" Then

@@ -140,7 +140,7 @@ Partial Public Class MainForm
     ''' This handler runs on Validated, so the chart updates when the start picker is validated, not
     ''' on each value change as for the stop picker.
     ''' </summary>
-    Private Sub tmRecStart1_ValueChanged(sender As Object, e As EventArgs) Handles tmRecStart1.Validated
+    Private Sub tmRecStart1_Validated(sender As Object, e As EventArgs) Handles tmRecStart1.Validated
         Dim bmp As New Bitmap(picBoxRec.Width, picBoxRec.Height)
         ' A fresh bitmap is built every time. The slots are painted after drawTableRec, so they
         ' lie on top of what it draws.

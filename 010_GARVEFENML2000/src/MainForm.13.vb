@@ -117,7 +117,7 @@ Partial Public Class MainForm
     ''' Opens the preset dialog modally, which blocks until it closes. mHwConfig and its PresetDisp
     ''' must already exist.
     ''' </summary>
-    Private Sub btnClrCnt_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnPsetCnt.Click
+    Private Sub btnPsetCnt_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnPsetCnt.Click
         mHwConfig.PresetDisp.ShowDialog()
     End Sub
 
