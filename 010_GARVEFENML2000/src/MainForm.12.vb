@@ -8,9 +8,8 @@ Partial Public Class MainForm
         ' The bitmap is put in the picture box first, so Graphics.FromImage below draws onto the
         ' same bitmap that is shown.
         picBoxRec.Image = bmp
-        Dim myFont As New Font("Microsoft Sans Sarif", 8, FontStyle.Regular)
         Dim myBrush As Brush() = {Brushes.LightGray, Brushes.Tan, Brushes.Wheat, Brushes.Gold, Brushes.LimeGreen, Brushes.DodgerBlue}
-        Dim mins As Boolean = False
+        Dim crossedMidnight As Boolean = False
         Dim recStartHour As Integer = tmRecStart1.Value.Hour + 1
         Dim recStartMin As Integer = tmRecStart1.Value.Minute
         Dim recStopHour As Integer = tmRecStop1.Value.Hour + 1
@@ -19,7 +18,7 @@ Partial Public Class MainForm
         Dim recStopHMS As Integer = recStopHour * 3600 + recStopMin * 60
         Dim recStartY As Integer = recStartHour * YHEIGH + recStartMin + 1
         Dim recHeight As Integer = 0
-        Dim recHeigh_ As Integer = 0
+        Dim recHeightNextDay As Integer = 0
         ' The per-slot control arrays may not be built yet; without them there is nothing to paint
         ' beyond what drawTableRec drew.
         If IsNothing(recStartTime) Then Exit Sub
@@ -33,11 +32,11 @@ Partial Public Class MainForm
             recStopHMS = recStopHour * 3600 + recStopMin * 60
             ' If the previous slot stops later than this one starts, the schedule has wrapped past
             ' midnight, so this slot and every later one belong to the following day.
-            If Not mins AndAlso k > 0 Then
+            If Not crossedMidnight AndAlso k > 0 Then
                 Dim prevHMS As Integer = recStopTime(k - 1).Value.Hour * 3600 + recStopTime(k - 1).Value.Minute * 60
                 If prevHMS > recStartHMS Then
                     'Ex. 1:00 AM to 5:00 PM next day
-                    mins = True
+                    crossedMidnight = True
                 End If
             End If
             ' Minutes become 5-minute steps (0 to 12), one pixel each within a 12-pixel hour row.
@@ -48,7 +47,7 @@ Partial Public Class MainForm
             ' clear the grid line. For example, 8:30 gives 9 * 12 + 6 + 1 = 115.
             recStartY = (recStartHour + 1) * YHEIGH + recStartMin + 1
             recHeight = 0
-            recHeigh_ = 0
+            recHeightNextDay = 0
             ' A start that is not on the hour first fills the rest of its hour, and whole hours
             ' are then counted from the next one. For example, 8:30 to 12:00 gives 6 + (12 - 9) *
             ' 12 + 0 = 42 pixels, which is 3.5 hours.
@@ -64,17 +63,17 @@ Partial Public Class MainForm
                 ' 16 * 12 = 192 pixels to midnight plus 96 pixels the next day.
                 If k = 0 Then   'Each Record not the same
                     recHeight += (24 - recStartHour) * YHEIGH   'Ex. 12:00 AM to 12:00 AM 
-                    recHeigh_ += recStopHour * YHEIGH + recStopMin
+                    recHeightNextDay += recStopHour * YHEIGH + recStopMin
                 End If
             ElseIf recStartHMS < recStopHMS Then
                 recHeight += (recStopHour - recStartHour) * YHEIGH  'Ex. 8:00 AM to 12:00 PM
                 recHeight += recStopMin
             Else
                 ' A stop earlier than the start crosses midnight, so the piece after midnight goes
-                ' in recHeigh_. For example, 21:00 to 5:00 gives 36 pixels from y = 265, then 60
+                ' in recHeightNextDay. For example, 21:00 to 5:00 gives 36 pixels from y = 265, then 60
                 ' pixels from the top of the next day.
                 recHeight += (24 - recStartHour) * YHEIGH  'Ex. 9:00 PM to 5:00 AM next day
-                recHeigh_ += recStopHour * YHEIGH + recStopMin
+                recHeightNextDay += recStopHour * YHEIGH + recStopMin
             End If
             ' A Graphics is created and disposed for each slot, so every slot is painted over the
             ' previous ones.
@@ -82,12 +81,12 @@ Partial Public Class MainForm
                 For m As Integer = 1 To 7
                     If chkRecWeeks(m - 1).Checked Then
                         'Ex. 8:00 PM to 10:00 AM next day
-                        If mins Then
+                        If crossedMidnight Then
                             ' Shifted slots move one column right. Column 7 has no right
                             ' neighbour, so it wraps to column 1.
                             If m = 7 Then
                                 ' Shifted slots still use recStartY and recHeight only. In this
-                                ' branch recHeigh_ is not drawn.
+                                ' branch recHeightNextDay is not drawn.
                                 gr.FillRectangle(myBrush(k), New Rectangle(XWIDTH + 1, recStartY, XWIDTH - 1, recHeight))
                                 If recHeight > 0 Then
                                     gr.DrawLine(Pens.Black, XWIDTH, recStartY - 1, XWIDTH * 2, recStartY - 1)
@@ -106,20 +105,20 @@ Partial Public Class MainForm
                                 gr.DrawLine(Pens.Black, m * XWIDTH, recStartY - 1, (m + 1) * XWIDTH, recStartY - 1)
                                 gr.DrawLine(Pens.Black, m * XWIDTH, recStartY + recHeight - 1, (m + 1) * XWIDTH, recStartY + recHeight - 1)
                             End If
-                            If recHeigh_ > 0 Then
+                            If recHeightNextDay > 0 Then
                                 ' The part after midnight starts at the top row (y = YHEIGH) of
                                 ' the next day's column, and column 7 again wraps to column 1.
                                 If m = 7 Then
-                                    gr.FillRectangle(myBrush(k), New Rectangle(XWIDTH + 1, YHEIGH + 1, XWIDTH - 1, recHeigh_))
-                                    If recHeigh_ > 0 Then
+                                    gr.FillRectangle(myBrush(k), New Rectangle(XWIDTH + 1, YHEIGH + 1, XWIDTH - 1, recHeightNextDay))
+                                    If recHeightNextDay > 0 Then
                                         gr.DrawLine(Pens.Black, XWIDTH, YHEIGH, XWIDTH * 2, YHEIGH)
-                                        gr.DrawLine(Pens.Black, XWIDTH, YHEIGH + recHeigh_, XWIDTH * 2, YHEIGH + recHeigh_)
+                                        gr.DrawLine(Pens.Black, XWIDTH, YHEIGH + recHeightNextDay, XWIDTH * 2, YHEIGH + recHeightNextDay)
                                     End If
                                 Else
-                                    gr.FillRectangle(myBrush(k), New Rectangle((m + 1) * XWIDTH + 1, YHEIGH + 1, XWIDTH - 1, recHeigh_))
-                                    If recHeigh_ > 0 Then
+                                    gr.FillRectangle(myBrush(k), New Rectangle((m + 1) * XWIDTH + 1, YHEIGH + 1, XWIDTH - 1, recHeightNextDay))
+                                    If recHeightNextDay > 0 Then
                                         gr.DrawLine(Pens.Black, (m + 1) * XWIDTH, YHEIGH, (m + 2) * XWIDTH, YHEIGH)
-                                        gr.DrawLine(Pens.Black, (m + 1) * XWIDTH, YHEIGH + recHeigh_, (m + 2) * XWIDTH, YHEIGH + recHeigh_)
+                                        gr.DrawLine(Pens.Black, (m + 1) * XWIDTH, YHEIGH + recHeightNextDay, (m + 2) * XWIDTH, YHEIGH + recHeightNextDay)
                                     End If
                                 End If
                             End If
@@ -130,9 +129,9 @@ Partial Public Class MainForm
             ' The image object is unchanged, so the box must be told to repaint to show the new
             ' fills.
             picBoxRec.Invalidate()
-            ' Once any slot crosses midnight, mins stays True for all later slots, and they are
+            ' Once any slot crosses midnight, crossedMidnight stays True for all later slots, and they are
             ' drawn one day to the right. It is never reset inside the loop.
-            If recStartHMS > recStopHMS Then mins = True
+            If recStartHMS > recStopHMS Then crossedMidnight = True
         Next
     End Sub
 
