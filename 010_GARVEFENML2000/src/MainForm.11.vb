@@ -785,7 +785,7 @@ Partial Public Class MainForm
                     If j = 0 Then
                         g.DrawRectangle(Pens.Black, CInt(j * XWIDTH), CInt(i * YHEIGH), CInt(XWIDTH), CInt(YHEIGH))
                         If i > 0 Then
-                            If i > YHEIGH Then
+                            If i > 12 Then
                                 g.FillRectangle(Brushes.LightCoral, titleCol)
                             Else
                                 g.FillRectangle(Brushes.SpringGreen, titleCol)

@@ -217,8 +217,7 @@ Partial Public Class MainForm
         ElseIf recInterval(ch).Text = "30 second" Then
             recAverage(ch).Items.AddRange(New Object() {1, 2, 3, 5, 6, 10, 15, 30})
         ElseIf recInterval(ch).Text = "1 minute" Then
-            ' YHEIGH supplies the divisor 12 of 60 here.
-            recAverage(ch).Items.AddRange(New Object() {1, 2, 3, 4, 5, 6, 10, YHEIGH, 15, 20, 30, 60})
+            recAverage(ch).Items.AddRange(New Object() {1, 2, 3, 4, 5, 6, 10, 12, 15, 20, 30, 60})
         ElseIf recInterval(ch).Text = "2 minute" Then
             recAverage(ch).Items.AddRange(New Object() {1, 2})
         ElseIf recInterval(ch).Text = "3 minute" Then
@@ -234,7 +233,7 @@ Partial Public Class MainForm
         ElseIf recInterval(ch).Text = "30 minute" Then
             recAverage(ch).Items.AddRange(New Object() {1, 2, 3, 5, 6, 10, 15, 30})
         ElseIf recInterval(ch).Text = "1 hour" Then
-            recAverage(ch).Items.AddRange(New Object() {1, 2, 3, 4, 5, 6, 10, YHEIGH, 15, 20, 30, 60})
+            recAverage(ch).Items.AddRange(New Object() {1, 2, 3, 4, 5, 6, 10, 12, 15, 20, 30, 60})
         End If
         ' Every list starts with 1, so "1" is a listed choice whenever the interval text matched.
         ' On an unmatched text it is set anyway, with an empty list.
@@ -296,7 +295,7 @@ Partial Public Class MainForm
         ElseIf cbxInterval.Text = "30 second" Then
             cbxAverage.Items.AddRange(New Object() {1, 2, 3, 5, 6, 10, 15, 30})
         ElseIf cbxInterval.Text = "1 minute" Then
-            cbxAverage.Items.AddRange(New Object() {1, 2, 3, 4, 5, 6, 10, YHEIGH, 15, 20, 30, 60})
+            cbxAverage.Items.AddRange(New Object() {1, 2, 3, 4, 5, 6, 10, 12, 15, 20, 30, 60})
         ElseIf cbxInterval.Text = "2 minute" Then
             cbxAverage.Items.AddRange(New Object() {1, 2})
         ElseIf cbxInterval.Text = "3 minute" Then
@@ -312,7 +311,7 @@ Partial Public Class MainForm
         ElseIf cbxInterval.Text = "30 minute" Then
             cbxAverage.Items.AddRange(New Object() {1, 2, 3, 5, 6, 10, 15, 30})
         ElseIf cbxInterval.Text = "1 hour" Then
-            cbxAverage.Items.AddRange(New Object() {1, 2, 3, 4, 5, 6, 10, YHEIGH, 15, 20, 30, 60})
+            cbxAverage.Items.AddRange(New Object() {1, 2, 3, 4, 5, 6, 10, 12, 15, 20, 30, 60})
         End If
         cbxAverage.Text = "1"
     End Sub

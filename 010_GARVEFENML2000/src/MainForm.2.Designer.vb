@@ -99,7 +99,7 @@ Partial Public Class MainForm
         Me.txtDi2Multiply.DataBindings.Add(New System.Windows.Forms.Binding("Text", Me.BscDigitalInfo2, "Multiply", True))
         Me.txtDi2Multiply.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(222, Byte))
         Me.txtDi2Multiply.Location = New System.Drawing.Point(93, 113)
-        Me.txtDi2Multiply.MaxLength = YHEIGH
+        Me.txtDi2Multiply.MaxLength = 12
         Me.txtDi2Multiply.Name = "txtDi2Multiply"
         Me.txtDi2Multiply.Size = New System.Drawing.Size(41, 20)
         Me.txtDi2Multiply.TabIndex = 255
@@ -285,7 +285,7 @@ Partial Public Class MainForm
         Me.chkAi2.Location = New System.Drawing.Point(16, 19)
         Me.chkAi2.Name = "chkAi2"
         Me.chkAi2.Size = New System.Drawing.Size(59, 17)
-        Me.chkAi2.TabIndex = YHEIGH
+        Me.chkAi2.TabIndex = 12
         Me.chkAi2.Text = "Enable"
         Me.chkAi2.UseVisualStyleBackColor = True
         '
@@ -405,7 +405,7 @@ Partial Public Class MainForm
         Me.gpbAi1Input.Location = New System.Drawing.Point(8, 88)
         Me.gpbAi1Input.Name = "gpbAi1Input"
         Me.gpbAi1Input.Size = New System.Drawing.Size(250, 243)
-        Me.gpbAi1Input.TabIndex = YHEIGH
+        Me.gpbAi1Input.TabIndex = 12
         Me.gpbAi1Input.TabStop = False
         Me.gpbAi1Input.Text = "AI1"
         '
@@ -462,7 +462,7 @@ Partial Public Class MainForm
         Me.cbxAiType1.Location = New System.Drawing.Point(59, 97)
         Me.cbxAiType1.Name = "cbxAiType1"
         Me.cbxAiType1.Size = New System.Drawing.Size(177, 21)
-        Me.cbxAiType1.TabIndex = YHEIGH
+        Me.cbxAiType1.TabIndex = 12
         '
         'chkAi1
         '
@@ -1280,7 +1280,7 @@ Partial Public Class MainForm
         Me.chkRec12.Location = New System.Drawing.Point(232, 16)
         Me.chkRec12.Name = "chkRec12"
         Me.chkRec12.Size = New System.Drawing.Size(53, 17)
-        Me.chkRec12.TabIndex = YHEIGH
+        Me.chkRec12.TabIndex = 12
         Me.chkRec12.Text = "12:00"
         Me.chkRec12.UseVisualStyleBackColor = True
         '
@@ -1347,7 +1347,7 @@ Partial Public Class MainForm
         'chkRec07
         '
         Me.chkRec07.AutoSize = True
-        Me.chkRec07.Location = New System.Drawing.Point(124, XWIDTH)
+        Me.chkRec07.Location = New System.Drawing.Point(124, 40)
         Me.chkRec07.Name = "chkRec07"
         Me.chkRec07.Size = New System.Drawing.Size(53, 17)
         Me.chkRec07.TabIndex = 7

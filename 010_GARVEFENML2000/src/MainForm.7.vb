@@ -60,7 +60,7 @@ Partial Public Class MainForm
         index = index + 1
 
         NumOffset = 26
-        bytDst(index) = YHEIGH
+        bytDst(index) = 12
 
         NumOffset = NumOffset + 1
 

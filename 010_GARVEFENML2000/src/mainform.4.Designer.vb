@@ -205,7 +205,7 @@ Partial Class MainForm
         Me.Label62.BackColor = System.Drawing.Color.Transparent
         Me.Label62.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(222, Byte))
         Me.Label62.ForeColor = System.Drawing.Color.Blue
-        Me.Label62.Location = New System.Drawing.Point(YHEIGH, 22)
+        Me.Label62.Location = New System.Drawing.Point(12, 22)
         Me.Label62.Name = "Label62"
         Me.Label62.Size = New System.Drawing.Size(76, 13)
         Me.Label62.TabIndex = 325
@@ -363,13 +363,13 @@ Partial Class MainForm
         Me.Label76.Location = New System.Drawing.Point(107, 17)
         Me.Label76.Name = "Label76"
         Me.Label76.Size = New System.Drawing.Size(48, 13)
-        Me.Label76.TabIndex = XWIDTH
+        Me.Label76.TabIndex = 40
         Me.Label76.Text = "Pressure"
         '
         'Label74
         '
         Me.Label74.AutoSize = True
-        Me.Label74.Location = New System.Drawing.Point(YHEIGH, XWIDTH)
+        Me.Label74.Location = New System.Drawing.Point(12, 40)
         Me.Label74.Name = "Label74"
         Me.Label74.Size = New System.Drawing.Size(29, 13)
         Me.Label74.TabIndex = 37
@@ -386,7 +386,7 @@ Partial Class MainForm
         'Label75
         '
         Me.Label75.AutoSize = True
-        Me.Label75.Location = New System.Drawing.Point(YHEIGH, 66)
+        Me.Label75.Location = New System.Drawing.Point(12, 66)
         Me.Label75.Name = "Label75"
         Me.Label75.Size = New System.Drawing.Size(32, 13)
         Me.Label75.TabIndex = 38
@@ -602,7 +602,7 @@ Partial Class MainForm
         Me.txtSpan5V.Name = "txtSpan5V"
         Me.txtSpan5V.ReadOnly = True
         Me.txtSpan5V.Size = New System.Drawing.Size(86, 20)
-        Me.txtSpan5V.TabIndex = XWIDTH
+        Me.txtSpan5V.TabIndex = 40
         '
         'txtZero5V
         '
@@ -666,7 +666,7 @@ Partial Class MainForm
         '
         'txtMinVal
         '
-        Me.txtMinVal.Location = New System.Drawing.Point(YHEIGH, 69)
+        Me.txtMinVal.Location = New System.Drawing.Point(12, 69)
         Me.txtMinVal.Name = "txtMinVal"
         Me.txtMinVal.ReadOnly = True
         Me.txtMinVal.Size = New System.Drawing.Size(71, 20)
@@ -696,7 +696,7 @@ Partial Class MainForm
         Me.grpVolt.Controls.Add(Me.btnRdMinVolt)
         Me.grpVolt.Controls.Add(Me.btnRdMaxVolt)
         Me.grpVolt.Controls.Add(Me.btnCalCurrRes)
-        Me.grpVolt.Location = New System.Drawing.Point(YHEIGH, 243)
+        Me.grpVolt.Location = New System.Drawing.Point(12, 243)
         Me.grpVolt.Name = "grpVolt"
         Me.grpVolt.Size = New System.Drawing.Size(472, 168)
         Me.grpVolt.TabIndex = 30
@@ -728,7 +728,7 @@ Partial Class MainForm
         Me.Label89.Location = New System.Drawing.Point(9, 117)
         Me.Label89.Name = "Label89"
         Me.Label89.Size = New System.Drawing.Size(153, 13)
-        Me.Label89.TabIndex = XWIDTH
+        Me.Label89.TabIndex = 40
         Me.Label89.Text = "Iexe = (Vmax - Vmin) / (400 - 0)"
         '
         'Label88
@@ -910,7 +910,7 @@ Partial Class MainForm
         Me.txtSpan1V.Name = "txtSpan1V"
         Me.txtSpan1V.ReadOnly = True
         Me.txtSpan1V.Size = New System.Drawing.Size(86, 20)
-        Me.txtSpan1V.TabIndex = YHEIGH
+        Me.txtSpan1V.TabIndex = 12
         '
         'cbxGain
         '
@@ -1261,7 +1261,7 @@ Partial Class MainForm
         'HelpToolStripMenuItem
         '
         Me.HelpToolStripMenuItem.Name = "HelpToolStripMenuItem"
-        Me.HelpToolStripMenuItem.Size = New System.Drawing.Size(XWIDTH, 20)
+        Me.HelpToolStripMenuItem.Size = New System.Drawing.Size(40, 20)
         Me.HelpToolStripMenuItem.Text = "Help"
         '
         'HelpToolStripMenuItem1
@@ -1320,7 +1320,7 @@ Partial Class MainForm
         'HelpToolStripMenuItem2
         '
         Me.HelpToolStripMenuItem2.Name = "HelpToolStripMenuItem2"
-        Me.HelpToolStripMenuItem2.Size = New System.Drawing.Size(XWIDTH, 20)
+        Me.HelpToolStripMenuItem2.Size = New System.Drawing.Size(40, 20)
         Me.HelpToolStripMenuItem2.Text = "Help"
         '
         'ViewHelpToolStripMenuItem
@@ -1379,7 +1379,7 @@ Partial Class MainForm
         'HelpToolStripMenuItem3
         '
         Me.HelpToolStripMenuItem3.Name = "HelpToolStripMenuItem3"
-        Me.HelpToolStripMenuItem3.Size = New System.Drawing.Size(XWIDTH, 20)
+        Me.HelpToolStripMenuItem3.Size = New System.Drawing.Size(40, 20)
         Me.HelpToolStripMenuItem3.Text = "Help"
         '
         'ViewHelpToolStripMenuItem1
