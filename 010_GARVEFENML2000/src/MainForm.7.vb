@@ -16,7 +16,6 @@ Partial Public Class MainForm
     ''' plus one type byte per checked channel, and the channel descriptors follow.
     ''' </summary>
     Private Function CreateHeaderWDA(ByRef bytDst() As Byte) As Integer
-        Dim Data(255) As Byte
         Dim index As Integer
         Dim Cnt As Integer
 
@@ -335,7 +334,6 @@ Partial Public Class MainForm
     Private Function SaveFileWDA(ByVal FileName As String, ByRef strResp As String, ByVal total As Integer) As Boolean
         Dim objFileStream As FileStream = Nothing
         Dim bytData(511) As Byte
-        Dim bytHeader(255) As Byte
         Dim bytSend() As Byte
         Dim sendLen As Integer
         Dim index As Integer
@@ -343,7 +341,6 @@ Partial Public Class MainForm
         Dim bytRead() As Byte
         Dim bytParam(3) As Byte
         Dim bytCnt As Integer = 0
-        Dim strFileName As String = FileName
         Dim recNum As Integer
         Dim recSize As Integer
         Dim strMsg As String = ""
@@ -400,7 +397,7 @@ Partial Public Class MainForm
             Dim accNumBytes As Integer = 0
 
             recNum = total
-            objFileStream = File.Open(strFileName, FileMode.Create)
+            objFileStream = File.Open(FileName, FileMode.Create)
             ' ReDim with upper bound numBytes makes numBytes + 1 bytes. Only the first numBytes
             ' are filled per record, and the same holds for bytSend with sizeByte.
             ReDim bytRead(0 To numBytes)
@@ -442,9 +439,7 @@ Partial Public Class MainForm
                     USBPort.COMPort.ReadExisting()
                 End If
 
-                Dim Command() As Byte
-                Command = bytSend
-                USBPort.COMPort.Write(Command, 0, Command.Length)
+                USBPort.COMPort.Write(bytSend, 0, bytSend.Length)
 
                 ReDim bytSend(sizeByte)
 
@@ -764,7 +759,6 @@ Partial Public Class MainForm
                 Me.Cursor = Cursors.WaitCursor
                 svRec.Filter = "Text Files ( *.txt )|*.txt"
                 If (svRec.ShowDialog() = DialogResult.OK) Then
-                    Dim bData(64) As Byte
                     Dim sr As StreamWriter
                     ' False overwrites an existing file instead of appending.
                     sr = My.Computer.FileSystem.OpenTextFileWriter(svRec.FileName, False)

@@ -16,7 +16,6 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub Export_Config_File()
         Dim Data() As Byte
-        Dim Data2() As Byte
         Dim ss As String
         Dim n As Integer
         Me.Cursor = Cursors.WaitCursor
@@ -31,7 +30,6 @@ Partial Public Class MainForm
             If svRec.ShowDialog = DialogResult.OK Then
 
                 ReDim Data(63)
-                ReDim Data2(63)
                 ' FileMode.Create truncates an existing file. A failure part-way therefore leaves
                 ' it holding only the blocks written so far.
                 fs = File.Open(svRec.FileName, FileMode.Create)

@@ -98,8 +98,7 @@ Partial Public Class MainForm
             If MessageBox.Show("Do you want to write serial number?", mSystem.Model_Name, MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then
                 Exit Sub
             Else
-                lAsData = txtWrSerial.Text
-                Buf = System.Text.Encoding.ASCII.GetBytes("#FFWSER" & lAsData & vbCr)
+                Buf = System.Text.Encoding.ASCII.GetBytes("#FFWSER" & txtWrSerial.Text & vbCr)
                 mHwConfig.CurrentChannel.ReceiveTimeout = 1000
                 If Not mHwConfig.CurrentChannel.SendMessage(Buf) Then
                     MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, mSystem.Model_Name)
