@@ -335,12 +335,12 @@ Partial Public Class MainForm
         Dim objFileStream As FileStream = Nothing
         Dim bytData(511) As Byte
         Dim bytSend() As Byte
-        Dim sendLen As Integer
+        Dim writeLen As Integer
         Dim index As Integer
         Dim strRead As String
         Dim bytRead() As Byte
         Dim bytParam(3) As Byte
-        Dim bytCnt As Integer = 0
+        Dim recCount As Integer = 0
         Dim recNum As Integer
         Dim recSize As Integer
         Dim strMsg As String = ""
@@ -401,8 +401,8 @@ Partial Public Class MainForm
             ' ReDim with upper bound numBytes makes numBytes + 1 bytes. Only the first numBytes
             ' are filled per record, and the same holds for bytSend with sizeByte.
             ReDim bytRead(0 To numBytes)
-            sendLen = CreateHeaderWDA(bytData)
-            objFileStream.Write(bytData, 0, sendLen)
+            writeLen = CreateHeaderWDA(bytData)
+            objFileStream.Write(bytData, 0, writeLen)
 
             Do
                 ' When recNum is at most 37268, one request asks for all total records. Above
@@ -468,21 +468,21 @@ Partial Public Class MainForm
                     System.Array.Clear(bytRead, 0, numBytes)
                     System.Array.ConstrainedCopy(bytSend, index, bytRead, 0, numBytes)
                     index = index + numBytes
-                    sendLen = RecordToFile(bytRead, bytData)
-                    objFileStream.Write(bytData, 0, sendLen)
+                    writeLen = RecordToFile(bytRead, bytData)
+                    objFileStream.Write(bytData, 0, writeLen)
                     System.Array.Clear(bytData, 0, bytData.Length)
                     sample_rec = sample_rec + 1
                     recNum = recNum - 1
                     recSize = recSize - 1
-                    bytCnt = bytCnt + 1
-                    ' bytCnt counts records across all requests. When it reaches total, the
+                    recCount = recCount + 1
+                    ' recCount counts records across all requests. When it reaches total, the
                     ' trailer goes after the last record and the file is closed here. This is the
                     ' only way out of the Do loop on success.
-                    If (bytCnt >= total) Then
-                        sendLen = CloseHeaderWDA(sample_rec, bytData)
-                        objFileStream.Write(bytData, 0, sendLen)
+                    If (recCount >= total) Then
+                        writeLen = CloseHeaderWDA(sample_rec, bytData)
+                        objFileStream.Write(bytData, 0, writeLen)
                         System.Array.Clear(bytData, 0, bytData.Length)
-                        sendLen = 0
+                        writeLen = 0
                         objFileStream.Close()
                         objFileStream = Nothing
                         Exit Do
