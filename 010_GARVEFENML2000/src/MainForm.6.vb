@@ -289,9 +289,9 @@ Partial Public Class MainForm
 
                 If svRec.ShowDialog() = DialogResult.OK Then
                     ' Passing False overwrites an existing file instead of appending to it.
-                    Dim objReader As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(svRec.FileName, False)
-                    objReader.Write(txtCmdResp.Text)
-                    objReader.Close()
+                    Dim objWriter As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(svRec.FileName, False)
+                    objWriter.Write(txtCmdResp.Text)
+                    objWriter.Close()
                     MessageBox.Show("Save file completely", mSystem.Model_Name)
                 End If
             Catch ex As System.Exception
@@ -540,9 +540,9 @@ Partial Public Class MainForm
             ' means the device rejected the index.
             byteVals = System.BitConverter.GetBytes(0)
 
-            Dim [sByte] As String = ConvByteToAscii(byteVals)
+            Dim hexText As String = ConvByteToAscii(byteVals)
 
-            Dim sndByte As Byte() = System.Text.Encoding.ASCII.GetBytes("#FFBINM" & [sByte] & vbCr)
+            Dim sndByte As Byte() = System.Text.Encoding.ASCII.GetBytes("#FFBINM" & hexText & vbCr)
             Dim sRespMsg As String
 
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
@@ -636,9 +636,9 @@ Partial Public Class MainForm
                     iReadTotal = iTotal
                 End If
 
-                [sByte] = iReadTotal.ToString("X4")
+                hexText = iReadTotal.ToString("X4")
 
-                sndByte = System.Text.Encoding.ASCII.GetBytes("#FFRRE2" & [sByte] & vbCr)
+                sndByte = System.Text.Encoding.ASCII.GetBytes("#FFRRE2" & hexText & vbCr)
                 mHwConfig.CurrentChannel.ReceiveTimeout = 1000
 
                 Dim nLength As Int32
