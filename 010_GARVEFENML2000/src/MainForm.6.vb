@@ -63,7 +63,7 @@ Partial Public Class MainForm
 
         Dim result As DialogResult
         result = MessageBox.Show(sPopup, mSystem.Model_Name, MessageBoxButtons.YesNo)
-        If result = vbNo Then
+        If result = DialogResult.No Then
             Exit Sub
         End If
 
@@ -282,7 +282,7 @@ Partial Public Class MainForm
         ' Saving is offered after both success and failure, and the full log text is written.
         result = MessageBox.Show(sPopup & "Do you want to save it?", mSystem.Model_Name, MessageBoxButtons.YesNo)
 
-        If result = vbYes Then
+        If result = DialogResult.Yes Then
             Try
                 Me.Cursor = Cursors.WaitCursor
                 svRec.Filter = "Text Files ( *.txt )|*.txt"

@@ -54,7 +54,7 @@ Public Class PresetForm
                     Array.Resize(mData, 1)
                     str = ConvByteToAscii(mData)
 
-                    ByteArray = System.Text.Encoding.ASCII.GetBytes("#FFRCNT" & str & ChrW(13))
+                    ByteArray = System.Text.Encoding.ASCII.GetBytes("#FFRCNT" & str & vbCr)
 
                     mHwConfig.CurrentChannel.ReceiveTimeout = 1000
                     If (mHwConfig.CurrentChannel.SendMessage(ByteArray) = False) Then
@@ -154,7 +154,7 @@ Public Class PresetForm
                 ' with 300 (0x12C) gives "#FFWCNT002C010000".
                 str &= ConvByteToAscii(mData)
 
-                ByteArray = System.Text.Encoding.ASCII.GetBytes("#FFWCNT" & str & ChrW(13))
+                ByteArray = System.Text.Encoding.ASCII.GetBytes("#FFWCNT" & str & vbCr)
                 mHwConfig.CurrentChannel.ReceiveTimeout = 1000
                 If (mHwConfig.CurrentChannel.SendMessage(ByteArray) = False) Then
                     MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
