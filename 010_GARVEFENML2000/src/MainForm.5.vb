@@ -645,7 +645,7 @@ Partial Public Class MainForm
         Dim mCmd As Byte()
         Dim responseData As Byte()
         Dim recvStr As String
-        Dim mPos As UInteger
+        Dim recordCount As UInteger
         ReDim mCmd(1)
 
         '////////////////////////////////////////////////////////////////////////////
@@ -689,9 +689,9 @@ Partial Public Class MainForm
             ' 5-character prefix is skipped, the next 16 are converted, and the first four
             ' resulting bytes give the count as a UInt32. A shorter reply makes Substring throw
             ' ArgumentOutOfRangeException.
-            mPos = BitConverter.ToUInt32(ConvValueAsciiToByte(recvStr.Substring(5, 16), 16), 0)
+            recordCount = BitConverter.ToUInt32(ConvValueAsciiToByte(recvStr.Substring(5, 16), 16), 0)
             ' A count of zero goes straight to the write without asking.
-            If mPos > 0 Then
+            If recordCount > 0 Then
                 Dim result As DialogResult
                 result = MessageBox.Show("There are some records in this module." & vbCr &
                                              "They will be cleared before writing the new config." & vbCr &
@@ -704,7 +704,7 @@ Partial Public Class MainForm
                 If result = Windows.Forms.DialogResult.Yes Then
                     ' CInt throws OverflowException for counts above Integer.MaxValue. Save_File
                     ' signals success only through its text containing Successfully.
-                    recvStr = Save_File(CInt(mPos))
+                    recvStr = Save_File(CInt(recordCount))
                     If recvStr.Contains("Successfully") = False Then
                         MessageBox.Show("Save records is error.")
                         Exit Sub
