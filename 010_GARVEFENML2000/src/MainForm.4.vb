@@ -115,20 +115,20 @@ Partial Public Class MainForm
             ctrIndex = ctrIndex + 1
         Next
         'Record Hour Day
-        Dim ctrIndex32 As UInt16 = 0
+        Dim hourIndex As UInt16 = 0
         Dim CtrlhourToShow As UInt32
         CtrlhourToShow = mRecordCtrl.Record_Hour_Day
         For Each hour As CheckBox In chkRecHours
             ' Same bit layout as the day mask, held in 32 bits to fit one bit per hour checkbox.
-            hour.Checked = (((CtrlhourToShow >> ctrIndex32) And &H1) <> 0)
-            ctrIndex32 = ctrIndex32 + 1
+            hour.Checked = (((CtrlhourToShow >> hourIndex) And &H1) <> 0)
+            hourIndex = hourIndex + 1
         Next
         'Upload Hour Day
-        ctrIndex32 = 0
+        hourIndex = 0
         Dim UpLhourToShow As UInt32 = mUploadCtrl.Upload_Hour_Day
         For Each hour As CheckBox In chkUplHours
-            hour.Checked = (((UpLhourToShow >> ctrIndex32) And &H1) <> 0)
-            ctrIndex32 = ctrIndex32 + 1
+            hour.Checked = (((UpLhourToShow >> hourIndex) And &H1) <> 0)
+            hourIndex = hourIndex + 1
         Next
         ' RecordMode has indexes 0 to 3, and a larger SelectedIndex throws
         ' ArgumentOutOfRangeException. Out-of-range stored modes are shown as mode 3.
@@ -263,39 +263,39 @@ Partial Public Class MainForm
         mUploadCtrl.Upload_Mode = UploadMode.SelectedIndex
         'Record Day Week
         Dim ctrIndex As UInt16 = 0
-        Dim CtrlWdayToShow As UInt16 = 0
+        Dim dayMask As UInt16 = 0
 
         For Each wday As CheckBox In chkRecWeeks
             If wday.Checked Then
                 ' Each box adds a distinct bit, so the sum equals a bitwise OR. For example,
                 ' checking the first and third boxes gives 1 + 4 = 5.
-                CtrlWdayToShow = CtrlWdayToShow + (1 << ctrIndex)
+                dayMask = dayMask + (1 << ctrIndex)
             End If
             ctrIndex = ctrIndex + 1
         Next
-        mRecordCtrl.Record_Day_Week = CtrlWdayToShow
+        mRecordCtrl.Record_Day_Week = dayMask
         'Upload Day Week
         ctrIndex = 0
-        CtrlWdayToShow = 0
+        dayMask = 0
         For Each wday As CheckBox In chkUplWeeks
             If wday.Checked Then
-                CtrlWdayToShow = CtrlWdayToShow + (1 << ctrIndex)
+                dayMask = dayMask + (1 << ctrIndex)
             End If
             ctrIndex = ctrIndex + 1
         Next
-        mUploadCtrl.Upload_Day_Week = CtrlWdayToShow
+        mUploadCtrl.Upload_Day_Week = dayMask
         'Record Hour Day
-        Dim ctrIndex32 As UInt16 = 0
-        Dim CtrlhourToShow As UInt32 = 0
+        Dim hourIndex As UInt16 = 0
+        Dim hourMask As UInt32 = 0
         For Each hour As CheckBox In chkRecHours
             If hour.Checked Then
                 ' Rebuilds the hour mask in chkRecHours order, which must match the order used
                 ' when loading.
-                CtrlhourToShow = CtrlhourToShow + (1 << ctrIndex32)
+                hourMask = hourMask + (1 << hourIndex)
             End If
-            ctrIndex32 = ctrIndex32 + 1
+            hourIndex = hourIndex + 1
         Next
-        mRecordCtrl.Record_Hour_Day = CtrlhourToShow
+        mRecordCtrl.Record_Hour_Day = hourMask
         If fullMode.SelectedIndex = 0 Then
             mRecordCtrl.Roll_Over = 0
         Else
@@ -307,15 +307,15 @@ Partial Public Class MainForm
         ' InvalidCastException.
         mRecordCtrl.Average = cbxAverage.Text
         'Upload Hour Day
-        ctrIndex32 = 0
-        CtrlhourToShow = 0
+        hourIndex = 0
+        hourMask = 0
         For Each hour As CheckBox In chkUplHours
             If hour.Checked Then
-                CtrlhourToShow = CtrlhourToShow + (1 << ctrIndex32)
+                hourMask = hourMask + (1 << hourIndex)
             End If
-            ctrIndex32 = ctrIndex32 + 1
+            hourIndex = hourIndex + 1
         Next
-        mUploadCtrl.Upload_Hour_Day = CtrlhourToShow
+        mUploadCtrl.Upload_Hour_Day = hourMask
 
         BscRecordCtrl.DataSource = mRecordCtrl
         BscUploadCtrl.DataSource = mUploadCtrl
@@ -618,10 +618,10 @@ Partial Public Class MainForm
             picBoxRec.Visible = True
             ' The bitmap is sized to the picture box, and the intervals are drawn over the grid,
             ' so the grid must be drawn first.
-            Dim scale As Bitmap = New Bitmap(picBoxRec.Width, picBoxRec.Height)
-            drawTableRec(scale)
+            Dim chartBmp As Bitmap = New Bitmap(picBoxRec.Width, picBoxRec.Height)
+            drawTableRec(chartBmp)
             ' Draw the ITV
-            brushItvRec(scale)
+            brushItvRec(chartBmp)
 
             grpDayWeek.Visible = True
             gpbDi2Input.Enabled = True
