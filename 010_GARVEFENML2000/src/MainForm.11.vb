@@ -762,28 +762,28 @@ Partial Public Class MainForm
         ' bitmap. The white fill clears it.
         Using g As Drawing.Graphics = Drawing.Graphics.FromImage(picBoxRec.Image)
             'Draw Base Table
-            g.FillRectangle(Brushes.White, New Rectangle(0, 0, CInt(picBoxRec.Width - 1), CInt(picBoxRec.Height - 1)))
+            g.FillRectangle(Brushes.White, New Rectangle(0, 0, picBoxRec.Width - 1, picBoxRec.Height - 1))
 
             For i As Integer = 0 To 24      'row
                 For j As Integer = 0 To 7     'col
-                    Dim titleCol As New Rectangle(CInt(j * XWIDTH) + 1, CInt(i * YHEIGH) + 1, CInt(XWIDTH - 2), CInt(YHEIGH - 2))
+                    Dim titleCol As New Rectangle(j * XWIDTH + 1, i * YHEIGH + 1, XWIDTH - 2, YHEIGH - 2)
                     'Header
                     If i = 0 Then
-                        g.DrawRectangle(Pens.Black, CInt(j * XWIDTH), CInt(i * YHEIGH), CInt(XWIDTH), CInt(YHEIGH))
+                        g.DrawRectangle(Pens.Black, j * XWIDTH, i * YHEIGH, XWIDTH, YHEIGH)
                         If j > 0 Then
                             g.FillRectangle(colors(j - 1), titleCol)
                             ' The Fri label is nudged 3 pixels further right than the other day
                             ' names.
                             If j = 6 Then
-                                g.DrawString(DOW(j - 1), font, Brushes.Black, CInt(j * XWIDTH + 7 + 3), 0)
+                                g.DrawString(DOW(j - 1), font, Brushes.Black, j * XWIDTH + 7 + 3, 0)
                             Else
-                                g.DrawString(DOW(j - 1), font, Brushes.Black, CInt(j * XWIDTH + 7), 0)
+                                g.DrawString(DOW(j - 1), font, Brushes.Black, j * XWIDTH + 7, 0)
                             End If
                         End If
                     End If
 
                     If j = 0 Then
-                        g.DrawRectangle(Pens.Black, CInt(j * XWIDTH), CInt(i * YHEIGH), CInt(XWIDTH), CInt(YHEIGH))
+                        g.DrawRectangle(Pens.Black, j * XWIDTH, i * YHEIGH, XWIDTH, YHEIGH)
                         If i > 0 Then
                             If i > 12 Then
                                 g.FillRectangle(Brushes.LightCoral, titleCol)
@@ -791,7 +791,7 @@ Partial Public Class MainForm
                                 g.FillRectangle(Brushes.SpringGreen, titleCol)
                             End If
                             ' Row i shows hour i - 1, because row 0 is the header.
-                            g.DrawString((i - 1).ToString("00") & ":00", font, Brushes.Black, 3, CInt(i * YHEIGH + 0))
+                            g.DrawString((i - 1).ToString("00") & ":00", font, Brushes.Black, 3, i * YHEIGH + 0)
                         End If
                     End If
 
@@ -799,10 +799,10 @@ Partial Public Class MainForm
                     If j > 0 And i > 0 Then
                         ' Each day cell gets a black right edge and a khaki bottom line. Only the
                         ' last hour row, 24, gets a black bottom edge to close the grid.
-                        g.DrawLine(Pens.Black, CInt((j + 1) * XWIDTH), CInt(i * YHEIGH), CInt((j + 1) * XWIDTH), CInt((i + 1) * YHEIGH))
-                        g.DrawLine(Pens.Khaki, CInt(j * XWIDTH), CInt((i + 1) * YHEIGH), CInt((j + 1) * XWIDTH), CInt((i + 1) * YHEIGH))
+                        g.DrawLine(Pens.Black, (j + 1) * XWIDTH, i * YHEIGH, (j + 1) * XWIDTH, (i + 1) * YHEIGH)
+                        g.DrawLine(Pens.Khaki, j * XWIDTH, (i + 1) * YHEIGH, (j + 1) * XWIDTH, (i + 1) * YHEIGH)
                         If i = 24 Then
-                            g.DrawLine(Pens.Black, CInt(j * XWIDTH), CInt((i + 1) * YHEIGH), CInt((j + 1) * XWIDTH), CInt((i + 1) * YHEIGH))
+                            g.DrawLine(Pens.Black, j * XWIDTH, (i + 1) * YHEIGH, (j + 1) * XWIDTH, (i + 1) * YHEIGH)
                         End If
                     End If
                 Next
