@@ -4,6 +4,6 @@
 ''' getComboAiType map them.
 ''' </summary>
 Friend Enum EPhysicalStype
-    AI_VOLTAGE = 60
-    AI_LOGGER = 43
+    AI_CURRENT_MA = 60
+    AI_VOLTAGE_0_5V = 43
 End Enum

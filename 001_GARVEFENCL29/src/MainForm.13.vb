@@ -319,9 +319,9 @@ Partial Public Class MainForm
         Dim type As Byte = 0
         ' With no selection (index -1) this returns 0, and 0 is then written as "00".
         If cbxAiType.SelectedIndex = 0 Then
-            type = 60
+            type = EPhysicalStype.AI_CURRENT_MA
         ElseIf cbxAiType.SelectedIndex = 1 Then
-            type = 43
+            type = EPhysicalStype.AI_VOLTAGE_0_5V
         ElseIf cbxAiType.SelectedIndex = 2 Then
             type = 47
         End If

@@ -67,7 +67,7 @@ Partial Class MainForm
                 .Minimum_Output = Convert.ToSingle(txtAiMinScls(AioCount).Text)
                 ' Only these two types set the input range (60 gives 4..20, 47 gives 0..10). Any
                 ' other type keeps whatever Maximum_Input and Minimum_Input already hold.
-                If .Type = 60 Then
+                If .Type = EPhysicalStype.AI_CURRENT_MA Then
                     .Maximum_Input = 20
                     .Minimum_Input = 4
                 ElseIf .Type = 47 Then

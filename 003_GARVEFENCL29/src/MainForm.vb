@@ -235,9 +235,9 @@ Partial Public Class MainForm
             txtSpanPresur.Text = CType(BscAiCalInfo.DataSource, bcAICalInfo).Span1_4.ToString
 
             'ai type configuration
-            If CType(bdAnalogs(0).DataSource, bcAnalogInfo).Type = EPhysicalStype.AI_VOLTAGE Then
+            If CType(bdAnalogs(0).DataSource, bcAnalogInfo).Type = EPhysicalStype.AI_CURRENT_MA Then
                 cbxAiType.SelectedIndex = 0
-            ElseIf CType(bdAnalogs(0).DataSource, bcAnalogInfo).Type = EPhysicalStype.AI_LOGGER Then
+            ElseIf CType(bdAnalogs(0).DataSource, bcAnalogInfo).Type = EPhysicalStype.AI_VOLTAGE_0_5V Then
                 cbxAiType.SelectedIndex = 1
             End If
 
