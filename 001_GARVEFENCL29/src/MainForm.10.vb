@@ -494,7 +494,7 @@ Partial Public Class MainForm
     End Sub
 
     'Time start
-    Private Sub tmRecStart2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart2.Validated
+    Private Sub tmRecStart2_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart2.Validated
         ' Runs on Validated, when focus leaves the picker. It acts only in Multi-Interval mode and
         ' only when numTotalRec includes interval 2.
         If RecordMode.Text <> "Multi-Interval" Then
@@ -544,7 +544,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same check for start3 against stop2; it needs numTotalRec of at least 3.
     ''' </summary>
-    Private Sub tmRecStart3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart3.Validated
+    Private Sub tmRecStart3_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart3.Validated
         If RecordMode.Text <> "Multi-Interval" Then
             Exit Sub
         End If
@@ -582,7 +582,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same check for start4 against stop3; it needs numTotalRec of at least 4.
     ''' </summary>
-    Private Sub tmRecStart4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart4.Validated
+    Private Sub tmRecStart4_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart4.Validated
         If RecordMode.Text <> "Multi-Interval" Then
             Exit Sub
         End If
@@ -620,7 +620,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same check for start5 against stop4; it needs numTotalRec of at least 5.
     ''' </summary>
-    Private Sub tmRecStart5_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart5.Validated
+    Private Sub tmRecStart5_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart5.Validated
         If RecordMode.Text <> "Multi-Interval" Then
             Exit Sub
         End If
@@ -658,7 +658,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same check for start6 against stop5; it needs numTotalRec of at least 6.
     ''' </summary>
-    Private Sub tmRecStart6_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart6.Validated
+    Private Sub tmRecStart6_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart6.Validated
         If RecordMode.Text <> "Multi-Interval" Then
             Exit Sub
         End If
@@ -695,7 +695,7 @@ Partial Public Class MainForm
     End Sub
 
     'Time stop
-    Private Sub tmRecStop2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop2.Validated
+    Private Sub tmRecStop2_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop2.Validated
         ' Stop2 is checked against start2, so interval 2 cannot end before it starts. It uses the
         ' same wrap from start1.
         If RecordMode.Text <> "Multi-Interval" Then

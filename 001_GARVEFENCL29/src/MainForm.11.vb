@@ -20,7 +20,7 @@ Partial Public Class MainForm
     ''' assignment below does not re-enter this handler. It checks that slot 3's recording stop does
     ''' not fall before its start on the day that begins at slot 1's start.
     ''' </summary>
-    Private Sub tmRecStop3_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStop3.Validated
+    Private Sub tmRecStop3_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStop3.Validated
         ' The order check applies only in this mode; in any other mode the stop time is neither
         ' checked nor redrawn here.
         If RecordMode.Text = "Multi-Interval" Then
@@ -92,7 +92,7 @@ Partial Public Class MainForm
     ''' Same check and redraw as slot 3, for slot 4, skipped unless at least four recording slots
     ''' are in use.
     ''' </summary>
-    Private Sub tmRecStop4_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStop4.Validated
+    Private Sub tmRecStop4_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStop4.Validated
         If RecordMode.Text = "Multi-Interval" Then
             If numTotalRec.Value < 4 Then Return
 
@@ -141,7 +141,7 @@ Partial Public Class MainForm
     ''' Same check and redraw as slot 3, for slot 5, skipped unless at least five recording slots
     ''' are in use.
     ''' </summary>
-    Private Sub tmRecStop5_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStop5.Validated
+    Private Sub tmRecStop5_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStop5.Validated
         If RecordMode.Text = "Multi-Interval" Then
             If numTotalRec.Value < 5 Then Return
 
@@ -190,7 +190,7 @@ Partial Public Class MainForm
     ''' Same check and redraw as slot 3, for slot 6, skipped unless at least six recording slots are
     ''' in use.
     ''' </summary>
-    Private Sub tmRecStop6_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStop6.Validated
+    Private Sub tmRecStop6_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStop6.Validated
         If RecordMode.Text = "Multi-Interval" Then
             If numTotalRec.Value < 6 Then Return
 
@@ -239,7 +239,7 @@ Partial Public Class MainForm
     ''' Checks that upload slot 2 does not start before upload slot 1 stops, both measured from slot
     ''' 1's start on one rotated day. Unlike the recording checks, no chart is redrawn.
     ''' </summary>
-    Private Sub tmUplStart2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart2.Validated
+    Private Sub tmUplStart2_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart2.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 2 Then Return
 
@@ -293,7 +293,7 @@ Partial Public Class MainForm
     ''' Same check as upload slot 2: slot 3's start against slot 2's stop, skipped unless at least
     ''' three upload slots are in use.
     ''' </summary>
-    Private Sub tmUplStart3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart3.Validated
+    Private Sub tmUplStart3_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart3.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 3 Then Return
 
@@ -337,7 +337,7 @@ Partial Public Class MainForm
     ''' Same check: slot 4's start against slot 3's stop, skipped unless at least four upload slots
     ''' are in use.
     ''' </summary>
-    Private Sub tmUplStart4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart4.Validated
+    Private Sub tmUplStart4_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart4.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 4 Then Return
 
@@ -381,7 +381,7 @@ Partial Public Class MainForm
     ''' Same check: slot 5's start against slot 4's stop, skipped unless at least five upload slots
     ''' are in use.
     ''' </summary>
-    Private Sub tmUplStart5_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart5.Validated
+    Private Sub tmUplStart5_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart5.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 5 Then Return
 
@@ -425,7 +425,7 @@ Partial Public Class MainForm
     ''' Same check: slot 6's start against slot 5's stop, skipped unless at least six upload slots
     ''' are in use.
     ''' </summary>
-    Private Sub tmUplStart6_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart6.Validated
+    Private Sub tmUplStart6_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart6.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 6 Then Return
 
@@ -469,7 +469,7 @@ Partial Public Class MainForm
     ''' Checks that upload slot 2 stops no earlier than it starts, on the day rotated to upload slot
     ''' 1's start. This is the same rule as the recording stop check, without the redraw.
     ''' </summary>
-    Private Sub tmUplStop2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop2.Validated
+    Private Sub tmUplStop2_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop2.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 2 Then Return
 
@@ -513,7 +513,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same stop check for upload slot 3, skipped unless at least three upload slots are in use.
     ''' </summary>
-    Private Sub tmUplStop3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop3.Validated
+    Private Sub tmUplStop3_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop3.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 3 Then Return
 
@@ -556,7 +556,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same stop check for upload slot 4, skipped unless at least four upload slots are in use.
     ''' </summary>
-    Private Sub tmUplStop4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop4.Validated
+    Private Sub tmUplStop4_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop4.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 4 Then Return
 
@@ -599,7 +599,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same stop check for upload slot 5, skipped unless at least five upload slots are in use.
     ''' </summary>
-    Private Sub tmUplStop5_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop5.Validated
+    Private Sub tmUplStop5_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop5.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 5 Then Return
 
@@ -642,7 +642,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same stop check for upload slot 6, skipped unless at least six upload slots are in use.
     ''' </summary>
-    Private Sub tmUplStop6_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop6.Validated
+    Private Sub tmUplStop6_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop6.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 6 Then Return
 

@@ -734,7 +734,7 @@ Partial Public Class MainForm
     ''' Redraws on Validated, i.e. when focus leaves the control, while the stop picker redraws on
     ''' every value change.
     ''' </summary>
-    Private Sub tmRecStart1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart1.Validated
+    Private Sub tmRecStart1_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart1.Validated
         ' draw table record
         Dim bmp As New Bitmap(picBoxRec.Width, picBoxRec.Height)
         drawTableRec(bmp)
