@@ -90,15 +90,14 @@ Public Class ModemForm
     ''' The whole exchange runs synchronously on the UI thread. Each status read can block for up to
     ''' 20 s.
     ''' </summary>
-    Private Sub btnSetupModem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartCmd.Click
-        Dim fwinfo As String
-        Dim modem_on As Boolean
+    Private Sub btnStartCmd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartCmd.Click
+        Dim confirmText As String
+        Dim jobCompleted As Boolean
         Dim sendBuf As Byte()
         Dim recBuf As Byte()
         Dim txt As String
         Dim status As String
         Dim i As Integer
-        Dim writerBuf As Byte()
 
         txtCmdResp.Text = ""
 
@@ -118,29 +117,27 @@ Public Class ModemForm
         End If
 
         ' Send command to setup modem
-        fwinfo = ""
+        confirmText = ""
         ' The command is matched with Contains on the combo text, so typed text that contains one
         ' of these phrases also matches. Any other text returns silently.
         If cbxCommand.Text.Contains("Synchronize current time") Then
-            fwinfo = "Do you want to synchronize time?"
+            confirmText = "Do you want to synchronize time?"
         ElseIf cbxCommand.Text.Contains("Download config file from server") Then
-            fwinfo = "Do you want to download config file?"
+            confirmText = "Do you want to download config file?"
         ElseIf cbxCommand.Text.Contains("Upload config file to server") Then
-            fwinfo = "Do you want to upload config file?"
+            confirmText = "Do you want to upload config file?"
         ElseIf cbxCommand.Text.Contains("Upload log file to server") Then
-            fwinfo = "Do you want to upload log file?"
+            confirmText = "Do you want to upload log file?"
         ElseIf cbxCommand.Text.Contains("Set up modem") Then
-            fwinfo = "Do you want to set up modem?"
+            confirmText = "Do you want to set up modem?"
         Else
             Exit Sub
         End If
 
-        If MessageBox.Show(fwinfo, "Utility", MessageBoxButtons.YesNo) = DialogResult.No Then
+        If MessageBox.Show(confirmText, "Utility", MessageBoxButtons.YesNo) = DialogResult.No Then
             Exit Sub
         End If
 
-        Dim sendAddr As Byte() = {&H0, &H0}
-        sendBuf = sendAddr
         ' Each command is a 7-character ASCII code ending in a carriage return.
         If cbxCommand.Text.Contains("Synchronize current time") Then
             sendBuf = System.Text.Encoding.ASCII.GetBytes("#FFSNTM" & Chr(13))
@@ -175,7 +172,7 @@ Public Class ModemForm
             Return
         End If
 
-        modem_on = False
+        jobCompleted = False
         ' Get picture box status
         picModem.Image = My.Resources.Arrow
         i = 0
@@ -269,32 +266,32 @@ Public Class ModemForm
 
                 ElseIf status.Contains("SYNCHRONIZE TIME COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    ' modem_on means the final stage succeeded. Any completion message sets it.
-                    modem_on = True
+                    ' jobCompleted means the final stage succeeded. Any completion message sets it.
+                    jobCompleted = True
 
                 ElseIf status.Contains("CREATE DEVICE COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    modem_on = True
+                    jobCompleted = True
 
                 ElseIf status.Contains("EDIT DEVICE COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    modem_on = True
+                    jobCompleted = True
 
                 ElseIf status.Contains("RECORDS COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    modem_on = True
+                    jobCompleted = True
 
                 ElseIf status.Contains("DOWNLOAD CONFIG COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    modem_on = True
+                    jobCompleted = True
 
                 ElseIf status.Contains("UPLOAD CONFIG COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    modem_on = True
+                    jobCompleted = True
 
                 ElseIf status.Contains("UPLOAD LOGFILE COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    modem_on = True
+                    jobCompleted = True
 
                 ElseIf status.Contains("NO DATA FROM SERVER") Then
                     picStUp.Image = My.Resources._Error
@@ -373,25 +370,25 @@ Public Class ModemForm
         ' "Set up modem" has no summary, so txt stays empty and only the save question is shown.
         txt = ""
         If cbxCommand.Text.Contains("Synchronize current time") Then
-            If modem_on Then
+            If jobCompleted Then
                 txt = "Synchronize time completely. "
             Else
                 txt = "Synchronize time fail. "
             End If
         ElseIf cbxCommand.Text.Contains("Download config file from server") Then
-            If modem_on Then
+            If jobCompleted Then
                 txt = "Download config file completely. "
             Else
                 txt = "Download config file fail. "
             End If
         ElseIf cbxCommand.Text.Contains("Upload config file to server") Then
-            If modem_on Then
+            If jobCompleted Then
                 txt = "Upload config file completely. "
             Else
                 txt = "Upload config file fail. "
             End If
         ElseIf cbxCommand.Text.Contains("Upload log file to server") Then
-            If modem_on Then
+            If jobCompleted Then
                 txt = "Upload log file completely. "
             Else
                 txt = "Upload log file fail. "
@@ -403,7 +400,6 @@ Public Class ModemForm
                 Cursor = Cursors.WaitCursor
                 svRec.Filter = "Text Files ( *.txt )|*.txt"
                 If svRec.ShowDialog() = DialogResult.OK Then
-                    ReDim writerBuf(64)
                     ' False overwrites an existing file with the full response log.
                     Dim objWriter As System.IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(svRec.FileName, False)
                     objWriter.Write(txtCmdResp.Text)
