@@ -565,11 +565,11 @@ Partial Public Class MainForm
         Dim str As String
         Dim sendBytes As Byte()
 
-        Dim strFromat As String
+        Dim strLine As String
 
         ' This is the byte size of each downloaded record, so a gMax_Rec_Size of 48 gives 51. The
         ' first 7 bytes are the timestamp decoded below.
-        __RecSize = gMax_Rec_Size - 4 + 7
+        mDownloadRecordSize = gMax_Rec_Size - 4 + 7
         fstr = Nothing
         Try
             ReDim fbuf(255)
@@ -599,47 +599,47 @@ Partial Public Class MainForm
 
             ' The header columns must use the same checkbox tests and order as the record fields
             ' below, or values land under the wrong names.
-            strFromat = "DATE,TIME"
+            strLine = "DATE,TIME"
             For idx As Integer = 0 To 3 Step 1
                 If (chkAiCtrls(idx).Checked = True) Then
-                    strFromat &= "," + txtAiNames(idx).Text
+                    strLine &= "," + txtAiNames(idx).Text
                 End If
             Next
             For idx As Integer = 0 To 1 Step 1
                 If (chkDiCtrls(idx).Checked = True) Then
-                    strFromat &= "," + txtDiNames(idx).Text
+                    strLine &= "," + txtDiNames(idx).Text
                 End If
             Next
             'For dataType total of each channel
             For idx As Integer = 0 To 3 Step 1
                 If (chkTagEn(idx).Checked = True) Then
-                    strFromat &= "," + TagName(idx).Text
+                    strLine &= "," + TagName(idx).Text
                 End If
             Next
 
             ' Lines end with CR only. Each line, header or record, must fit the 256-byte tbuf; a
             ' longer line throws and the function returns False with the message.
-            strFromat &= vbCr
-            System.Text.Encoding.ASCII.GetBytes(strFromat, 0, strFromat.Length, tbuf, 0)
+            strLine &= vbCr
+            System.Text.Encoding.ASCII.GetBytes(strLine, 0, strLine.Length, tbuf, 0)
 
-            Array.ConstrainedCopy(tbuf, 0, fbuf, 0, strFromat.Length)
-            fstr.Write(fbuf, 0, strFromat.Length)
+            Array.ConstrainedCopy(tbuf, 0, fbuf, 0, strLine.Length)
+            fstr.Write(fbuf, 0, strLine.Length)
 
             Dim Record_buf() As Byte
             Dim Record_len As Integer
             Dim Remain_total As Integer
             Dim Temp_total As UInt16
             Dim Str_temp As String = ""
-            Dim proc As Integer = 0
-            Dim temp_proc As Integer
-            Dim temp_date As Integer
+            Dim downloadedBytes As Integer = 0
+            Dim totalBytes As Integer
+            Dim recordsWritten As Integer
             Dim DDD As Integer
             Dim MMM As Integer
             Dim YYY As Integer
             Dim hh As Integer
             Dim mm As Integer
             Dim ss As Integer
-            Dim Short_Value As Single
+            Dim sampleValue As Single
             Dim ptr As Integer
 
             progressBar.Value = 0
@@ -647,8 +647,8 @@ Partial Public Class MainForm
 
             ' This is the total number of bytes expected, used only for progress. For example, 100
             ' records of 51 bytes give 5100.
-            temp_proc = total * __RecSize
-            proc = 0
+            totalBytes = total * mDownloadRecordSize
+            downloadedBytes = 0
             Remain_total = total
             Do
                 ' This requests at most 32768 records at a time. The count goes out as four hex
@@ -663,33 +663,33 @@ Partial Public Class MainForm
 
                 sendBytes = System.Text.Encoding.ASCII.GetBytes("#FFRRE2" + str + vbCr)
                 mHwConfig.CurrentChannel.ReceiveTimeout = 1000
-                Record_len = Temp_total * __RecSize
+                Record_len = Temp_total * mDownloadRecordSize
 
                 Dim isReading As Boolean = True
                 Dim readbytes As Integer = 0
                 Dim ReadBytes_Temporary As Integer
                 ' The bulk data is read from the serial port directly. Any channel that is not a
                 ' bcChannelUSB throws InvalidCastException here, and the function returns False.
-                Dim comPortCNU As System.IO.Ports.SerialPort = CType(mHwConfig.CurrentChannel, MELVANEX.bcChannelUSB).COMPort
+                Dim comPort As System.IO.Ports.SerialPort = CType(mHwConfig.CurrentChannel, MELVANEX.bcChannelUSB).COMPort
                 ' Leftover bytes are drained so they are not taken as the start of the record
                 ' data.
-                If comPortCNU.BytesToRead > 0 Then
-                    Dim strTemp As String = comPortCNU.ReadExisting()
+                If comPort.BytesToRead > 0 Then
+                    Dim strTemp As String = comPort.ReadExisting()
                 End If
-                comPortCNU.Write(sendBytes, 0, sendBytes.Length)
+                comPort.Write(sendBytes, 0, sendBytes.Length)
                 ' An upper bound of Record_len gives one spare byte beyond the data.
                 ReDim Record_buf(Record_len)
                 ' This polls every 10 ms and ends only when exactly Record_len bytes have arrived.
                 ' There is no timeout in this loop.
                 While (isReading = True)
-                    ReadBytes_Temporary = comPortCNU.BytesToRead
-                    ReadBytes_Temporary = comPortCNU.Read(Record_buf, readbytes, ReadBytes_Temporary)
+                    ReadBytes_Temporary = comPort.BytesToRead
+                    ReadBytes_Temporary = comPort.Read(Record_buf, readbytes, ReadBytes_Temporary)
                     readbytes += ReadBytes_Temporary
-                    proc += ReadBytes_Temporary
-                    ' proc counts bytes over all chunks, so the bar fills once for the whole
-                    ' download rather than once per chunk.
-                    progressBar.Value = CInt(proc * progressBar.Maximum / temp_proc)
-                    Str_temp = "Download " + proc.ToString + " of " + temp_proc.ToString + " Bytes"
+                    downloadedBytes += ReadBytes_Temporary
+                    ' downloadedBytes counts bytes over all chunks, so the bar fills once for the
+                    ' whole download rather than once per chunk.
+                    progressBar.Value = CInt(downloadedBytes * progressBar.Maximum / totalBytes)
+                    Str_temp = "Download " + downloadedBytes.ToString + " of " + totalBytes.ToString + " Bytes"
                     tlsLabel.Text = Str_temp
 
                     Thread.Sleep(10)
@@ -710,25 +710,25 @@ Partial Public Class MainForm
                     DDD = Record_buf(ptr)
                     ptr += 1
 
-                    strFromat = DDD.ToString("00") + "/" + MMM.ToString("00") + "/" + CStr(YYY) + ","
+                    strLine = DDD.ToString("00") + "/" + MMM.ToString("00") + "/" + CStr(YYY) + ","
                     hh = Record_buf(ptr)
                     ptr += 1
 
-                    strFromat += hh.ToString("00") + ":"
+                    strLine += hh.ToString("00") + ":"
                     mm = Record_buf(ptr)
                     ptr += 1
 
-                    strFromat += mm.ToString("00") + ":"
+                    strLine += mm.ToString("00") + ":"
                     ss = Record_buf(ptr)
                     ptr += 1
 
-                    strFromat += ss.ToString("00")
+                    strLine += ss.ToString("00")
 
                     'AIN
                     For idx As Integer = 0 To 3 Step 1
                         If (chkAiCtrls(idx).Checked = True) Then
-                            Short_Value = BitConverter.ToSingle(Record_buf, ptr)
-                            strFromat += "," + Short_Value.ToString(Format_Point(numAiPoints(idx).Value))
+                            sampleValue = BitConverter.ToSingle(Record_buf, ptr)
+                            strLine += "," + sampleValue.ToString(Format_Point(numAiPoints(idx).Value))
                         End If
                         ' ptr advances for every AI slot, checked or not, so later fields stay
                         ' aligned.
@@ -737,8 +737,8 @@ Partial Public Class MainForm
                     'DIN
                     For idx As Integer = 0 To 1 Step 1
                         If (chkDiCtrls(idx).Checked = True) Then
-                            Short_Value = BitConverter.ToSingle(Record_buf, ptr)
-                            strFromat += "," + Short_Value.ToString(Format_Point(numDiPoints(idx).Value))
+                            sampleValue = BitConverter.ToSingle(Record_buf, ptr)
+                            strLine += "," + sampleValue.ToString(Format_Point(numDiPoints(idx).Value))
                         End If
                         ' Likewise, ptr advances for every DI slot whether checked or not.
                         ptr += 4
@@ -760,31 +760,31 @@ Partial Public Class MainForm
                                     Case 0
                                         Dim uint_val As UInt32
                                         uint_val = BitConverter.ToUInt32(Record_buf, ptr)
-                                        strFromat += "," + uint_val.ToString(Format_Point(temp_p))
+                                        strLine += "," + uint_val.ToString(Format_Point(temp_p))
                                         ptr += 4
                                     Case 1
                                         Dim float_val_1 As Single
                                         float_val_1 = BitConverter.ToSingle(Record_buf, ptr)
-                                        strFromat += "," + float_val_1.ToString(Format_Point(temp_p))
+                                        strLine += "," + float_val_1.ToString(Format_Point(temp_p))
                                         ptr += 4
                                     Case 2
                                         Dim double_val As Double
                                         double_val = BitConverter.ToDouble(Record_buf, ptr)
-                                        strFromat += "," + double_val.ToString(Format_Point(temp_p))
+                                        strLine += "," + double_val.ToString(Format_Point(temp_p))
                                         ptr += 8
                                 End Select
                             ElseIf (idx = 2) Then
                                 'battery
                                 temp_p = 1
                                 temp_float_val = BitConverter.ToSingle(Record_buf, ptr)
-                                strFromat += "," + temp_float_val.ToString(Format_Point(temp_p))
+                                strLine += "," + temp_float_val.ToString(Format_Point(temp_p))
                                 ptr += 4
 
                             ElseIf (idx = 3) Then
                                 'signal
                                 temp_p = 2
                                 temp_float_val = BitConverter.ToSingle(Record_buf, ptr)
-                                strFromat += "," + temp_float_val.ToString(Format_Point(temp_p))
+                                strLine += "," + temp_float_val.ToString(Format_Point(temp_p))
                                 ptr += 4
                             End If
 
@@ -792,18 +792,18 @@ Partial Public Class MainForm
 
                     Next
 
-                    strFromat += vbCr
-                    System.Text.Encoding.ASCII.GetBytes(strFromat, 0, strFromat.Length, tbuf, 0)
+                    strLine += vbCr
+                    System.Text.Encoding.ASCII.GetBytes(strLine, 0, strLine.Length, tbuf, 0)
 
-                    Array.ConstrainedCopy(tbuf, 0, fbuf, 0, strFromat.Length)
-                    fstr.Write(fbuf, 0, strFromat.Length)
+                    Array.ConstrainedCopy(tbuf, 0, fbuf, 0, strLine.Length)
+                    fstr.Write(fbuf, 0, strLine.Length)
 
                     Remain_total -= 1
                     Temp_total -= 1
-                    ' temp_date counts records written across all chunks, and reaching total is
+                    ' recordsWritten counts records written across all chunks, and reaching total is
                     ' the only way out of the Do loop.
-                    temp_date += 1
-                    If temp_date >= total Then
+                    recordsWritten += 1
+                    If recordsWritten >= total Then
                         Exit Do
                     End If
                 End While

@@ -257,10 +257,10 @@ Partial Public Class MainForm
     End Function
 
     ''' <summary>
-    ''' Downloads total records of __RecSize bytes each (as SaveFileCSV) and writes their first 31
-    ''' bytes, time and the six input values, as one or more WDA files, starting a new file
-    ''' whenever the gap between records changes. Returns False with strResp set on any failure.
-    ''' Files already finished stay on disk.
+    ''' Downloads total records of mDownloadRecordSize bytes each (as SaveFileCSV) and writes
+    ''' their first 31 bytes, time and the six input values, as one or more WDA files, starting a
+    ''' new file whenever the gap between records changes. Returns False with strResp set on any
+    ''' failure. Files already finished stay on disk.
     ''' </summary>
     Private Function SaveFileWDA(ByVal FileName As String, ByRef strResp As String, ByVal total As Integer) As Boolean
         Dim stream As FileStream = Nothing
@@ -308,8 +308,8 @@ Partial Public Class MainForm
             End If
 
             Dim cntByte As UInt32 = 0
-            __RecSize = gMax_Rec_Size - 4 + 7
-            Dim total1 As Integer = total * __RecSize
+            mDownloadRecordSize = gMax_Rec_Size - 4 + 7
+            Dim total1 As Integer = total * mDownloadRecordSize
             Dim sum As Integer = 0
             Dim remain As Integer = total
             Do
@@ -326,15 +326,15 @@ Partial Public Class MainForm
 
                 mHwConfig.CurrentChannel.ReceiveTimeout = 1000
 
-                Dim iRead As Integer = Start_Count * __RecSize
+                Dim iRead As Integer = Start_Count * mDownloadRecordSize
                 Dim Flag As Boolean = True
                 Dim iBuffer As Integer = 0
                 Dim USBPort As bcChannelUSB = mHwConfig.CurrentChannel
                 Dim nReadFirst As Integer
                 Dim nBuffFirst As Integer
                 ' Stale bytes are drained first so they are not counted as record data. The reply
-                ' is read straight from the port as raw binary, Start_Count records of __RecSize
-                ' bytes each.
+                ' is read straight from the port as raw binary, Start_Count records of
+                ' mDownloadRecordSize bytes each.
                 If (USBPort.COMPort.BytesToRead > 0) Then
                     Dim dummy As String = USBPort.COMPort.ReadExisting
                 End If
@@ -376,7 +376,7 @@ Partial Public Class MainForm
                     ' Each record starts with 31 bytes: a 7-byte time stamp (two-byte year, then month,
                     ' day, hour, minute, second) followed by six 4-byte values.
                     Array.Copy(strCmd, p, bytSRecord(2), 0, 31)
-                    p += __RecSize
+                    p += mDownloadRecordSize
                     year = BitConverter.ToUInt16(bytSRecord(2), 0)
                     month = CType(bytSRecord(2)(2), Byte)
                     day = CType(bytSRecord(2)(3), Byte)

@@ -22,7 +22,7 @@ Partial Public Class MainForm
   Private Format_Point As String() = {"F0", "F1", "F2", "F3"}
   Private gMax_Rec_Size As Integer = 52
   Private gConterDataType As Integer = 0
-  Private __RecSize As Integer = 47
+  Private mDownloadRecordSize As Integer = 47
   Private mClientCnt As Integer = 0
   Private InitialFileHelp As String = "CL29 Utility.pdf"
 
