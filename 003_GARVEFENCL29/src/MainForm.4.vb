@@ -95,7 +95,7 @@ Partial Public Class MainForm
             MessageBox.Show("Modem is error", "Utility")
             Exit Sub
         End If
-        Dim IsUpDataSuccessful As Boolean = False
+        Dim isJobSuccessful As Boolean = False
         picModem.Image = My.Resources.Arrow
         ' Step 0 never advances i, so this loops until a read fails, a line contains "END OF", or
         ' a line contains "NO DATA TO UPLOAD". Each read waits up to 20 seconds.
@@ -173,25 +173,25 @@ Partial Public Class MainForm
                     picStUp.Image = My.Resources.OK
                     ' Once set, this flag is never cleared in the loop, so a later error line
                     ' still leaves the job reported as complete.
-                    IsUpDataSuccessful = True
+                    isJobSuccessful = True
                 ElseIf strData.Contains("CREATE DEVICE COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    IsUpDataSuccessful = True
+                    isJobSuccessful = True
                 ElseIf strData.Contains("EDIT DEVICE COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    IsUpDataSuccessful = True
+                    isJobSuccessful = True
                 ElseIf strData.Contains("RECORDS COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    IsUpDataSuccessful = True
+                    isJobSuccessful = True
                 ElseIf strData.Contains("DOWNLOAD CONFIG COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    IsUpDataSuccessful = True
+                    isJobSuccessful = True
                 ElseIf strData.Contains("UPLOAD CONFIG COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    IsUpDataSuccessful = True
+                    isJobSuccessful = True
                 ElseIf strData.Contains("UPLOAD LOGFILE COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    IsUpDataSuccessful = True
+                    isJobSuccessful = True
 
                 ElseIf strData.Contains("NO DATA FROM SERVER") Then
                     picStUp.Image = My.Resources._Error
@@ -247,19 +247,19 @@ Partial Public Class MainForm
 
         Dim strQuestion As String = ""
         If cbxCommand.Text.Contains("Create device") Then
-            If IsUpDataSuccessful = True Then
+            If isJobSuccessful = True Then
                 strQuestion = "Create device completely. "
             Else
                 strQuestion = "Create device fail. "
             End If
         ElseIf cbxCommand.Text.Contains("Edit device") Then
-            If IsUpDataSuccessful = True Then
+            If isJobSuccessful = True Then
                 strQuestion = "Edit device completely. "
             Else
                 strQuestion = "Edit device fail. "
             End If
         ElseIf cbxCommand.Text.Contains("Upload data") Then
-            If IsUpDataSuccessful = True Then
+            If isJobSuccessful = True Then
                 strQuestion = "Upload data completely. "
             Else
                 strQuestion = "Upload data fail. "
@@ -341,21 +341,21 @@ Partial Public Class MainForm
         Return xByteData
     End Function
 
-    Private Function get_inp_len(ByVal ty As Byte) As Integer
-        Dim dt_th As Integer = 4
+    Private Function GetInputReplyLength(ByVal counterType As Byte) As Integer
+        Dim counterBytes As Integer = 4
 
-        If (ty = 0) Then
-            dt_th = 4
-        ElseIf (ty = 1) Then
-            dt_th = 4
+        If (counterType = 0) Then
+            counterBytes = 4
+        ElseIf (counterType = 1) Then
+            counterBytes = 4
         Else
-            dt_th = 8
+            counterBytes = 8
         End If
 
         ' The length is in hex characters. There are 32 bytes for six AI/DI floats plus battery
-        ' and signal, then two totalizers of dt_th bytes, at two characters per byte. Types 0 and
-        ' 1 give (32+8)*2 = 80, and any other type gives (32+16)*2 = 96.
-        Return ((32 + (2 * dt_th)) * 2)
+        ' and signal, then two totalizers of counterBytes bytes, at two characters per byte.
+        ' Types 0 and 1 give (32+8)*2 = 80, and any other type gives (32+16)*2 = 96.
+        Return ((32 + (2 * counterBytes)) * 2)
     End Function
 
     ''' <summary>
@@ -394,7 +394,7 @@ Partial Public Class MainForm
 
             ' This assumes both totalizers have the width that gConterDataType implies, while the
             ' decode below takes each width from that tag's own data_type.
-            len = get_inp_len(gConterDataType)
+            len = GetInputReplyLength(gConterDataType)
             If strData.Contains("RINP>") Then
                 Dim byteVals As Byte()
                 ' This skips the five characters of "RINP>", so the prefix must start the reply.
