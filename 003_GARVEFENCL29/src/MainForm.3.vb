@@ -412,21 +412,21 @@ Partial Public Class MainForm
             bData = mHwConfig.CurrentChannel.GetByteData
             Dim sData As String = System.Text.Encoding.ASCII.GetString(bData)
 
-            Dim tmpInt32 As UInt32 = 0
+            Dim recordCount As UInt32 = 0
             ' Substring(5, 16) assumes the reply starts with "RNUM>" followed by at least 16
             ' characters. A shorter reply throws and is reported through the Catch. If the marker
-            ' is missing, tmpInt32 stays 0 and no clear is offered.
+            ' is missing, recordCount stays 0 and no clear is offered.
             If sData.Contains("RNUM>") Then
                 Dim bVal() As Byte
                 ' The returned bytes are read as two UInt32 values in the machine's byte order, so
                 ' they must hold at least eight. Bytes 0-3 (the stored record count) fill txtNumRec
                 ' and decide whether a clear is offered; bytes 4-7 hold the maximum.
                 bVal = ConvValueAsciiToByte(sData.Substring(5, 16), 16)
-                tmpInt32 = BitConverter.ToUInt32(bVal, 0)
-                txtNumRec.Text = tmpInt32.ToString
+                recordCount = BitConverter.ToUInt32(bVal, 0)
+                txtNumRec.Text = recordCount.ToString
             End If
 
-            If tmpInt32 > 0 Then
+            If recordCount > 0 Then
                 ' Cancel aborts with nothing written, and No keeps the stored data and writes the
                 ' config anyway.
                 Dim dResult As DialogResult = MessageBox.Show("There are some data in module. Do you want to clear them before writing config?", "Utility", MessageBoxButtons.YesNoCancel)

@@ -278,7 +278,7 @@ Partial Public Class MainForm
             ' -1 marks that no previous record exists yet.
             Dim vOffset() As Integer = {-1, 0}
             Dim vstamp() As Integer = {-1, 0}
-            Dim cntErr As Integer = 0
+            Dim fileSuffix As Integer = 0
             Dim strNewFileName As String = FileName
             ' Days before each month in a non-leap year. The leap day is added separately for
             ' March onward.
@@ -307,7 +307,7 @@ Partial Public Class MainForm
                 Throw New Exception("Unable to set index")
             End If
 
-            Dim cntByte As UInt32 = 0
+            Dim recordsInFile As UInt32 = 0
             mDownloadRecordSize = gMax_Rec_Size - 4 + 7
             Dim total1 As Integer = total * mDownloadRecordSize
             Dim sum As Integer = 0
@@ -440,16 +440,16 @@ Partial Public Class MainForm
                                 stream.Write(bytDst, 0, sSendSize)
                                 sSendSize = 0
 
-                                cntByte = 0
+                                recordsInFile = 0
                                 Array.Clear(bytDst, 0, bytDst.Length)
-                                cntByte += 1
+                                recordsInFile += 1
                                 'For first value
                                 sSendSize += RecordToFile(bytSRecord(2), bytDst)
                                 stream.Write(bytDst, 0, sSendSize)
                                 sSendSize = 0
 
-                                If (cntByte = 1) Then
-                                    cntByte += 1
+                                If (recordsInFile = 1) Then
+                                    recordsInFile += 1
                                     ' A lone record gets a second record of NaN values, so the
                                     ' file holds two samples. Slot 0 is used as scratch. Only its
                                     ' value bytes 7 to 30 are overwritten, which are the bytes
@@ -466,7 +466,7 @@ Partial Public Class MainForm
                                     sSendSize = 0
                                 End If
 
-                                sSendSize = CloseHeaderWDA(CType(cntByte, Integer), bytDst)
+                                sSendSize = CloseHeaderWDA(CType(recordsInFile, Integer), bytDst)
                                 stream.Write(bytDst, 0, sSendSize)
                                 Array.Clear(bytDst, 0, bytDst.Length)
                                 sSendSize = 0
@@ -488,16 +488,16 @@ Partial Public Class MainForm
                                 stream.Write(bytDst, 0, sSendSize)
                                 sSendSize = 0
 
-                                cntByte = 0
+                                recordsInFile = 0
                                 Array.Clear(bytDst, 0, bytDst.Length)
-                                cntByte += 1
+                                recordsInFile += 1
                                 'For last value
                                 sSendSize += RecordToFile(bytSRecord(1), bytDst)
                                 stream.Write(bytDst, 0, sSendSize)
                                 sSendSize = 0
 
-                                If (cntByte = 1) Then
-                                    cntByte += 1
+                                If (recordsInFile = 1) Then
+                                    recordsInFile += 1
                                     Dim fSingle As Single = Single.NaN
                                     For j As Integer = 7 To 27 Step 4
                                         bytRecord = BitConverter.GetBytes(fSingle)
@@ -509,18 +509,18 @@ Partial Public Class MainForm
                                     sSendSize = 0
                                 End If
 
-                                sSendSize = CloseHeaderWDA(CType(cntByte, Integer), bytDst)
+                                sSendSize = CloseHeaderWDA(CType(recordsInFile, Integer), bytDst)
                                 stream.Write(bytDst, 0, sSendSize)
                                 Array.Clear(bytDst, 0, bytDst.Length)
                                 sSendSize = 0
 
                                 stream.Close()
                                 stream = Nothing
-                                cntErr += 1
+                                fileSuffix += 1
                                 ' Later files get a counter before the extension: log.wda, then
                                 ' log_1.wda, log_2.wda. The caller only passes names that contain
                                 ' .wda, so IndexOf finds it.
-                                strNewFileName = FileName.Insert(FileName.IndexOf(".wda"), "_" & cntErr)
+                                strNewFileName = FileName.Insert(FileName.IndexOf(".wda"), "_" & fileSuffix)
 
                             Else
                                 state = StateRec.ConfirmSamp
@@ -530,16 +530,16 @@ Partial Public Class MainForm
                                     stream.Write(bytDst, 0, sSendSize)
                                     sSendSize = 0
 
-                                    cntByte = 0
+                                    recordsInFile = 0
                                     Array.Clear(bytDst, 0, bytDst.Length)
                                     For i As Integer = 1 To 2
-                                        cntByte += 1
+                                        recordsInFile += 1
                                         sSendSize += RecordToFile(bytSRecord(i), bytDst)
                                         stream.Write(bytDst, 0, sSendSize)
                                         sSendSize = 0
                                     Next
 
-                                    sSendSize = CloseHeaderWDA(CType(cntByte, Integer), bytDst)
+                                    sSendSize = CloseHeaderWDA(CType(recordsInFile, Integer), bytDst)
                                     stream.Write(bytDst, 0, sSendSize)
                                     Array.Clear(bytDst, 0, bytDst.Length)
                                     sSendSize = 0
@@ -557,24 +557,24 @@ Partial Public Class MainForm
                                 stream.Write(bytDst, 0, sSendSize)
                                 sSendSize = 0
 
-                                cntByte = 0
+                                recordsInFile = 0
                                 Array.Clear(bytDst, 0, bytDst.Length)
                                 For i As Integer = 0 To 1
-                                    cntByte += 1
+                                    recordsInFile += 1
                                     sSendSize += RecordToFile(bytSRecord(i), bytDst)
                                     stream.Write(bytDst, 0, sSendSize)
                                     sSendSize = 0
                                 Next
 
-                                sSendSize = CloseHeaderWDA(CType(cntByte, Integer), bytDst)
+                                sSendSize = CloseHeaderWDA(CType(recordsInFile, Integer), bytDst)
                                 stream.Write(bytDst, 0, sSendSize)
                                 Array.Clear(bytDst, 0, bytDst.Length)
                                 sSendSize = 0
 
                                 stream.Close()
                                 stream = Nothing
-                                cntErr += 1
-                                strNewFileName = FileName.Insert(FileName.IndexOf(".wda"), "_" & cntErr)
+                                fileSuffix += 1
+                                strNewFileName = FileName.Insert(FileName.IndexOf(".wda"), "_" & fileSuffix)
                             ElseIf (sSamp(0) = sSamp(1)) Then
                                 state = StateRec.RepeatSamp
                                 ' After two equal gaps the file gets rate sSamp(0), start time
@@ -586,22 +586,22 @@ Partial Public Class MainForm
                                 stream.Write(bytDst, 0, sSendSize)
                                 sSendSize = 0
 
-                                cntByte = 0
+                                recordsInFile = 0
                                 Array.Clear(bytDst, 0, bytDst.Length)
                                 For i As Integer = 0 To 1
-                                    cntByte += 1
+                                    recordsInFile += 1
                                     sSendSize += RecordToFile(bytSRecord(i), bytDst)
                                     stream.Write(bytDst, 0, sSendSize)
                                     sSendSize = 0
                                 Next
 
                                 If (index + 1) = total Then
-                                    cntByte += 1
+                                    recordsInFile += 1
                                     sSendSize += RecordToFile(bytSRecord(2), bytDst)
                                     stream.Write(bytDst, 0, sSendSize)
                                     sSendSize = 0
 
-                                    sSendSize = CloseHeaderWDA(CType(cntByte, Integer), bytDst)
+                                    sSendSize = CloseHeaderWDA(CType(recordsInFile, Integer), bytDst)
                                     stream.Write(bytDst, 0, sSendSize)
                                     Array.Clear(bytDst, 0, bytDst.Length)
                                     sSendSize = 0
@@ -616,15 +616,15 @@ Partial Public Class MainForm
                                 state = StateRec.CheckSamp
                                 ' The gap changed, so the open file is closed with its record
                                 ' count. The next file gets the next numeric suffix.
-                                sSendSize += CloseHeaderWDA(CType(cntByte, Integer), bytDst)
+                                sSendSize += CloseHeaderWDA(CType(recordsInFile, Integer), bytDst)
                                 stream.Write(bytDst, 0, sSendSize)
                                 Array.Clear(bytDst, 0, bytDst.Length)
                                 sSendSize = 0
 
                                 stream.Close()
                                 stream = Nothing
-                                cntErr += 1
-                                strNewFileName = FileName.Insert(FileName.IndexOf(".wda"), "_" & cntErr)
+                                fileSuffix += 1
+                                strNewFileName = FileName.Insert(FileName.IndexOf(".wda"), "_" & fileSuffix)
 
                                 If (index + 1) = total Then
                                     stream = File.Open(strNewFileName, FileMode.Create)
@@ -632,16 +632,16 @@ Partial Public Class MainForm
                                     stream.Write(bytDst, 0, sSendSize)
                                     sSendSize = 0
 
-                                    cntByte = 0
+                                    recordsInFile = 0
                                     Array.Clear(bytDst, 0, bytDst.Length)
-                                    cntByte += 1
+                                    recordsInFile += 1
                                     'For first value
                                     sSendSize += RecordToFile(bytSRecord(2), bytDst)
                                     stream.Write(bytDst, 0, sSendSize)
                                     sSendSize = 0
 
-                                    If (cntByte = 1) Then
-                                        cntByte += 1
+                                    If (recordsInFile = 1) Then
+                                        recordsInFile += 1
                                         Dim fSingle As Single = Single.NaN
                                         For j As Integer = 7 To 27 Step 4
                                             bytRecord = BitConverter.GetBytes(fSingle)
@@ -653,7 +653,7 @@ Partial Public Class MainForm
                                         sSendSize = 0
                                     End If
 
-                                    sSendSize = CloseHeaderWDA(CType(cntByte, Integer), bytDst)
+                                    sSendSize = CloseHeaderWDA(CType(recordsInFile, Integer), bytDst)
                                     stream.Write(bytDst, 0, sSendSize)
                                     Array.Clear(bytDst, 0, bytDst.Length)
                                     sSendSize = 0
@@ -663,12 +663,12 @@ Partial Public Class MainForm
                                 End If
                             ElseIf (sSamp(0) = sSamp(1)) Then
                                 If (index + 1) = total Then
-                                    cntByte += 1
+                                    recordsInFile += 1
                                     sSendSize += RecordToFile(bytSRecord(2), bytDst)
                                     stream.Write(bytDst, 0, sSendSize)
                                     sSendSize = 0
 
-                                    sSendSize = CloseHeaderWDA(CType(cntByte, Integer), bytDst)
+                                    sSendSize = CloseHeaderWDA(CType(recordsInFile, Integer), bytDst)
                                     stream.Write(bytDst, 0, sSendSize)
                                     Array.Clear(bytDst, 0, bytDst.Length)
                                     sSendSize = 0
@@ -687,16 +687,16 @@ Partial Public Class MainForm
                                     stream.Write(bytDst, 0, sSendSize)
                                     sSendSize = 0
 
-                                    cntByte = 0
+                                    recordsInFile = 0
                                     Array.Clear(bytDst, 0, bytDst.Length)
                                     For i As Integer = 1 To 2
-                                        cntByte += 1
+                                        recordsInFile += 1
                                         sSendSize += RecordToFile(bytSRecord(i), bytDst)
                                         stream.Write(bytDst, 0, sSendSize)
                                         sSendSize = 0
                                     Next
 
-                                    sSendSize = CloseHeaderWDA(CType(cntByte, Integer), bytDst)
+                                    sSendSize = CloseHeaderWDA(CType(recordsInFile, Integer), bytDst)
                                     stream.Write(bytDst, 0, sSendSize)
                                     Array.Clear(bytDst, 0, bytDst.Length)
                                     sSendSize = 0
@@ -711,20 +711,20 @@ Partial Public Class MainForm
                                 stream.Write(bytDst, 0, sSendSize)
                                 sSendSize = 0
 
-                                cntByte = 0
+                                recordsInFile = 0
                                 Array.Clear(bytDst, 0, bytDst.Length)
-                                cntByte += 1
+                                recordsInFile += 1
                                 sSendSize += RecordToFile(bytSRecord(1), bytDst)
                                 stream.Write(bytDst, 0, sSendSize)
                                 sSendSize = 0
 
                                 If (index + 1) = total Then
-                                    cntByte += 1
+                                    recordsInFile += 1
                                     sSendSize += RecordToFile(bytSRecord(2), bytDst)
                                     stream.Write(bytDst, 0, sSendSize)
                                     sSendSize = 0
 
-                                    sSendSize = CloseHeaderWDA(CType(cntByte, Integer), bytDst)
+                                    sSendSize = CloseHeaderWDA(CType(recordsInFile, Integer), bytDst)
                                     stream.Write(bytDst, 0, sSendSize)
                                     Array.Clear(bytDst, 0, bytDst.Length)
                                     sSendSize = 0
@@ -740,7 +740,7 @@ Partial Public Class MainForm
                     ' finish a file close it and set it to Nothing, so the current record is
                     ' appended exactly once.
                     If Not IsNothing(stream) Then
-                        cntByte += 1
+                        recordsInFile += 1
                         sSendSize += RecordToFile(bytSRecord(2), bytDst)
                         stream.Write(bytDst, 0, sSendSize)
                         sSendSize = 0
