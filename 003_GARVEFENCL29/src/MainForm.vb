@@ -313,43 +313,43 @@ Partial Public Class MainForm
 
     txtVersion.Text = CType(BscSystemInfo.DataSource, bcSystemInfo).FW_Version
 
-    Dim RecWeekDay As UInt16 = 0
-    Dim nRecWeekDay As UInt16 = CType(BscRecordCtrl.DataSource, bcRecordCtrl).Record_Day_Week
+    Dim dayBit As UInt16 = 0
+    Dim dayMask As UInt16 = CType(BscRecordCtrl.DataSource, bcRecordCtrl).Record_Day_Week
 
     For Each chkBox As CheckBox In chkRecWeeks
       ' Bit n of Record_Day_Week drives chkRecWeeks(n), so bit 0 is Sunday and bit 6 is Saturday.
       ' For example, 62 (&H3E, binary 0111110) checks Monday to Friday only. Masking the shift
       ' count with &HF keeps it within the 16 bits of the UInt16, and any nonzero result counts as
       ' checked.
-      chkBox.Checked = (nRecWeekDay >> (RecWeekDay And &HF)) And &H1
-      RecWeekDay += 1
+      chkBox.Checked = (dayMask >> (dayBit And &HF)) And &H1
+      dayBit += 1
     Next
 
-    RecWeekDay = 0
-    nRecWeekDay = CType(BscUploadCtrl.DataSource, bcUploadCtrl).Upload_Day_Week
+    dayBit = 0
+    dayMask = CType(BscUploadCtrl.DataSource, bcUploadCtrl).Upload_Day_Week
 
     For Each chkBox As CheckBox In chkUplWeeks
       ' The upload day mask uses the same bit order as the record mask, reusing the same counter
       ' after it is reset to 0.
-      chkBox.Checked = (nRecWeekDay >> (RecWeekDay And &HF)) And &H1
-      RecWeekDay += 1
+      chkBox.Checked = (dayMask >> (dayBit And &HF)) And &H1
+      dayBit += 1
     Next
 
-    Dim RecHours As UInt16 = 0
+    Dim hourBit As UInt16 = 0
     ' This is UInt32 because the hour mask needs 24 bits. A UInt16 would drop hours 16 to 23.
-    Dim nRecHours As UInt32 = CType(BscRecordCtrl.DataSource, bcRecordCtrl).Record_Hour_Day
+    Dim hourMask As UInt32 = CType(BscRecordCtrl.DataSource, bcRecordCtrl).Record_Hour_Day
     For Each chkBox As CheckBox In chkRecHours
       ' Bit h of the hour mask drives the box for hour h. For example, &H000003 checks only 00 and
       ' 01, and &HFF0000 checks 16 to 23.
-      chkBox.Checked = (nRecHours >> RecHours) And &H1
-      RecHours += 1
+      chkBox.Checked = (hourMask >> hourBit) And &H1
+      hourBit += 1
     Next
 
-    RecHours = 0
-    nRecHours = CType(BscUploadCtrl.DataSource, bcUploadCtrl).Upload_Hour_Day
+    hourBit = 0
+    hourMask = CType(BscUploadCtrl.DataSource, bcUploadCtrl).Upload_Hour_Day
     For Each chkBox As CheckBox In chkUplHours
-      chkBox.Checked = (nRecHours >> RecHours) And &H1
-      RecHours += 1
+      chkBox.Checked = (hourMask >> hourBit) And &H1
+      hourBit += 1
     Next
 
     ' The stored mode is used directly as a list index, so the combo items must be in the same

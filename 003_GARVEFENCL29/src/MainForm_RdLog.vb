@@ -142,7 +142,7 @@ Partial Public Class MainForm
         If MessageBox.Show("Do you want to clear all logger state?", "Utility", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
             Dim Msg() As Byte
             Dim RecvData() As Byte
-            Dim strdemp$
+            Dim strReply$
 
             Msg = System.Text.Encoding.ASCII.GetBytes("#FFLOC2" & vbCr)
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
@@ -150,11 +150,11 @@ Partial Public Class MainForm
                 MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
             Else
                 RecvData = mHwConfig.CurrentChannel.GetByteData
-                strdemp = System.Text.Encoding.ASCII.GetString(RecvData)
+                strReply = System.Text.Encoding.ASCII.GetString(RecvData)
 
                 ' Only a reply containing LOC2>EMPTY counts as success. Any other reply shows
                 ' nothing and leaves txtLogger as it was.
-                If strdemp.Contains("LOC2>EMPTY") Then
+                If strReply.Contains("LOC2>EMPTY") Then
                     txtLogger.Text = ""
                     MessageBox.Show("Clear all logger state successful", "Utility")
                 End If
