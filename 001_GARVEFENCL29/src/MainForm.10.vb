@@ -503,28 +503,28 @@ Partial Public Class MainForm
         If numTotalRec.Value < 2 Then
             Exit Sub
         End If
-        Dim d, SecTime, SecPreStop As Integer
+        Dim baseSeconds, SecTime, SecPreStop As Integer
         SecTime = 0
         SecPreStop = 0
-        d = 0
+        baseSeconds = 0
         ' Seconds since midnight. The seconds field of the picker is ignored.
-        d = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
+        baseSeconds = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
         SecPreStop = tmRecStop1.Value.Hour * 3600 + tmRecStop1.Value.Minute * 60
 
         ' Times are measured forward from start1 and wrap past midnight. E.g. start1 22:00 is
         ' 79200 and stop1 02:00 is 7200, giving 86400 - 79200 + 7200 = 14400.
-        If SecPreStop > d Then
-            SecPreStop = SecPreStop - d
+        If SecPreStop > baseSeconds Then
+            SecPreStop = SecPreStop - baseSeconds
         Else
-            SecPreStop = 86400 - d + SecPreStop
+            SecPreStop = 86400 - baseSeconds + SecPreStop
         End If
 
         SecTime = tmRecStart2.Value.Hour * 3600 + tmRecStart2.Value.Minute * 60
         ' A time equal to start1 fails the > test and maps to 86400, the end of the window, not 0.
-        If SecTime > d Then
-            SecTime = SecTime - d
+        If SecTime > baseSeconds Then
+            SecTime = SecTime - baseSeconds
         Else
-            SecTime = 86400 - d + SecTime
+            SecTime = 86400 - baseSeconds + SecTime
         End If
         ' Start2 must not fall before stop1 in that window; equal times pass. With the example
         ' above, start2 01:00 gives 10800, which is below 14400 and is rejected.
@@ -551,24 +551,24 @@ Partial Public Class MainForm
         If numTotalRec.Value < 3 Then
             Exit Sub
         End If
-        Dim d, SecTime, SecPreStop As Integer
+        Dim baseSeconds, SecTime, SecPreStop As Integer
         SecTime = 0
         SecPreStop = 0
-        d = 0
-        d = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
+        baseSeconds = 0
+        baseSeconds = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
         SecPreStop = tmRecStop2.Value.Hour * 3600 + tmRecStop2.Value.Minute * 60
 
-        If SecPreStop > d Then
-            SecPreStop = SecPreStop - d
+        If SecPreStop > baseSeconds Then
+            SecPreStop = SecPreStop - baseSeconds
         Else
-            SecPreStop = 86400 - d + SecPreStop
+            SecPreStop = 86400 - baseSeconds + SecPreStop
         End If
 
         SecTime = tmRecStart3.Value.Hour * 3600 + tmRecStart3.Value.Minute * 60
-        If SecTime > d Then
-            SecTime = SecTime - d
+        If SecTime > baseSeconds Then
+            SecTime = SecTime - baseSeconds
         Else
-            SecTime = 86400 - d + SecTime
+            SecTime = 86400 - baseSeconds + SecTime
         End If
         If SecTime < SecPreStop Then
             MessageBox.Show("Please arrange time respectively on one day", "Utility")
@@ -589,24 +589,24 @@ Partial Public Class MainForm
         If numTotalRec.Value < 4 Then
             Exit Sub
         End If
-        Dim d, SecTime, SecPreStop As Integer
+        Dim baseSeconds, SecTime, SecPreStop As Integer
         SecTime = 0
         SecPreStop = 0
-        d = 0
-        d = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
+        baseSeconds = 0
+        baseSeconds = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
         SecPreStop = tmRecStop3.Value.Hour * 3600 + tmRecStop3.Value.Minute * 60
 
-        If SecPreStop > d Then
-            SecPreStop = SecPreStop - d
+        If SecPreStop > baseSeconds Then
+            SecPreStop = SecPreStop - baseSeconds
         Else
-            SecPreStop = 86400 - d + SecPreStop
+            SecPreStop = 86400 - baseSeconds + SecPreStop
         End If
 
         SecTime = tmRecStart4.Value.Hour * 3600 + tmRecStart4.Value.Minute * 60
-        If SecTime > d Then
-            SecTime = SecTime - d
+        If SecTime > baseSeconds Then
+            SecTime = SecTime - baseSeconds
         Else
-            SecTime = 86400 - d + SecTime
+            SecTime = 86400 - baseSeconds + SecTime
         End If
         If SecTime < SecPreStop Then
             MessageBox.Show("Please arrange time respectively on one day", "Utility")
@@ -627,24 +627,24 @@ Partial Public Class MainForm
         If numTotalRec.Value < 5 Then
             Exit Sub
         End If
-        Dim d, SecTime, SecPreStop As Integer
+        Dim baseSeconds, SecTime, SecPreStop As Integer
         SecTime = 0
         SecPreStop = 0
-        d = 0
-        d = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
+        baseSeconds = 0
+        baseSeconds = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
         SecPreStop = tmRecStop4.Value.Hour * 3600 + tmRecStop4.Value.Minute * 60
 
-        If SecPreStop > d Then
-            SecPreStop = SecPreStop - d
+        If SecPreStop > baseSeconds Then
+            SecPreStop = SecPreStop - baseSeconds
         Else
-            SecPreStop = 86400 - d + SecPreStop
+            SecPreStop = 86400 - baseSeconds + SecPreStop
         End If
 
         SecTime = tmRecStart5.Value.Hour * 3600 + tmRecStart5.Value.Minute * 60
-        If SecTime > d Then
-            SecTime = SecTime - d
+        If SecTime > baseSeconds Then
+            SecTime = SecTime - baseSeconds
         Else
-            SecTime = 86400 - d + SecTime
+            SecTime = 86400 - baseSeconds + SecTime
         End If
         If SecTime < SecPreStop Then
             MessageBox.Show("Please arrange time respectively on one day", "Utility")
@@ -665,24 +665,24 @@ Partial Public Class MainForm
         If numTotalRec.Value < 6 Then
             Exit Sub
         End If
-        Dim d, SecTime, SecPreStop As Integer
+        Dim baseSeconds, SecTime, SecPreStop As Integer
         SecTime = 0
         SecPreStop = 0
-        d = 0
-        d = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
+        baseSeconds = 0
+        baseSeconds = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
         SecPreStop = tmRecStop5.Value.Hour * 3600 + tmRecStop5.Value.Minute * 60
 
-        If SecPreStop > d Then
-            SecPreStop = SecPreStop - d
+        If SecPreStop > baseSeconds Then
+            SecPreStop = SecPreStop - baseSeconds
         Else
-            SecPreStop = 86400 - d + SecPreStop
+            SecPreStop = 86400 - baseSeconds + SecPreStop
         End If
 
         SecTime = tmRecStart6.Value.Hour * 3600 + tmRecStart6.Value.Minute * 60
-        If SecTime > d Then
-            SecTime = SecTime - d
+        If SecTime > baseSeconds Then
+            SecTime = SecTime - baseSeconds
         Else
-            SecTime = 86400 - d + SecTime
+            SecTime = 86400 - baseSeconds + SecTime
         End If
         If SecTime < SecPreStop Then
             MessageBox.Show("Please arrange time respectively on one day", "Utility")
@@ -704,24 +704,24 @@ Partial Public Class MainForm
         If numTotalRec.Value < 2 Then
             Exit Sub
         End If
-        Dim d, SecTime, SecPreStop As Integer
+        Dim baseSeconds, SecTime, SecPreStop As Integer
         SecTime = 0
         SecPreStop = 0
-        d = 0
-        d = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
+        baseSeconds = 0
+        baseSeconds = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
         SecPreStop = tmRecStart2.Value.Hour * 3600 + tmRecStart2.Value.Minute * 60
 
-        If SecPreStop > d Then
-            SecPreStop = SecPreStop - d
+        If SecPreStop > baseSeconds Then
+            SecPreStop = SecPreStop - baseSeconds
         Else
-            SecPreStop = 86400 - d + SecPreStop
+            SecPreStop = 86400 - baseSeconds + SecPreStop
         End If
 
         SecTime = tmRecStop2.Value.Hour * 3600 + tmRecStop2.Value.Minute * 60
-        If SecTime > d Then
-            SecTime = SecTime - d
+        If SecTime > baseSeconds Then
+            SecTime = SecTime - baseSeconds
         Else
-            SecTime = 86400 - d + SecTime
+            SecTime = 86400 - baseSeconds + SecTime
         End If
         ' Equal times pass, which allows an interval of zero length.
         If SecTime < SecPreStop Then

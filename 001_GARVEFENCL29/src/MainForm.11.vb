@@ -29,29 +29,29 @@ Partial Public Class MainForm
             If numTotalRec.Value < 3 Then Return
 
             Dim bmTime As Bitmap
-            Dim vIntervalTime As Integer
+            Dim baseSeconds As Integer
             Dim vStartTime As Integer
             Dim vStopTime As Integer
 
-            vIntervalTime = 0
+            baseSeconds = 0
             vStartTime = 0
             vStopTime = 0
 
             ' Seconds from midnight of slot 1's start. Every other time in this method is measured
             ' from it, so the day runs from slot 1's start around to the same time next day.
             ' Seconds in the pickers are ignored.
-            vIntervalTime += tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
+            baseSeconds += tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
             vStartTime = tmRecStart3.Value.Hour * 3600 + tmRecStart3.Value.Minute * 60
 
             ' The comparison is strict, so a time equal to slot 1's start maps to 86400, a full
             ' day after it, not to 0.
-            If (vStartTime > vIntervalTime) Then
-                vStartTime -= vIntervalTime
+            If (vStartTime > baseSeconds) Then
+                vStartTime -= baseSeconds
             Else
                 ' A time at or before slot 1's start wraps past midnight. With slot 1 at 22:00
                 ' (79200), a start of 01:00 (3600) becomes 86400 - 79200 + 3600 = 10800, three
                 ' hours into the day.
-                vStartTime = (24 * 3600) - vIntervalTime + vStartTime
+                vStartTime = (24 * 3600) - baseSeconds + vStartTime
             End If
 
             ' The stop time is rotated the same way, so a slot may cross midnight. With slot 1 at
@@ -59,10 +59,10 @@ Partial Public Class MainForm
             ' which passes.
             vStopTime = tmRecStop3.Value.Hour * 3600 + tmRecStop3.Value.Minute * 60
 
-            If (vStopTime > vIntervalTime) Then
-                vStopTime -= vIntervalTime
+            If (vStopTime > baseSeconds) Then
+                vStopTime -= baseSeconds
             Else
-                vStopTime = (24 * 3600) - vIntervalTime + vStopTime
+                vStopTime = (24 * 3600) - baseSeconds + vStopTime
             End If
 
             ' Equal values pass, so a zero-length slot is accepted. With the same start of 5400, a
@@ -97,29 +97,29 @@ Partial Public Class MainForm
             If numTotalRec.Value < 4 Then Return
 
             Dim bmTime As Bitmap
-            Dim vIntervalTime As Integer
+            Dim baseSeconds As Integer
             Dim vStartTime As Integer
             Dim vStopTime As Integer
 
-            vIntervalTime = 0
+            baseSeconds = 0
             vStartTime = 0
             vStopTime = 0
 
-            vIntervalTime += tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
+            baseSeconds += tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
             vStartTime = tmRecStart4.Value.Hour * 3600 + tmRecStart4.Value.Minute * 60
 
-            If (vStartTime > vIntervalTime) Then
-                vStartTime -= vIntervalTime
+            If (vStartTime > baseSeconds) Then
+                vStartTime -= baseSeconds
             Else
-                vStartTime = (24 * 3600) - vIntervalTime + vStartTime
+                vStartTime = (24 * 3600) - baseSeconds + vStartTime
             End If
 
             vStopTime = tmRecStop4.Value.Hour * 3600 + tmRecStop4.Value.Minute * 60
 
-            If (vStopTime > vIntervalTime) Then
-                vStopTime -= vIntervalTime
+            If (vStopTime > baseSeconds) Then
+                vStopTime -= baseSeconds
             Else
-                vStopTime = (24 * 3600) - vIntervalTime + vStopTime
+                vStopTime = (24 * 3600) - baseSeconds + vStopTime
             End If
 
             If (vStopTime < vStartTime) Then
@@ -146,29 +146,29 @@ Partial Public Class MainForm
             If numTotalRec.Value < 5 Then Return
 
             Dim bmTime As Bitmap
-            Dim vIntervalTime As Integer
+            Dim baseSeconds As Integer
             Dim vStartTime As Integer
             Dim vStopTime As Integer
 
-            vIntervalTime = 0
+            baseSeconds = 0
             vStartTime = 0
             vStopTime = 0
 
-            vIntervalTime += tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
+            baseSeconds += tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
             vStartTime = tmRecStart5.Value.Hour * 3600 + tmRecStart5.Value.Minute * 60
 
-            If (vStartTime > vIntervalTime) Then
-                vStartTime -= vIntervalTime
+            If (vStartTime > baseSeconds) Then
+                vStartTime -= baseSeconds
             Else
-                vStartTime = (24 * 3600) - vIntervalTime + vStartTime
+                vStartTime = (24 * 3600) - baseSeconds + vStartTime
             End If
 
             vStopTime = tmRecStop5.Value.Hour * 3600 + tmRecStop5.Value.Minute * 60
 
-            If (vStopTime > vIntervalTime) Then
-                vStopTime -= vIntervalTime
+            If (vStopTime > baseSeconds) Then
+                vStopTime -= baseSeconds
             Else
-                vStopTime = (24 * 3600) - vIntervalTime + vStopTime
+                vStopTime = (24 * 3600) - baseSeconds + vStopTime
             End If
 
             If (vStopTime < vStartTime) Then
@@ -195,29 +195,29 @@ Partial Public Class MainForm
             If numTotalRec.Value < 6 Then Return
 
             Dim bmTime As Bitmap
-            Dim vIntervalTime As Integer
+            Dim baseSeconds As Integer
             Dim vStartTime As Integer
             Dim vStopTime As Integer
 
-            vIntervalTime = 0
+            baseSeconds = 0
             vStartTime = 0
             vStopTime = 0
 
-            vIntervalTime += tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
+            baseSeconds += tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
             vStartTime = tmRecStart6.Value.Hour * 3600 + tmRecStart6.Value.Minute * 60
 
-            If (vStartTime > vIntervalTime) Then
-                vStartTime -= vIntervalTime
+            If (vStartTime > baseSeconds) Then
+                vStartTime -= baseSeconds
             Else
-                vStartTime = (24 * 3600) - vIntervalTime + vStartTime
+                vStartTime = (24 * 3600) - baseSeconds + vStartTime
             End If
 
             vStopTime = tmRecStop6.Value.Hour * 3600 + tmRecStop6.Value.Minute * 60
 
-            If (vStopTime > vIntervalTime) Then
-                vStopTime -= vIntervalTime
+            If (vStopTime > baseSeconds) Then
+                vStopTime -= baseSeconds
             Else
-                vStopTime = (24 * 3600) - vIntervalTime + vStopTime
+                vStopTime = (24 * 3600) - baseSeconds + vStopTime
             End If
 
             If (vStopTime < vStartTime) Then
@@ -243,25 +243,25 @@ Partial Public Class MainForm
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 2 Then Return
 
-            Dim vIntervalTime As Integer
+            Dim baseSeconds As Integer
             Dim vStartTime As Integer
             Dim vStopTime As Integer
 
-            vIntervalTime = 0
+            baseSeconds = 0
             vStartTime = 0
             vStopTime = 0
 
             ' Base for the rotation is upload slot 1's start. Recording slot 1 plays no part in
             ' the upload checks.
-            vIntervalTime += tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+            baseSeconds += tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
             ' Here the previous slot's stop is compared with this slot's start, not this slot's
             ' own stop.
             vStopTime = tmUplStop1.Value.Hour * 3600 + tmUplStop1.Value.Minute * 60
 
-            If (vStopTime > vIntervalTime) Then
-                vStopTime -= vIntervalTime
+            If (vStopTime > baseSeconds) Then
+                vStopTime -= baseSeconds
             Else
-                vStopTime = (24 * 3600) - vIntervalTime + vStopTime
+                vStopTime = (24 * 3600) - baseSeconds + vStopTime
             End If
 
             vStartTime = tmUplStart2.Value.Hour * 3600 + tmUplStart2.Value.Minute * 60
@@ -269,10 +269,10 @@ Partial Public Class MainForm
             ' Example: slot 1 from 08:00 (28800) to 10:00 gives a stop of 7200. A start of 09:00
             ' gives 3600 and is rejected. A start of 07:00 gives 86400 - 28800 + 25200 = 82800 and
             ' is accepted as late in the same cycle.
-            If (vStartTime > vIntervalTime) Then
-                vStartTime -= vIntervalTime
+            If (vStartTime > baseSeconds) Then
+                vStartTime -= baseSeconds
             Else
-                vStartTime = (24 * 3600) - vIntervalTime + vStartTime
+                vStartTime = (24 * 3600) - baseSeconds + vStartTime
             End If
 
             ' A start equal to the previous stop passes, so back-to-back slots are allowed.
@@ -297,29 +297,29 @@ Partial Public Class MainForm
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 3 Then Return
 
-            Dim vIntervalTime As Integer
+            Dim baseSeconds As Integer
             Dim vStartTime As Integer
             Dim vStopTime As Integer
 
-            vIntervalTime = 0
+            baseSeconds = 0
             vStartTime = 0
             vStopTime = 0
 
-            vIntervalTime += tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+            baseSeconds += tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
             vStopTime = tmUplStop2.Value.Hour * 3600 + tmUplStop2.Value.Minute * 60
 
-            If (vStopTime > vIntervalTime) Then
-                vStopTime -= vIntervalTime
+            If (vStopTime > baseSeconds) Then
+                vStopTime -= baseSeconds
             Else
-                vStopTime = (24 * 3600) - vIntervalTime + vStopTime
+                vStopTime = (24 * 3600) - baseSeconds + vStopTime
             End If
 
             vStartTime = tmUplStart3.Value.Hour * 3600 + tmUplStart3.Value.Minute * 60
 
-            If (vStartTime > vIntervalTime) Then
-                vStartTime -= vIntervalTime
+            If (vStartTime > baseSeconds) Then
+                vStartTime -= baseSeconds
             Else
-                vStartTime = (24 * 3600) - vIntervalTime + vStartTime
+                vStartTime = (24 * 3600) - baseSeconds + vStartTime
             End If
 
             If (vStartTime < vStopTime) Then
@@ -341,29 +341,29 @@ Partial Public Class MainForm
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 4 Then Return
 
-            Dim vIntervalTime As Integer
+            Dim baseSeconds As Integer
             Dim vStartTime As Integer
             Dim vStopTime As Integer
 
-            vIntervalTime = 0
+            baseSeconds = 0
             vStartTime = 0
             vStopTime = 0
 
-            vIntervalTime += tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+            baseSeconds += tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
             vStopTime = tmUplStop3.Value.Hour * 3600 + tmUplStop3.Value.Minute * 60
 
-            If (vStopTime > vIntervalTime) Then
-                vStopTime -= vIntervalTime
+            If (vStopTime > baseSeconds) Then
+                vStopTime -= baseSeconds
             Else
-                vStopTime = (24 * 3600) - vIntervalTime + vStopTime
+                vStopTime = (24 * 3600) - baseSeconds + vStopTime
             End If
 
             vStartTime = tmUplStart4.Value.Hour * 3600 + tmUplStart4.Value.Minute * 60
 
-            If (vStartTime > vIntervalTime) Then
-                vStartTime -= vIntervalTime
+            If (vStartTime > baseSeconds) Then
+                vStartTime -= baseSeconds
             Else
-                vStartTime = (24 * 3600) - vIntervalTime + vStartTime
+                vStartTime = (24 * 3600) - baseSeconds + vStartTime
             End If
 
             If (vStartTime < vStopTime) Then
@@ -385,29 +385,29 @@ Partial Public Class MainForm
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 5 Then Return
 
-            Dim vIntervalTime As Integer
+            Dim baseSeconds As Integer
             Dim vStartTime As Integer
             Dim vStopTime As Integer
 
-            vIntervalTime = 0
+            baseSeconds = 0
             vStartTime = 0
             vStopTime = 0
 
-            vIntervalTime += tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+            baseSeconds += tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
             vStopTime = tmUplStop4.Value.Hour * 3600 + tmUplStop4.Value.Minute * 60
 
-            If (vStopTime > vIntervalTime) Then
-                vStopTime -= vIntervalTime
+            If (vStopTime > baseSeconds) Then
+                vStopTime -= baseSeconds
             Else
-                vStopTime = (24 * 3600) - vIntervalTime + vStopTime
+                vStopTime = (24 * 3600) - baseSeconds + vStopTime
             End If
 
             vStartTime = tmUplStart5.Value.Hour * 3600 + tmUplStart5.Value.Minute * 60
 
-            If (vStartTime > vIntervalTime) Then
-                vStartTime -= vIntervalTime
+            If (vStartTime > baseSeconds) Then
+                vStartTime -= baseSeconds
             Else
-                vStartTime = (24 * 3600) - vIntervalTime + vStartTime
+                vStartTime = (24 * 3600) - baseSeconds + vStartTime
             End If
 
             If (vStartTime < vStopTime) Then
@@ -429,29 +429,29 @@ Partial Public Class MainForm
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 6 Then Return
 
-            Dim vIntervalTime As Integer
+            Dim baseSeconds As Integer
             Dim vStartTime As Integer
             Dim vStopTime As Integer
 
-            vIntervalTime = 0
+            baseSeconds = 0
             vStartTime = 0
             vStopTime = 0
 
-            vIntervalTime += tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+            baseSeconds += tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
             vStopTime = tmUplStop5.Value.Hour * 3600 + tmUplStop5.Value.Minute * 60
 
-            If (vStopTime > vIntervalTime) Then
-                vStopTime -= vIntervalTime
+            If (vStopTime > baseSeconds) Then
+                vStopTime -= baseSeconds
             Else
-                vStopTime = (24 * 3600) - vIntervalTime + vStopTime
+                vStopTime = (24 * 3600) - baseSeconds + vStopTime
             End If
 
             vStartTime = tmUplStart6.Value.Hour * 3600 + tmUplStart6.Value.Minute * 60
 
-            If (vStartTime > vIntervalTime) Then
-                vStartTime -= vIntervalTime
+            If (vStartTime > baseSeconds) Then
+                vStartTime -= baseSeconds
             Else
-                vStartTime = (24 * 3600) - vIntervalTime + vStartTime
+                vStartTime = (24 * 3600) - baseSeconds + vStartTime
             End If
 
             If (vStartTime < vStopTime) Then
@@ -473,29 +473,29 @@ Partial Public Class MainForm
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 2 Then Return
 
-            Dim vIntervalTime As Integer
+            Dim baseSeconds As Integer
             Dim vStartTime As Integer
             Dim vStopTime As Integer
 
-            vIntervalTime = 0
+            baseSeconds = 0
             vStartTime = 0
             vStopTime = 0
 
-            vIntervalTime += tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+            baseSeconds += tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
             vStartTime = tmUplStart2.Value.Hour * 3600 + tmUplStart2.Value.Minute * 60
 
-            If (vStartTime > vIntervalTime) Then
-                vStartTime -= vIntervalTime
+            If (vStartTime > baseSeconds) Then
+                vStartTime -= baseSeconds
             Else
-                vStartTime = (24 * 3600) - vIntervalTime + vStartTime
+                vStartTime = (24 * 3600) - baseSeconds + vStartTime
             End If
 
             vStopTime = tmUplStop2.Value.Hour * 3600 + tmUplStop2.Value.Minute * 60
 
-            If (vStopTime > vIntervalTime) Then
-                vStopTime -= vIntervalTime
+            If (vStopTime > baseSeconds) Then
+                vStopTime -= baseSeconds
             Else
-                vStopTime = (24 * 3600) - vIntervalTime + vStopTime
+                vStopTime = (24 * 3600) - baseSeconds + vStopTime
             End If
 
             If (vStopTime < vStartTime) Then
@@ -517,29 +517,29 @@ Partial Public Class MainForm
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 3 Then Return
 
-            Dim vIntervalTime As Integer
+            Dim baseSeconds As Integer
             Dim vStartTime As Integer
             Dim vStopTime As Integer
 
-            vIntervalTime = 0
+            baseSeconds = 0
             vStartTime = 0
             vStopTime = 0
 
-            vIntervalTime += tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+            baseSeconds += tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
             vStartTime = tmUplStart3.Value.Hour * 3600 + tmUplStart3.Value.Minute * 60
 
-            If (vStartTime > vIntervalTime) Then
-                vStartTime -= vIntervalTime
+            If (vStartTime > baseSeconds) Then
+                vStartTime -= baseSeconds
             Else
-                vStartTime = (24 * 3600) - vIntervalTime + vStartTime
+                vStartTime = (24 * 3600) - baseSeconds + vStartTime
             End If
 
             vStopTime = tmUplStop3.Value.Hour * 3600 + tmUplStop3.Value.Minute * 60
 
-            If (vStopTime > vIntervalTime) Then
-                vStopTime -= vIntervalTime
+            If (vStopTime > baseSeconds) Then
+                vStopTime -= baseSeconds
             Else
-                vStopTime = (24 * 3600) - vIntervalTime + vStopTime
+                vStopTime = (24 * 3600) - baseSeconds + vStopTime
             End If
 
             If (vStopTime < vStartTime) Then
@@ -560,29 +560,29 @@ Partial Public Class MainForm
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 4 Then Return
 
-            Dim vIntervalTime As Integer
+            Dim baseSeconds As Integer
             Dim vStartTime As Integer
             Dim vStopTime As Integer
 
-            vIntervalTime = 0
+            baseSeconds = 0
             vStartTime = 0
             vStopTime = 0
 
-            vIntervalTime += tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+            baseSeconds += tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
             vStartTime = tmUplStart4.Value.Hour * 3600 + tmUplStart4.Value.Minute * 60
 
-            If (vStartTime > vIntervalTime) Then
-                vStartTime -= vIntervalTime
+            If (vStartTime > baseSeconds) Then
+                vStartTime -= baseSeconds
             Else
-                vStartTime = (24 * 3600) - vIntervalTime + vStartTime
+                vStartTime = (24 * 3600) - baseSeconds + vStartTime
             End If
 
             vStopTime = tmUplStop4.Value.Hour * 3600 + tmUplStop4.Value.Minute * 60
 
-            If (vStopTime > vIntervalTime) Then
-                vStopTime -= vIntervalTime
+            If (vStopTime > baseSeconds) Then
+                vStopTime -= baseSeconds
             Else
-                vStopTime = (24 * 3600) - vIntervalTime + vStopTime
+                vStopTime = (24 * 3600) - baseSeconds + vStopTime
             End If
 
             If (vStopTime < vStartTime) Then
@@ -603,29 +603,29 @@ Partial Public Class MainForm
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 5 Then Return
 
-            Dim vIntervalTime As Integer
+            Dim baseSeconds As Integer
             Dim vStartTime As Integer
             Dim vStopTime As Integer
 
-            vIntervalTime = 0
+            baseSeconds = 0
             vStartTime = 0
             vStopTime = 0
 
-            vIntervalTime += tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+            baseSeconds += tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
             vStartTime = tmUplStart5.Value.Hour * 3600 + tmUplStart5.Value.Minute * 60
 
-            If (vStartTime > vIntervalTime) Then
-                vStartTime -= vIntervalTime
+            If (vStartTime > baseSeconds) Then
+                vStartTime -= baseSeconds
             Else
-                vStartTime = (24 * 3600) - vIntervalTime + vStartTime
+                vStartTime = (24 * 3600) - baseSeconds + vStartTime
             End If
 
             vStopTime = tmUplStop5.Value.Hour * 3600 + tmUplStop5.Value.Minute * 60
 
-            If (vStopTime > vIntervalTime) Then
-                vStopTime -= vIntervalTime
+            If (vStopTime > baseSeconds) Then
+                vStopTime -= baseSeconds
             Else
-                vStopTime = (24 * 3600) - vIntervalTime + vStopTime
+                vStopTime = (24 * 3600) - baseSeconds + vStopTime
             End If
 
             If (vStopTime < vStartTime) Then
@@ -646,29 +646,29 @@ Partial Public Class MainForm
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value < 6 Then Return
 
-            Dim vIntervalTime As Integer
+            Dim baseSeconds As Integer
             Dim vStartTime As Integer
             Dim vStopTime As Integer
 
-            vIntervalTime = 0
+            baseSeconds = 0
             vStartTime = 0
             vStopTime = 0
 
-            vIntervalTime += tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+            baseSeconds += tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
             vStartTime = tmUplStart6.Value.Hour * 3600 + tmUplStart6.Value.Minute * 60
 
-            If (vStartTime > vIntervalTime) Then
-                vStartTime -= vIntervalTime
+            If (vStartTime > baseSeconds) Then
+                vStartTime -= baseSeconds
             Else
-                vStartTime = (24 * 3600) - vIntervalTime + vStartTime
+                vStartTime = (24 * 3600) - baseSeconds + vStartTime
             End If
 
             vStopTime = tmUplStop6.Value.Hour * 3600 + tmUplStop6.Value.Minute * 60
 
-            If (vStopTime > vIntervalTime) Then
-                vStopTime -= vIntervalTime
+            If (vStopTime > baseSeconds) Then
+                vStopTime -= baseSeconds
             Else
-                vStopTime = (24 * 3600) - vIntervalTime + vStopTime
+                vStopTime = (24 * 3600) - baseSeconds + vStopTime
             End If
 
             If (vStopTime < vStartTime) Then
@@ -713,19 +713,19 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub mnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnHelp.Click
         Try
-            Dim monhn As New Process()
+            Dim helpProcess As New Process()
             ' Model_Name is read late-bound through DataSource, so a wrong or absent member fails
             ' only at run time.
             If BscSystemInfo.DataSource.Model_Name = "CL29" Then
                 InitialFileHelp = "CL29 Utility.pdf"
-                monhn.StartInfo.FileName = My.Application.Info.DirectoryPath & "\CL29\Help\" & InitialFileHelp
+                helpProcess.StartInfo.FileName = My.Application.Info.DirectoryPath & "\CL29\Help\" & InitialFileHelp
             ElseIf BscSystemInfo.DataSource.Model_Name = "CL32" Then
                 InitialFileHelp = "CL32 Utility.pdf"
-                monhn.StartInfo.FileName = My.Application.Info.DirectoryPath & "\CL32\Help\" & InitialFileHelp
+                helpProcess.StartInfo.FileName = My.Application.Info.DirectoryPath & "\CL32\Help\" & InitialFileHelp
             End If
             ' For a model name other than the two listed, no file name is set, so Start throws.
             ' The catch then shows no message, because it tests the same two names.
-            monhn.Start()
+            helpProcess.Start()
         Catch ex As Exception
             If BscSystemInfo.DataSource.Model_Name = "CL29" Then
                 MessageBox.Show("Can't open Help File.", "CL29 - Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
