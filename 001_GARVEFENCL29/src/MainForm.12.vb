@@ -398,7 +398,7 @@ Partial Public Class MainForm
             Dim sndValue0(0) As Byte
             sndValue0(0) = 0
             Dim tmpByteData() As Byte = sndValue0
-            Dim msbByte, lsbByte As Byte
+            Dim signByte, magnitude As Byte
             Dim rtcValue As SByte
 
             tmpByteData = Encoding.ASCII.GetBytes("#FFTREA" + Chr(13))
@@ -411,21 +411,21 @@ Partial Public Class MainForm
             tmpByteData = mHwConfig.CurrentChannel.GetByteData
             strHex = Encoding.ASCII.GetString(tmpByteData)
 
-            msbByte = 0 : lsbByte = 0 : rtcValue = 0
+            signByte = 0 : magnitude = 0 : rtcValue = 0
             ' The parse assumes the reply starts with "TREA>". Characters 5-6 hold the sign byte
             ' and 7-8 the magnitude, both hex. Example: "TREA>0105" gives -5 and "TREA>003F" gives
             ' 63. A sign byte other than 0 or 1 leaves the value 0.
             If (strHex.Contains("TREA>0")) Then
-                msbByte = Convert.ToByte(strHex.Substring(5, 2), 16)
-                lsbByte = Convert.ToByte(strHex.Substring(7, 2), 16)
+                signByte = Convert.ToByte(strHex.Substring(5, 2), 16)
+                magnitude = Convert.ToByte(strHex.Substring(7, 2), 16)
                 ' Only the low 6 bits carry the magnitude (0..63). This keeps the negated value
                 ' inside SByte range.
-                lsbByte = lsbByte And &H3F
+                magnitude = magnitude And &H3F
 
-                If msbByte = 0 Then
-                    rtcValue = lsbByte
-                ElseIf msbByte = 1 Then
-                    rtcValue = lsbByte * -1
+                If signByte = 0 Then
+                    rtcValue = magnitude
+                ElseIf signByte = 1 Then
+                    rtcValue = magnitude * -1
                 End If
                 txtCalRtc.Text = rtcValue.ToString
             Else
@@ -471,8 +471,8 @@ Partial Public Class MainForm
             Dim byte4(0) As Byte : byte4(0) = 0
             Dim cmdData() As Byte = byte4
             Dim byte5(0) As Byte : byte5(0) = 0
-            Dim tmpValue5() As Byte = byte5
-            Dim Errv As Byte = 0
+            Dim errorBytes() As Byte = byte5
+            Dim errorCode As Byte = 0
 
             ' Positive and negative errors use different steps per code (4.069 and 2.035 ppm). The
             ' quotient must be 63 (&H3F) or less, the same 6-bit range that btnRdCalRtc masks out.
@@ -482,17 +482,17 @@ Partial Public Class MainForm
                 ' The assignment to Byte rounds to the nearest whole number. A quotient above 255
                 ' fails in the conversion itself before the range check, and the Catch below shows
                 ' that message instead.
-                Errv = rtcError / 4.069 : If Errv > &H3F Then Throw New Exception("Error is over range")
-                tmpValue5 = BitConverter.GetBytes(CType(Errv, Int16))
-                ' Errv is at most 63, so it fits in the first byte of the Int16. On little-endian
-                ' Windows that byte is the low byte.
-                Array.ConstrainedCopy(tmpValue5, 0, cmdData, 0, 1)
+                errorCode = rtcError / 4.069 : If errorCode > &H3F Then Throw New Exception("Error is over range")
+                errorBytes = BitConverter.GetBytes(CType(errorCode, Int16))
+                ' errorCode is at most 63, so it fits in the first byte of the Int16. On
+                ' little-endian Windows that byte is the low byte.
+                Array.ConstrainedCopy(errorBytes, 0, cmdData, 0, 1)
                 strHex = ConvByteToAscii(cmdData)
                 cmdData = Encoding.ASCII.GetBytes("#FFTCAL00" + strHex + Chr(13))
             Else
-                Errv = rtcError / 2.035 * -1 : If Errv > &H3F Then Throw New Exception("Error is over range")
-                tmpValue5 = BitConverter.GetBytes(CType(Errv, Int16))
-                Array.ConstrainedCopy(tmpValue5, 0, cmdData, 0, 1)
+                errorCode = rtcError / 2.035 * -1 : If errorCode > &H3F Then Throw New Exception("Error is over range")
+                errorBytes = BitConverter.GetBytes(CType(errorCode, Int16))
+                Array.ConstrainedCopy(errorBytes, 0, cmdData, 0, 1)
                 strHex = ConvByteToAscii(cmdData)
                 cmdData = Encoding.ASCII.GetBytes("#FFTCAL01" + strHex + Chr(13))
             End If
