@@ -85,44 +85,44 @@ Public Class CompensateForm
     ''' </summary>
     Private Sub GetFromNonBindingData()
 
-        Dim I As Single = 0
+        Dim value As Single = 0
 
         If Me.numChCmp.Value = 1 Then
-            I = BscAnalogInfo1.DataSource.Zero_Compensate
-            Me.txtZeroCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo1.DataSource.Zero_Compensate
+            Me.txtZeroCmp.Text = value.ToString("F7")
 
-            I = BscAnalogInfo1.DataSource.Span_Compensate
-            Me.txtSpanCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo1.DataSource.Span_Compensate
+            Me.txtSpanCmp.Text = value.ToString("F7")
 
-            I = BscAnalogInfo1.DataSource.Bias_Compensate
-            Me.txtBiasCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo1.DataSource.Bias_Compensate
+            Me.txtBiasCmp.Text = value.ToString("F7")
         ElseIf Me.numChCmp.Value = 2 Then
-            I = BscAnalogInfo2.DataSource.Zero_Compensate
-            Me.txtZeroCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo2.DataSource.Zero_Compensate
+            Me.txtZeroCmp.Text = value.ToString("F7")
 
-            I = BscAnalogInfo2.DataSource.Span_Compensate
-            Me.txtSpanCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo2.DataSource.Span_Compensate
+            Me.txtSpanCmp.Text = value.ToString("F7")
 
-            I = BscAnalogInfo2.DataSource.Bias_Compensate
-            Me.txtBiasCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo2.DataSource.Bias_Compensate
+            Me.txtBiasCmp.Text = value.ToString("F7")
         ElseIf Me.numChCmp.Value = 3 Then
-            I = BscAnalogInfo3.DataSource.Zero_Compensate
-            Me.txtZeroCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo3.DataSource.Zero_Compensate
+            Me.txtZeroCmp.Text = value.ToString("F7")
 
-            I = BscAnalogInfo3.DataSource.Span_Compensate
-            Me.txtSpanCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo3.DataSource.Span_Compensate
+            Me.txtSpanCmp.Text = value.ToString("F7")
 
-            I = BscAnalogInfo3.DataSource.Bias_Compensate
-            Me.txtBiasCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo3.DataSource.Bias_Compensate
+            Me.txtBiasCmp.Text = value.ToString("F7")
         ElseIf Me.numChCmp.Value = 4 Then
-            I = BscAnalogInfo4.DataSource.Zero_Compensate
-            Me.txtZeroCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo4.DataSource.Zero_Compensate
+            Me.txtZeroCmp.Text = value.ToString("F7")
 
-            I = BscAnalogInfo4.DataSource.Span_Compensate
-            Me.txtSpanCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo4.DataSource.Span_Compensate
+            Me.txtSpanCmp.Text = value.ToString("F7")
 
-            I = BscAnalogInfo4.DataSource.Bias_Compensate
-            Me.txtBiasCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo4.DataSource.Bias_Compensate
+            Me.txtBiasCmp.Text = value.ToString("F7")
         End If
 
     End Sub
@@ -131,8 +131,6 @@ Public Class CompensateForm
     ''' number makes Convert.ToSingle throw, and brnWrCmp catches and shows it.
     ''' </summary>
     Private Sub SetToNonBindingData()
-
-        Dim I As Single = 0
 
         If Me.numChCmp.Value = 1 Then
             BscAnalogInfo1.DataSource.Zero_Compensate = Convert.ToSingle(Me.txtZeroCmp.Text)
@@ -206,25 +204,25 @@ Public Class CompensateForm
             ' characters makes Substring throw.
             If myResponseString.Contains("RINP>") Then
                 'get AI
-                Dim modbusByte() As Byte = ConvValueAsciiToByte(myResponseString.Substring(5, 56), 56)
+                Dim inputBytes() As Byte = ConvValueAsciiToByte(myResponseString.Substring(5, 56), 56)
                 ' The four Singles use bytes 0 to 15 in the machine's byte order. On little-endian
                 ' Windows the first hex pair is the lowest byte of channel 1's value.
-                Dim aiOnePoint As Single = BitConverter.ToSingle(modbusByte, 0)
-                Dim aiTwoPoint As Single = BitConverter.ToSingle(modbusByte, 4)
-                Dim aiThreePoint As Single = BitConverter.ToSingle(modbusByte, 8)
-                Dim aiFourPoint As Single = BitConverter.ToSingle(modbusByte, 12)
+                Dim ai1Value As Single = BitConverter.ToSingle(inputBytes, 0)
+                Dim ai2Value As Single = BitConverter.ToSingle(inputBytes, 4)
+                Dim ai3Value As Single = BitConverter.ToSingle(inputBytes, 8)
+                Dim ai4Value As Single = BitConverter.ToSingle(inputBytes, 12)
 
                 tlsLabel.Text = "Read AI value completely"
                 tmrShowSt.Enabled = True
 
                 If Me.numChCmp.Value = 1 Then
-                    Me.txtAiValue.Text = aiOnePoint.ToString(Format_Point(mHwConfig.MainDisp.numAi1Point.Value))
+                    Me.txtAiValue.Text = ai1Value.ToString(Format_Point(mHwConfig.MainDisp.numAi1Point.Value))
                 ElseIf Me.numChCmp.Value = 2 Then
-                    Me.txtAiValue.Text = aiTwoPoint.ToString(Format_Point(mHwConfig.MainDisp.numAi2Point.Value))
+                    Me.txtAiValue.Text = ai2Value.ToString(Format_Point(mHwConfig.MainDisp.numAi2Point.Value))
                 ElseIf Me.numChCmp.Value = 3 Then
-                    Me.txtAiValue.Text = aiThreePoint.ToString(Format_Point(mHwConfig.MainDisp.numAi3Point.Value))
+                    Me.txtAiValue.Text = ai3Value.ToString(Format_Point(mHwConfig.MainDisp.numAi3Point.Value))
                 ElseIf Me.numChCmp.Value = 4 Then
-                    Me.txtAiValue.Text = aiFourPoint.ToString(Format_Point(mHwConfig.MainDisp.numAi4Point.Value))
+                    Me.txtAiValue.Text = ai4Value.ToString(Format_Point(mHwConfig.MainDisp.numAi4Point.Value))
                 End If
 
             End If
@@ -260,10 +258,10 @@ Public Class CompensateForm
         End If
 
         'send message save to flash
-        Dim searchMessage As Byte() = System.Text.Encoding.ASCII.GetBytes("#FFSVCR" + vbCr)
+        Dim saveCommand As Byte() = System.Text.Encoding.ASCII.GetBytes("#FFSVCR" + vbCr)
         ' Shorter than the 5000 ms used for reading the input value.
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
-        If mHwConfig.CurrentChannel.SendMessage(searchMessage) = False Then
+        If mHwConfig.CurrentChannel.SendMessage(saveCommand) = False Then
             MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
             Return
         Else
@@ -317,23 +315,23 @@ Public Class CompensateForm
 
         If myResponseString.Contains("RINP>") Then
             'get AI
-            Dim modbusByte() As Byte = ConvValueAsciiToByte(myResponseString.Substring(5, 56), 56)
-            Dim aiOnePoint As Single = BitConverter.ToSingle(modbusByte, 0)
-            Dim aiTwoPoint As Single = BitConverter.ToSingle(modbusByte, 4)
-            Dim aiThreePoint As Single = BitConverter.ToSingle(modbusByte, 8)
-            Dim aiFourPoint As Single = BitConverter.ToSingle(modbusByte, 12)
+            Dim inputBytes() As Byte = ConvValueAsciiToByte(myResponseString.Substring(5, 56), 56)
+            Dim ai1Value As Single = BitConverter.ToSingle(inputBytes, 0)
+            Dim ai2Value As Single = BitConverter.ToSingle(inputBytes, 4)
+            Dim ai3Value As Single = BitConverter.ToSingle(inputBytes, 8)
+            Dim ai4Value As Single = BitConverter.ToSingle(inputBytes, 12)
 
             tlsLabel.Text = "Read AI value completely"
             tmrShowSt.Enabled = True
 
             If Me.numChCmp.Value = 1 Then
-                Me.txtAiValue.Text = aiOnePoint.ToString(Format_Point(mHwConfig.MainDisp.numAi1Point.Value))
+                Me.txtAiValue.Text = ai1Value.ToString(Format_Point(mHwConfig.MainDisp.numAi1Point.Value))
             ElseIf Me.numChCmp.Value = 2 Then
-                Me.txtAiValue.Text = aiTwoPoint.ToString(Format_Point(mHwConfig.MainDisp.numAi2Point.Value))
+                Me.txtAiValue.Text = ai2Value.ToString(Format_Point(mHwConfig.MainDisp.numAi2Point.Value))
             ElseIf Me.numChCmp.Value = 3 Then
-                Me.txtAiValue.Text = aiThreePoint.ToString(Format_Point(mHwConfig.MainDisp.numAi3Point.Value))
+                Me.txtAiValue.Text = ai3Value.ToString(Format_Point(mHwConfig.MainDisp.numAi3Point.Value))
             ElseIf Me.numChCmp.Value = 4 Then
-                Me.txtAiValue.Text = aiFourPoint.ToString(Format_Point(mHwConfig.MainDisp.numAi4Point.Value))
+                Me.txtAiValue.Text = ai4Value.ToString(Format_Point(mHwConfig.MainDisp.numAi4Point.Value))
             End If
 
         End If
@@ -349,44 +347,44 @@ Public Class CompensateForm
         ' Until CL29 is set the sources hold no channel objects, so the reads below would fail.
         If mHwConfig Is Nothing Then Return
 
-        Dim I As Single = 0
+        Dim value As Single = 0
 
         If Me.numChCmp.Value = 1 Then
-            I = BscAnalogInfo1.DataSource.Zero_Compensate
-            Me.txtZeroCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo1.DataSource.Zero_Compensate
+            Me.txtZeroCmp.Text = value.ToString("F7")
 
-            I = BscAnalogInfo1.DataSource.Span_Compensate
-            Me.txtSpanCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo1.DataSource.Span_Compensate
+            Me.txtSpanCmp.Text = value.ToString("F7")
 
-            I = BscAnalogInfo1.DataSource.Bias_Compensate
-            Me.txtBiasCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo1.DataSource.Bias_Compensate
+            Me.txtBiasCmp.Text = value.ToString("F7")
         ElseIf Me.numChCmp.Value = 2 Then
-            I = BscAnalogInfo2.DataSource.Zero_Compensate
-            Me.txtZeroCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo2.DataSource.Zero_Compensate
+            Me.txtZeroCmp.Text = value.ToString("F7")
 
-            I = BscAnalogInfo2.DataSource.Span_Compensate
-            Me.txtSpanCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo2.DataSource.Span_Compensate
+            Me.txtSpanCmp.Text = value.ToString("F7")
 
-            I = BscAnalogInfo2.DataSource.Bias_Compensate
-            Me.txtBiasCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo2.DataSource.Bias_Compensate
+            Me.txtBiasCmp.Text = value.ToString("F7")
         ElseIf Me.numChCmp.Value = 3 Then
-            I = BscAnalogInfo3.DataSource.Zero_Compensate
-            Me.txtZeroCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo3.DataSource.Zero_Compensate
+            Me.txtZeroCmp.Text = value.ToString("F7")
 
-            I = BscAnalogInfo3.DataSource.Span_Compensate
-            Me.txtSpanCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo3.DataSource.Span_Compensate
+            Me.txtSpanCmp.Text = value.ToString("F7")
 
-            I = BscAnalogInfo3.DataSource.Bias_Compensate
-            Me.txtBiasCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo3.DataSource.Bias_Compensate
+            Me.txtBiasCmp.Text = value.ToString("F7")
         ElseIf Me.numChCmp.Value = 4 Then
-            I = BscAnalogInfo4.DataSource.Zero_Compensate
-            Me.txtZeroCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo4.DataSource.Zero_Compensate
+            Me.txtZeroCmp.Text = value.ToString("F7")
 
-            I = BscAnalogInfo4.DataSource.Span_Compensate
-            Me.txtSpanCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo4.DataSource.Span_Compensate
+            Me.txtSpanCmp.Text = value.ToString("F7")
 
-            I = BscAnalogInfo4.DataSource.Bias_Compensate
-            Me.txtBiasCmp.Text = I.ToString("F7")
+            value = BscAnalogInfo4.DataSource.Bias_Compensate
+            Me.txtBiasCmp.Text = value.ToString("F7")
         End If
     End Sub
 
