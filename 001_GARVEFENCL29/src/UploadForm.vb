@@ -123,13 +123,12 @@ Public Class UploadForm
         Try
             ' Retrieve the socket from the state object.
             Dim client As Socket = CType(ar.AsyncState, Socket)
-            Dim bytesSent As Integer
 
             ' Signal that the data has been sent.
             sendDone.Set()
 
             ' Complete sending the data to the remote device.
-            bytesSent = client.EndSend(ar)
+            client.EndSend(ar)
         Catch e As Exception
             Console.WriteLine(e.ToString())
         End Try
@@ -305,14 +304,12 @@ Public Class UploadForm
 
     Private Function uploadData() As String
         Dim uploadFile As StreamReader = Nothing
-        Dim byteData(255) As Byte
-        Dim byteBuf(255) As Byte
         Dim client As Socket
         Dim tmpStr As String
         Dim group As String
         Dim serialNumber As String
         Dim address As String
-        Dim copyNum As Integer
+        Dim sentCount As Integer
         Dim port As Integer
         Dim path As String
         Dim accessKey As String
@@ -322,9 +319,8 @@ Public Class UploadForm
         Dim tableName As String
         Dim deviceName As String
         Dim response As String
-        Dim tmpLng As Integer
+        Dim contentLength As Integer
         Dim tmpSng As Single
-        Dim count As Integer
         Dim str As String
         Dim recCount As UInt16
         Dim totalRec As Integer
@@ -333,7 +329,7 @@ Public Class UploadForm
         Dim chk2 As Byte
         Dim chk3 As Byte
         Dim seqNum As UInt16
-        Dim a() As String
+        Dim values() As String
         Dim i As Integer
 
         Dim allData As String
@@ -360,12 +356,11 @@ Public Class UploadForm
         path = path.TrimStart("/")
         path = path.TrimEnd("/")
         Try
-            copyNum = 0
+            sentCount = 0
             ' The line count fixes totalRec. An empty file sends one request with RECNUM=0 and
-            ' then finishes at the copyNum check.
+            ' then finishes at the sentCount check.
             totalRec = IO.File.ReadAllLines(fname).Length
             restNum = totalRec
-            count = 0
             str = ""
             uploadFile = New StreamReader(fname)
             Do
@@ -419,11 +414,11 @@ Public Class UploadForm
                 ' characters, plus 8 hex characters per checked channel. For example, 3 checked
                 ' channels and 1000 records give (18 + 24) * 1000 = 42000, plus the form text in
                 ' str. Everything is ASCII, so characters equal bytes.
-                tmpLng = (18 + trackGetSize()) * recCount
+                contentLength = (18 + trackGetSize()) * recCount
 
-                tmpLng = tmpLng + str.Length
+                contentLength = contentLength + str.Length
 
-                allData = allData & "Content-Length: " + tmpLng.ToString() & ControlChars.CrLf & ControlChars.CrLf
+                allData = allData & "Content-Length: " + contentLength.ToString() & ControlChars.CrLf & ControlChars.CrLf
                 allData = allData + str
 
                 If SocketSend(client, allData) = False Then
@@ -455,7 +450,7 @@ Public Class UploadForm
                     ' The values hold only the checked channels, AI first and then DI, in control
                     ' order. The index i advances only on checked boxes, so the file columns must
                     ' follow that same order.
-                    a = str.Split(",")
+                    values = str.Split(",")
 
                     allData = allData & ControlChars.CrLf
                     'caculate Time
@@ -473,7 +468,7 @@ Public Class UploadForm
                     i = 0
                     For Each ctrlAi As CheckBox In chkAiCtrls
                         If ctrlAi.Checked Then
-                            tmpSng = CType(a(i), Single)
+                            tmpSng = CType(values(i), Single)
                             i = i + 1
                             floatByte = BitConverter.GetBytes(tmpSng)
                             ' BitConverter gives the low byte first on little-endian machines, so
@@ -488,7 +483,7 @@ Public Class UploadForm
 
                     For Each ctrlDi As CheckBox In chkDiCtrls
                         If ctrlDi.Checked Then
-                            tmpSng = CType(a(i), Single)
+                            tmpSng = CType(values(i), Single)
                             i = i + 1
                             floatByte = BitConverter.GetBytes(tmpSng)
                             allData = allData + floatByte(3).ToString("X2")
@@ -500,7 +495,7 @@ Public Class UploadForm
 
                     recCount = recCount - 1
                     restNum = restNum - 1
-                    copyNum = copyNum + 1
+                    sentCount = sentCount + 1
 
                     ' Record text is flushed in chunks of just over 1200 characters. The server
                     ' receives one continuous body across these sends.
@@ -532,7 +527,7 @@ Public Class UploadForm
 
                 ' The loop ends only when every line has been sent. Otherwise another batch starts
                 ' with a new socket.
-                If copyNum >= totalRec Then
+                If sentCount >= totalRec Then
                     uploadFile.Close()
                     uploadFile = Nothing
                     If response.Contains("Ok:UDTTG") Then
