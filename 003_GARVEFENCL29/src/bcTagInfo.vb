@@ -1,8 +1,8 @@
 Imports MELVANEX
 
 ''' <summary>
-''' This class represent one record from the ble_tag_info table
-''' in the SG engine internal bGigaSQL database.
+''' Wraps one row of the "TagInfo" page. Each property reads and writes the column of the same
+''' name in mdrSource.
 ''' </summary>
 Public Class bcTagInfo
 	Inherits cNStepEntity
