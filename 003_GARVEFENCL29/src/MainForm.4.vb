@@ -278,7 +278,6 @@ Partial Public Class MainForm
                 If svRec.ShowDialog = Windows.Forms.DialogResult.OK Then
                     'Create the log file for writing
                     Dim fileLog As StreamWriter
-                    Dim sendByte(64) As Byte
                     ' False overwrites any existing file with the response text.
                     fileLog = My.Computer.FileSystem.OpenTextFileWriter(svRec.FileName, False)
                     fileLog.Write(txtCmdResp.Text)
@@ -575,7 +574,7 @@ Partial Public Class MainForm
             ReDim fbuf(255)
             ReDim tbuf(255)
 
-            Dim byteVals(3) As Byte
+            Dim byteVals As Byte()
             ' Record index 0 is sent as four little-endian bytes, which become "00000000".
             byteVals = BitConverter.GetBytes(0)
             str = ConvByteToAscii(byteVals)
@@ -674,7 +673,7 @@ Partial Public Class MainForm
                 ' Leftover bytes are drained so they are not taken as the start of the record
                 ' data.
                 If comPort.BytesToRead > 0 Then
-                    Dim strTemp As String = comPort.ReadExisting()
+                    comPort.ReadExisting()
                 End If
                 comPort.Write(sendBytes, 0, sendBytes.Length)
                 ' An upper bound of Record_len gives one spare byte beyond the data.

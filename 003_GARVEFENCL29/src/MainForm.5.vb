@@ -13,7 +13,7 @@ Partial Public Class MainForm
     ''' 231, within the 512-byte buffer SaveFileWDA uses.
     ''' </summary>
     Private Function CreateHeaderWDA(ByVal samp As Integer, ByVal startTime As DateTime, ByRef bytDst() As Byte) As Integer
-        Dim vByte() As Byte = New Byte(255) {}
+        Dim vByte() As Byte
         Dim vNumInput As UInt16 = 0
         Dim vSizeSamp As UInt16 = 0
         Dim strItemName As String = ""
@@ -271,7 +271,7 @@ Partial Public Class MainForm
             Dim bytSRecord()() As Byte = {New Byte(30) {}, New Byte(30) {}, New Byte(30) {}}
             Dim strCommand As String = ""
             Dim strCmd() As Byte
-            Dim vByte() As Byte = New Byte(3) {}
+            Dim vByte() As Byte
             Dim sSendSize As Integer = 0
             Dim vTimeSign(2) As DateTime
             Dim sSamp(1) As Integer
@@ -336,7 +336,7 @@ Partial Public Class MainForm
                 ' is read straight from the port as raw binary, Start_Count records of
                 ' mDownloadRecordSize bytes each.
                 If (USBPort.COMPort.BytesToRead > 0) Then
-                    Dim dummy As String = USBPort.COMPort.ReadExisting
+                    USBPort.COMPort.ReadExisting()
                 End If
                 USBPort.COMPort.Write(strCmd, 0, strCmd.Length)
                 ' ReDim gives iRead + 1 bytes, and the loop stops when exactly iRead bytes have
@@ -378,16 +378,16 @@ Partial Public Class MainForm
                     Array.Copy(strCmd, p, bytSRecord(2), 0, 31)
                     p += mDownloadRecordSize
                     year = BitConverter.ToUInt16(bytSRecord(2), 0)
-                    month = CType(bytSRecord(2)(2), Byte)
-                    day = CType(bytSRecord(2)(3), Byte)
-                    hour = CType(bytSRecord(2)(4), Byte)
-                    minute = CType(bytSRecord(2)(5), Byte)
-                    second = CType(bytSRecord(2)(6), Byte)
+                    month = bytSRecord(2)(2)
+                    day = bytSRecord(2)(3)
+                    hour = bytSRecord(2)(4)
+                    minute = bytSRecord(2)(5)
+                    second = bytSRecord(2)(6)
                     ' New DateTime throws on an out-of-range month, day or time byte. The Catch
                     ' below then ends the whole download and reports the message.
                     vTimeSign(2) = New DateTime(year, month, day, hour, minute, second)
                     ' Seconds since midnight. For example, 01:30:15 gives 5415.
-                    vstamp(1) = CType(hour * 3600 + minute * 60 + second, Integer)
+                    vstamp(1) = hour * 3600 + minute * 60 + second
                     LeapYear = CType(isLeapYear(year), Byte)
                     vOffset(1) = 0
 

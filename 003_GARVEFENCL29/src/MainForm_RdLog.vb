@@ -99,7 +99,6 @@ Partial Public Class MainForm
                             svRec.Filter = "Text Files ( *.txt )|*.txt"
                             If svRec.ShowDialog = DialogResult.OK Then
                                 Dim sfileStream As StreamWriter
-                                Dim data(64) As Byte
                                 ' Append is False, so an existing file is overwritten.
                                 sfileStream = My.Computer.FileSystem.OpenTextFileWriter(svRec.FileName, False)
                                 sfileStream.Write(txtLogger.Text)
@@ -179,7 +178,7 @@ Partial Public Class MainForm
             If svRec.ShowDialog = DialogResult.OK Then
                 Dim idx As Integer = 0
                 Dim data(63) As Byte
-                Dim temp(63) As Byte
+                Dim temp() As Byte
                 Dim strTmp As String
                 ' FileMode.Create truncates an existing file, so an export replaces it rather than
                 ' appending.
