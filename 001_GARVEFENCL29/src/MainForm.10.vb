@@ -474,8 +474,6 @@ Partial Public Class MainForm
                 Me.Cursor = Cursors.WaitCursor
                 svRec.Filter = "Text Files ( *.txt )|*.txt"
                 If svRec.ShowDialog() = DialogResult.OK Then
-                    Dim yData(64) As Byte
-
                     ' False means an existing file is overwritten, not appended to.
                     Dim file As System.IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(svRec.FileName, False)
                     file.Write(txtCmdResp.Text)

@@ -693,8 +693,7 @@ Partial Public Class MainForm
     ''' instance.
     ''' </summary>
     Public Shared Function GetAppPath() As String
-        Dim vAppPath As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
-        Return vAppPath
+        Return Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
     End Function
 
     ''' <summary>

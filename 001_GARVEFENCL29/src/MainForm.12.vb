@@ -395,9 +395,7 @@ Partial Public Class MainForm
 
         Try
 
-            Dim sndValue0(0) As Byte
-            sndValue0(0) = 0
-            Dim tmpByteData() As Byte = sndValue0
+            Dim tmpByteData() As Byte
             Dim signByte, magnitude As Byte
             Dim rtcValue As SByte
 
@@ -455,7 +453,6 @@ Partial Public Class MainForm
                 Throw New Exception("Please put number only")
             End If
 
-            Dim rtcFreq As Single = 0
             Dim strHex As String = ""
             Dim tmpByteData() As Byte
             Dim rtcError, rtcValue As Single
@@ -470,8 +467,7 @@ Partial Public Class MainForm
 
             Dim byte4(0) As Byte : byte4(0) = 0
             Dim cmdData() As Byte = byte4
-            Dim byte5(0) As Byte : byte5(0) = 0
-            Dim errorBytes() As Byte = byte5
+            Dim errorBytes() As Byte
             Dim errorCode As Byte = 0
 
             ' Positive and negative errors use different steps per code (4.069 and 2.035 ppm). The
@@ -602,7 +598,6 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub brushItvRec(ByRef bmp As Bitmap)
         picBoxRec.Image = bmp
-        Dim fontW7 As New Font("Microsoft Sans Sarif", 8, FontStyle.Regular)
 
         Dim braList() As Brush = New Brush() {Brushes.LightGray, Brushes.Tan, Brushes.Wheat, _
                                               Brushes.Gold, Brushes.LimeGreen, Brushes.DodgerBlue}

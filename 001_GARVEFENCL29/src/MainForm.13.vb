@@ -315,7 +315,6 @@ Partial Public Class MainForm
     End Sub
 
     Public Function getComboAiType() As Byte
-        Dim result As Byte
         Dim type As Byte = 0
         ' With no selection (index -1) this returns 0, and 0 is then written as "00".
         If cbxAiType.SelectedIndex = 0 Then
@@ -325,8 +324,7 @@ Partial Public Class MainForm
         ElseIf cbxAiType.SelectedIndex = 2 Then
             type = 47
         End If
-        result = type
-        Return result
+        Return type
     End Function
 
     Private Sub cbxAiType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxAiType.SelectedIndexChanged

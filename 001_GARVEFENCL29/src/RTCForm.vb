@@ -52,8 +52,6 @@ Public Class RTCForm
             If sData.Contains("RRTC>") Then
                 Dim year As UInt16
                 Dim month, day, hour, minutes, second As Byte
-                Dim i As Integer = 0
-                Dim xTmp As String = ""
 
                 'Convert from hexadecimal text
                 year = Convert.ToUInt16(sData.Substring(5, 4), 16)
