@@ -567,7 +567,7 @@ Partial Public Class MainForm
                     If i = 0 Then
                         drawTable.DrawRectangle(Pens.Black, i * XWIDTH, j * YHEIGH, XWIDTH, YHEIGH)
                         If j > 0 Then
-                            If j > YHEIGH Then
+                            If j > 12 Then
                                 drawTable.FillRectangle(Brushes.LightCoral, myRec)
                             Else
                                 drawTable.FillRectangle(Brushes.SpringGreen, myRec)

@@ -78,7 +78,7 @@ Partial Class MainForm
         'chkSignalEn
         '
         Me.chkSignalEn.AutoSize = True
-        Me.chkSignalEn.Location = New System.Drawing.Point(YHEIGH, 17)
+        Me.chkSignalEn.Location = New System.Drawing.Point(12, 17)
         Me.chkSignalEn.Name = "chkSignalEn"
         Me.chkSignalEn.Size = New System.Drawing.Size(59, 17)
         Me.chkSignalEn.TabIndex = 1
@@ -107,7 +107,7 @@ Partial Class MainForm
         'chkBattEn
         '
         Me.chkBattEn.AutoSize = True
-        Me.chkBattEn.Location = New System.Drawing.Point(YHEIGH, 17)
+        Me.chkBattEn.Location = New System.Drawing.Point(12, 17)
         Me.chkBattEn.Name = "chkBattEn"
         Me.chkBattEn.Size = New System.Drawing.Size(59, 17)
         Me.chkBattEn.TabIndex = 0
@@ -153,7 +153,7 @@ Partial Class MainForm
         '
         'txtTotalName1
         '
-        Me.txtTotalName1.Location = New System.Drawing.Point(74, YHEIGH)
+        Me.txtTotalName1.Location = New System.Drawing.Point(74, 12)
         Me.txtTotalName1.Name = "txtTotalName1"
         Me.txtTotalName1.Size = New System.Drawing.Size(135, 20)
         Me.txtTotalName1.TabIndex = 273
@@ -207,7 +207,7 @@ Partial Class MainForm
         '
         'txtTotalName2
         '
-        Me.txtTotalName2.Location = New System.Drawing.Point(74, YHEIGH)
+        Me.txtTotalName2.Location = New System.Drawing.Point(74, 12)
         Me.txtTotalName2.Name = "txtTotalName2"
         Me.txtTotalName2.Size = New System.Drawing.Size(135, 20)
         Me.txtTotalName2.TabIndex = 273

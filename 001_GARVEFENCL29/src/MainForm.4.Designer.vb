@@ -55,7 +55,7 @@ Partial Class MainForm
         Me.txtDeviceName.MaxLength = 31
         Me.txtDeviceName.Name = "txtDeviceName"
         Me.txtDeviceName.Size = New System.Drawing.Size(188, 20)
-        Me.txtDeviceName.TabIndex = YHEIGH
+        Me.txtDeviceName.TabIndex = 12
         '
         'Label34
         '
@@ -861,10 +861,10 @@ Partial Class MainForm
         'Label76
         '
         Me.Label76.AutoSize = True
-        Me.Label76.Location = New System.Drawing.Point(255, XWIDTH)
+        Me.Label76.Location = New System.Drawing.Point(255, 40)
         Me.Label76.Name = "Label76"
         Me.Label76.Size = New System.Drawing.Size(48, 13)
-        Me.Label76.TabIndex = XWIDTH
+        Me.Label76.TabIndex = 40
         Me.Label76.Text = "Pressure"
         '
         'Label74
@@ -913,7 +913,7 @@ Partial Class MainForm
         'Label69
         '
         Me.Label69.AutoSize = True
-        Me.Label69.Location = New System.Drawing.Point(6, XWIDTH)
+        Me.Label69.Location = New System.Drawing.Point(6, 40)
         Me.Label69.Name = "Label69"
         Me.Label69.Size = New System.Drawing.Size(45, 13)
         Me.Label69.TabIndex = 29
@@ -1001,7 +1001,7 @@ Partial Class MainForm
         Me.grpCurrVolt.Controls.Add(Me.Label16)
         Me.grpCurrVolt.Controls.Add(Me.Label17)
         Me.grpCurrVolt.Controls.Add(Me.txtZero500mV)
-        Me.grpCurrVolt.Location = New System.Drawing.Point(9, XWIDTH)
+        Me.grpCurrVolt.Location = New System.Drawing.Point(9, 40)
         Me.grpCurrVolt.Name = "grpCurrVolt"
         Me.grpCurrVolt.Size = New System.Drawing.Size(493, 182)
         Me.grpCurrVolt.TabIndex = 27
@@ -1135,7 +1135,7 @@ Partial Class MainForm
         Me.txtSpan1V.Name = "txtSpan1V"
         Me.txtSpan1V.ReadOnly = True
         Me.txtSpan1V.Size = New System.Drawing.Size(86, 20)
-        Me.txtSpan1V.TabIndex = YHEIGH
+        Me.txtSpan1V.TabIndex = 12
         '
         'cbxGain
         '

@@ -350,7 +350,7 @@ Partial Class MainForm
         'HelpToolStripMenuItem
         '
         Me.HelpToolStripMenuItem.Name = "HelpToolStripMenuItem"
-        Me.HelpToolStripMenuItem.Size = New System.Drawing.Size(XWIDTH, 20)
+        Me.HelpToolStripMenuItem.Size = New System.Drawing.Size(40, 20)
         Me.HelpToolStripMenuItem.Text = "Help"
         '
         'HelpToolStripMenuItem1
@@ -409,7 +409,7 @@ Partial Class MainForm
         'HelpToolStripMenuItem2
         '
         Me.HelpToolStripMenuItem2.Name = "HelpToolStripMenuItem2"
-        Me.HelpToolStripMenuItem2.Size = New System.Drawing.Size(XWIDTH, 20)
+        Me.HelpToolStripMenuItem2.Size = New System.Drawing.Size(40, 20)
         Me.HelpToolStripMenuItem2.Text = "Help"
         '
         'ViewHelpToolStripMenuItem
@@ -468,7 +468,7 @@ Partial Class MainForm
         'HelpToolStripMenuItem3
         '
         Me.HelpToolStripMenuItem3.Name = "HelpToolStripMenuItem3"
-        Me.HelpToolStripMenuItem3.Size = New System.Drawing.Size(XWIDTH, 20)
+        Me.HelpToolStripMenuItem3.Size = New System.Drawing.Size(40, 20)
         Me.HelpToolStripMenuItem3.Text = "Help"
         '
         'ViewHelpToolStripMenuItem1

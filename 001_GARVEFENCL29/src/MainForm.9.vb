@@ -47,7 +47,7 @@ Partial Public Class MainForm
                 ' field or it runs into the next one. Characters outside ASCII are stored as '?'.
                 ' A Nothing string fails on .Length and ends the export.
                 System.Text.Encoding.ASCII.GetBytes(strData, 0, strData.Length, byteData, nPos)
-                nPos += YHEIGH
+                nPos += 12
 
                 strData = BscSystemInfo.DataSource.FW_Version
                 System.Text.Encoding.ASCII.GetBytes(strData, 0, strData.Length, byteData, nPos)
@@ -84,7 +84,7 @@ Partial Public Class MainForm
                 System.Text.Encoding.ASCII.GetBytes(strData, 0, strData.Length, byteData, nPos)
                 nPos += 22
 
-                ' Only nPos bytes are written, so this record is YHEIGH + 52 bytes long.
+                ' Only nPos bytes are written, so this record is 12 + 52 bytes long.
                 fs.Write(byteData, 0, nPos)
 
                 ' Export Network Info 
@@ -175,7 +175,7 @@ Partial Public Class MainForm
                     nPos += 16
                     strData = bdDiInfos(i).DataSource.Unit
                     System.Text.Encoding.ASCII.GetBytes(strData, 0, strData.Length, byteData, nPos)
-                    nPos += YHEIGH
+                    nPos += 12
                     configData = BitConverter.GetBytes(bdDiInfos(i).DataSource.Point)
                     ' Only the lowest byte of Point, Type and Control is kept, so larger values
                     ' lose their upper bits.
@@ -195,11 +195,11 @@ Partial Public Class MainForm
                     nPos += 4
                     strData = bdDiInfos(i).DataSource.Message_On
                     System.Text.Encoding.ASCII.GetBytes(strData, 0, strData.Length, byteData, nPos)
-                    nPos += YHEIGH
+                    nPos += 12
                     strData = bdDiInfos(i).DataSource.Message_Off
                     System.Text.Encoding.ASCII.GetBytes(strData, 0, strData.Length, byteData, nPos)
                     nPos += 16
-                    ' Each digital channel is its own record of 2 × YHEIGH + 40 bytes.
+                    ' Each digital channel is its own record of 2 × 12 + 40 bytes.
                     fs.Write(byteData, 0, nPos)
                     Array.Clear(byteData, 0, byteData.Length)
                     nPos = 0
@@ -212,7 +212,7 @@ Partial Public Class MainForm
                     nPos += 16
                     strData = bdAnalogs(i).DataSource.Unit
                     System.Text.Encoding.ASCII.GetBytes(strData, 0, strData.Length, byteData, nPos)
-                    nPos += YHEIGH
+                    nPos += 12
                     configData = BitConverter.GetBytes(bdAnalogs(i).DataSource.Point)
                     Array.ConstrainedCopy(configData, 0, byteData, nPos, 1)
                     nPos += 1
@@ -248,7 +248,7 @@ Partial Public Class MainForm
                     Array.ConstrainedCopy(configData, 0, byteData, nPos, 4)
                     nPos += 4
                     ' Unlike the other records, each analog channel writes the whole 64-byte
-                    ' buffer, so the record is always 64 bytes with zeros after nPos. nPos (YHEIGH
+                    ' buffer, so the record is always 64 bytes with zeros after nPos. nPos (12
                     ' + 52) must not exceed 64.
                     fs.Write(byteData, 0, byteData.Length)
                     Array.Clear(byteData, 0, byteData.Length)
@@ -315,9 +315,9 @@ Partial Public Class MainForm
                 nPos += 4
                 configData = BitConverter.GetBytes(BscRecordCtrl.DataSource.Record_Hour_Day)
                 Array.ConstrainedCopy(configData, 0, byteData, nPos, 4)
-                ' The field takes YHEIGH bytes, and the first four hold Record_Hour_Day. The
-                ' buffer now holds 48 + 4 + YHEIGH bytes.
-                nPos += YHEIGH
+                ' The field takes 12 bytes, and the first four hold Record_Hour_Day. The
+                ' buffer now holds 48 + 4 + 12 bytes.
+                nPos += 12
                 fs.Write(byteData, 0, nPos)
                 Array.Clear(byteData, 0, byteData.Length)
                 nPos = 0
@@ -347,7 +347,7 @@ Partial Public Class MainForm
                 nPos += 4
                 configData = BitConverter.GetBytes(BscUploadCtrl.DataSource.Upload_Hour_Day)
                 Array.ConstrainedCopy(configData, 0, byteData, nPos, 4)
-                nPos += YHEIGH
+                nPos += 12
                 fs.Write(byteData, 0, nPos)
                 Array.Clear(byteData, 0, byteData.Length)
                 nPos = 0

@@ -125,7 +125,7 @@ Partial Public Class MainForm
                 '  Item Name
                 strItemName = txtAiNames(i).Text
                 Encoding.ASCII.GetBytes(strItemName, 0, strItemName.Length, bytDst, sOffset)
-                sOffset += YHEIGH
+                sOffset += 12
                 '  Unit
                 strItemName = txtAiUnits(i).Text
                 Encoding.ASCII.GetBytes(strItemName, 0, strItemName.Length, bytDst, sOffset)

@@ -196,7 +196,7 @@ Partial Public Class MainForm
                 ' Characters outside ASCII become '?'. A string longer than its slot runs into the
                 ' next field, and one running past byte 63 throws and aborts the export.
                 System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, data, idx)
-                idx += YHEIGH
+                idx += 12
                 strTmp = DirectCast(BscSystemInfo.DataSource, bcSystemInfo).FW_Version
                 System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, data, idx)
                 idx += 8
@@ -438,7 +438,7 @@ Partial Public Class MainForm
                 temp = BitConverter.GetBytes(DirectCast(BscRecordCtrl.DataSource, bcRecordCtrl).Record_Hour_Day)
                 Array.ConstrainedCopy(temp, 0, data, idx, 4)
                 ' 52 + 12 = 64. The 4-byte Record_Hour_Day is followed by 8 zero bytes.
-                idx += YHEIGH
+                idx += 12
                 fs.Write(data, 0, idx)
                 Array.Clear(data, 0, data.Length)
                 idx = 0
@@ -466,7 +466,7 @@ Partial Public Class MainForm
                 idx += 4
                 temp = BitConverter.GetBytes(DirectCast(BscUploadCtrl.DataSource, bcUploadCtrl).Upload_Hour_Day)
                 Array.ConstrainedCopy(temp, 0, data, idx, 4)
-                idx += YHEIGH
+                idx += 12
                 fs.Write(data, 0, idx)
                 Array.Clear(data, 0, data.Length)
                 idx = 0
