@@ -305,9 +305,9 @@ Partial Public Class MainForm
     Public Sub setComboAiType(ByVal type As Object)
         ' These codes must stay the same as the ones in getComboAiType: 60 maps to index 0, 43 to
         ' 1 and 47 to 2.
-        If type = 60 Then
+        If type = EPhysicalStype.AI_CURRENT_MA Then
             cbxAiType.SelectedIndex = 0
-        ElseIf type = 43 Then
+        ElseIf type = EPhysicalStype.AI_VOLTAGE_0_5V Then
             cbxAiType.SelectedIndex = 1
         ElseIf type = 47 Then
             cbxAiType.SelectedIndex = 2
