@@ -1,4 +1,0 @@
-Partial Class MainForm
-    Inherits System.Windows.Forms.Form
-
-End Class
