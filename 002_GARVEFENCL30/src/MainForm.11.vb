@@ -322,7 +322,7 @@ Partial Public Class MainForm
     ''' every change. Each start N is checked against stop N-1, all relative to start1. The rule is
     ''' that windows follow one another within one day that begins at start1.
     ''' </summary>
-    Private Sub tmRecStart2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart2.Validated
+    Private Sub tmRecStart2_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart2.Validated
         ' The check only applies in Multi-Interval mode, and only when this interval index is
         ' within numTotalRec.
         If RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 2 Then
@@ -370,7 +370,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub tmRecStart3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart3.Validated
+    Private Sub tmRecStart3_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart3.Validated
         If RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 3 Then
             Dim iStart1 As Integer = 0
             Dim iStop2 As Integer = 0
@@ -404,7 +404,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tmRecStart4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart4.Validated
+    Private Sub tmRecStart4_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart4.Validated
         If RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 4 Then
             Dim iStart1 As Integer = 0
             Dim iStop3 As Integer = 0
@@ -436,7 +436,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tmRecStart5_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart5.Validated
+    Private Sub tmRecStart5_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart5.Validated
         If RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 5 Then
             Dim iStart1 As Integer = 0
             Dim iStop4 As Integer = 0
@@ -468,7 +468,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tmRecStart6_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart6.Validated
+    Private Sub tmRecStart6_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart6.Validated
         If RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 6 Then
             Dim iStart1 As Integer = 0
             Dim iStop5 As Integer = 0
@@ -500,7 +500,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tmRecStop2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop2.Validated
+    Private Sub tmRecStop2_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop2.Validated
         If RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 2 Then
             Dim iStart1 As Integer = 0
             Dim iStart2 As Integer = 0
@@ -536,7 +536,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tmRecStop3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop3.Validated
+    Private Sub tmRecStop3_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop3.Validated
         If RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 3 Then
             Dim iStart1 As Integer = 0
             Dim iStart3 As Integer = 0
@@ -572,7 +572,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tmRecStop4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop4.Validated
+    Private Sub tmRecStop4_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop4.Validated
         If RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 4 Then
             Dim iStart1 As Integer = 0
             Dim iStart4 As Integer = 0
@@ -606,7 +606,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tmRecStop5_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop5.Validated
+    Private Sub tmRecStop5_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop5.Validated
         If RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 5 Then
             Dim iStart1 As Integer = 0
             Dim iStart5 As Integer = 0
@@ -640,7 +640,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tmRecStop6_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop6.Validated
+    Private Sub tmRecStop6_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop6.Validated
         If RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 6 Then
             Dim iStart1 As Integer = 0
             Dim iStart6 As Integer = 0
@@ -678,7 +678,7 @@ Partial Public Class MainForm
     ''' This is the same ordering rule as the record windows, applied to upload windows, with no
     ''' chart redraw.
     ''' </summary>
-    Private Sub tmUplStart2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart2.Validated
+    Private Sub tmUplStart2_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart2.Validated
         If UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 2 Then
             Dim iStart1 As Integer = 0
             Dim iStop1 As Integer = 0
@@ -708,7 +708,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tmUplStart3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart3.Validated
+    Private Sub tmUplStart3_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart3.Validated
         If UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 3 Then
             Dim iStart1 As Integer = 0
             Dim iStop2 As Integer = 0

@@ -18,7 +18,7 @@ Partial Public Class MainForm
     ''' after tmUplStart1, so a window that crosses midnight still compares correctly. The check
     ''' runs only in Multi-Interval mode and only when this window is among the numTotalUpl in use.
     ''' </summary>
-    Private Sub tmUplStart4_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStart4.Validated
+    Private Sub tmUplStart4_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStart4.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 4 Then
                 Dim sec1 As Integer = 0
@@ -54,9 +54,9 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Same check as tmUplStart4_ValueChanged, for the start of window 5 against tmUplStop4.
+    ''' Same check as tmUplStart4_Validated, for the start of window 5 against tmUplStop4.
     ''' </summary>
-    Private Sub tmUplStart5_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStart5.Validated
+    Private Sub tmUplStart5_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStart5.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 5 Then
                 Dim sec1 As Integer = 0
@@ -86,7 +86,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same check for the start of window 6 against tmUplStop5.
     ''' </summary>
-    Private Sub tmUplStart6_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStart6.Validated
+    Private Sub tmUplStart6_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStart6.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 6 Then
                 Dim sec1 As Integer = 0
@@ -117,7 +117,7 @@ Partial Public Class MainForm
     ''' Same check for a stop: tmUplStop2 must not come before tmUplStart2, both measured from
     ''' tmUplStart1.
     ''' </summary>
-    Private Sub tmUplStop2_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStop2.Validated
+    Private Sub tmUplStop2_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStop2.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 2 Then
                 Dim sec1 As Integer = 0
@@ -147,7 +147,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same check for tmUplStop3 against tmUplStart3.
     ''' </summary>
-    Private Sub tmUplStop3_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStop3.Validated
+    Private Sub tmUplStop3_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStop3.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 3 Then
                 Dim sec1 As Integer = 0
@@ -177,7 +177,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same check for tmUplStop4 against tmUplStart4.
     ''' </summary>
-    Private Sub tmUplStop4_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStop4.Validated
+    Private Sub tmUplStop4_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStop4.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 4 Then
                 Dim sec1 As Integer = 0
@@ -207,7 +207,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same check for tmUplStop5 against tmUplStart5.
     ''' </summary>
-    Private Sub tmUplStop5_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStop5.Validated
+    Private Sub tmUplStop5_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStop5.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 5 Then
                 Dim sec1 As Integer = 0
@@ -237,7 +237,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same check for tmUplStop6 against tmUplStart6.
     ''' </summary>
-    Private Sub tmUplStop6_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStop6.Validated
+    Private Sub tmUplStop6_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStop6.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 6 Then
                 Dim sec1 As Integer = 0

@@ -218,7 +218,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tmRecStart1_ValueChanged(sender As System.Object, e As System.EventArgs) Handles tmRecStart1.Validated
+    Private Sub tmRecStart1_Validated(sender As System.Object, e As System.EventArgs) Handles tmRecStart1.Validated
         Dim bmp As Bitmap
         bmp = New Bitmap(picBoxRec.Width, picBoxRec.Height)
         ' drawTableRec must run first because it installs the bitmap and wipes it white;
