@@ -102,11 +102,11 @@ Partial Public Class MainForm
             Dim numBufByte, numRec As Integer
             Dim stateRecord As StateRec
             Dim dtAllRec(2) As DateTime
-            Dim curDayIndex(1) As Integer
+            Dim sampleGapSecs(1) As Integer
             ' Days before each month in a common year; the leap day is added separately.
-            Dim mntDaysOfMonth() As Integer = {0, 31, 59, 90, 120, 151, 181, 212, 243, 273, 304, 334}
+            Dim daysBeforeMonth() As Integer = {0, 31, 59, 90, 120, 151, 181, 212, 243, 273, 304, 334}
             ' A value of -1 marks that no sample has been seen yet.
-            Dim intDayOfYear() As Integer = {-1, 0}
+            Dim daysSince2012() As Integer = {-1, 0}
             Dim secondOfDay() As Integer = {-1, 0}
             ' Three 31-byte record buffers forming the sliding window.
             Dim ChnData()() As Byte = {New Byte(30) {}, New Byte(30) {}, New Byte(30) {}}
@@ -198,12 +198,12 @@ Partial Public Class MainForm
 
                 Dim indexStartbuf As Integer = 0
                 While (num2Save > 0)
-                    Dim ss As UShort = 0
-                    Dim mm As Byte = 0
-                    Dim hh As Byte = 0
-                    Dim min As Byte = 0
-                    Dim s As Byte = 0
-                    Dim mil As Byte = 0
+                    Dim recYear As UShort = 0
+                    Dim recMonth As Byte = 0
+                    Dim recDay As Byte = 0
+                    Dim recHour As Byte = 0
+                    Dim recMinute As Byte = 0
+                    Dim recSecond As Byte = 0
                     Dim isLP As Byte = 0
 
                     ' ChnData(2) is overwritten for every record; the older two are shifted at the
@@ -211,56 +211,56 @@ Partial Public Class MainForm
                     Array.Copy(bytResp, indexStartbuf, ChnData(2), 0, 31)
                     indexStartbuf += 31
 
-                    ss = BitConverter.ToUInt16(ChnData(2), 0)
-                    mm = ChnData(2)(2)
-                    hh = ChnData(2)(3)
-                    min = ChnData(2)(4)
-                    s = ChnData(2)(5)
-                    mil = ChnData(2)(6)
-                    dtAllRec(2) = New DateTime(ss, mm, hh, min, s, mil)
+                    recYear = BitConverter.ToUInt16(ChnData(2), 0)
+                    recMonth = ChnData(2)(2)
+                    recDay = ChnData(2)(3)
+                    recHour = ChnData(2)(4)
+                    recMinute = ChnData(2)(5)
+                    recSecond = ChnData(2)(6)
+                    dtAllRec(2) = New DateTime(recYear, recMonth, recDay, recHour, recMinute, recSecond)
 
                     ' Seconds since midnight from bytes 4, 5 and 6, which DateTime above takes as
                     ' hour, minute and second. For 13:05:20 this is 46800 + 300 + 20 = 47120.
-                    secondOfDay(1) = (min * 3600) + (s * 60) + mil
-                    isLP = CByte(isLeapYear(CInt(ss)))
+                    secondOfDay(1) = (recHour * 3600) + (recMinute * 60) + recSecond
+                    isLP = CByte(isLeapYear(CInt(recYear)))
 
                     ' Day count from 1 January 2012: whole years from 2012, then the days before
                     ' the month, a leap day from March on, then the day of month. For 5 March 2013
                     ' this is 366 + 59 + 0 + 5 = 430. Years before 2012 add no whole years.
-                    intDayOfYear(1) = 0
-                    For i = 2012 To CInt(ss) - 1 Step 1
+                    daysSince2012(1) = 0
+                    For i = 2012 To CInt(recYear) - 1 Step 1
                         If ((isLeapYear(i) = 1)) Then
-                            intDayOfYear(1) += 366
+                            daysSince2012(1) += 366
                         Else
-                            intDayOfYear(1) += 365
+                            daysSince2012(1) += 365
                         End If
                     Next
-                    intDayOfYear(1) += mntDaysOfMonth(mm - 1)
-                    If (mm >= 3) Then
-                        intDayOfYear(1) += isLP
+                    daysSince2012(1) += daysBeforeMonth(recMonth - 1)
+                    If (recMonth >= 3) Then
+                        daysSince2012(1) += isLP
                     End If
-                    intDayOfYear(1) += hh
+                    daysSince2012(1) += recDay
 
-                    ' curDayIndex(1) becomes the seconds since the previous sample. On the same
+                    ' sampleGapSecs(1) becomes the seconds since the previous sample. On the same
                     ' day it is the plain difference. On the next day it wraps past midnight:
                     ' previous 86000 and current 400 give 86400 - 86000 + 400 = 800. Any larger
                     ' gap is capped at 86400, and the very first sample gets 0.
-                    If (intDayOfYear(0) <> -1) Then
-                        If ((intDayOfYear(1) - intDayOfYear(0)) = 0) Then
-                            curDayIndex(1) = secondOfDay(1) - secondOfDay(0)
-                        ElseIf ((intDayOfYear(1) - intDayOfYear(0)) = 1) Then
-                            curDayIndex(1) = 86400 - secondOfDay(0) + secondOfDay(1)
+                    If (daysSince2012(0) <> -1) Then
+                        If ((daysSince2012(1) - daysSince2012(0)) = 0) Then
+                            sampleGapSecs(1) = secondOfDay(1) - secondOfDay(0)
+                        ElseIf ((daysSince2012(1) - daysSince2012(0)) = 1) Then
+                            sampleGapSecs(1) = 86400 - secondOfDay(0) + secondOfDay(1)
                         Else
-                            curDayIndex(1) = 86400
+                            sampleGapSecs(1) = 86400
                         End If
                     Else
-                        curDayIndex(1) = 0
+                        sampleGapSecs(1) = 0
                     End If
 
 
                     ' Samples pass through a three-record window: ChnData(0) is two back,
                     ' ChnData(1) the previous and ChnData(2) the current, with dtAllRec and
-                    ' curDayIndex shifted alongside. Each run of equal intervals goes to its own
+                    ' sampleGapSecs shifted alongside. Each run of equal intervals goes to its own
                     ' file, whose header gets the run's interval and the time of its first record.
                     ' Any state that sees the last record (numRec + 1 = total) writes out what is
                     ' still pending, because the loop ends right after it.
@@ -312,13 +312,13 @@ Partial Public Class MainForm
                             End If
                         Case StateRec.StartSamp
                             ' set stateRecord
-                            curDayIndex(0) = 0
+                            sampleGapSecs(0) = 0
                             ' The previous interval is over one hour, under 65535 and not a whole
                             ' number of hours. In that case the previous sample goes alone into
                             ' its own file with interval 0 and a NaN padding record, and the next
                             ' file name is taken. Otherwise one more sample is needed to confirm
                             ' the interval.
-                            If ((curDayIndex(1) > 3600) AndAlso (curDayIndex(1) < 65535) AndAlso (curDayIndex(1) Mod 3600 <> 0)) Then
+                            If ((sampleGapSecs(1) > 3600) AndAlso (sampleGapSecs(1) < 65535) AndAlso (sampleGapSecs(1) Mod 3600 <> 0)) Then
                                 fStream = File.Open(strFileName, IO.FileMode.Create)
                                 numBufByte = CreateHeaderWDA(0, dtAllRec(1), bytFile)
                                 fStream.Write(bytFile, 0, numBufByte)
@@ -364,7 +364,7 @@ Partial Public Class MainForm
                                 If ((numRec + 1) = total) Then
 
                                     fStream = File.Open(strFileName, IO.FileMode.Create)
-                                    numBufByte = CreateHeaderWDA(CInt(curDayIndex(1)), dtAllRec(1), bytFile)
+                                    numBufByte = CreateHeaderWDA(CInt(sampleGapSecs(1)), dtAllRec(1), bytFile)
                                     fStream.Write(bytFile, 0, numBufByte)
                                     numBufByte = 0
 
@@ -394,12 +394,12 @@ Partial Public Class MainForm
                             ' The interval differs from the one before, so records 0 and 1 form a
                             ' file of their own with the earlier interval. The current record
                             ' starts a new check in StartSamp.
-                            If (curDayIndex(0) <> curDayIndex(1)) Then
+                            If (sampleGapSecs(0) <> sampleGapSecs(1)) Then
                                 ' set stateRecord
                                 stateRecord = StateRec.StartSamp
                                 ' write Header 
                                 fStream = File.Open(strFileName, IO.FileMode.Create)
-                                numBufByte = CreateHeaderWDA(curDayIndex(0), dtAllRec(0), bytFile)
+                                numBufByte = CreateHeaderWDA(sampleGapSecs(0), dtAllRec(0), bytFile)
                                 fStream.Write(bytFile, 0, numBufByte)
                                 numBufByte = 0
 
@@ -426,12 +426,12 @@ Partial Public Class MainForm
 
                                 index += 1
                                 strFileName = FileName.Insert(FileName.IndexOf(".wda"), "_" & index)
-                            ElseIf (curDayIndex(0) = curDayIndex(1)) Then
+                            ElseIf (sampleGapSecs(0) = sampleGapSecs(1)) Then
                                 ' set stateRecord
                                 stateRecord = StateRec.RepeatSamp
                                 ' write Header 
                                 fStream = File.Open(strFileName, IO.FileMode.Create)
-                                numBufByte = CreateHeaderWDA(curDayIndex(0), dtAllRec(0), bytFile)
+                                numBufByte = CreateHeaderWDA(sampleGapSecs(0), dtAllRec(0), bytFile)
                                 fStream.Write(bytFile, 0, numBufByte)
                                 numBufByte = 0
 
@@ -469,7 +469,7 @@ Partial Public Class MainForm
                             ' count. The current record is not appended here, because fStream is
                             ' Nothing when the block after the Select runs. It stays in the window
                             ' for CheckSamp.
-                            If (curDayIndex(0) <> curDayIndex(1)) Then
+                            If (sampleGapSecs(0) <> sampleGapSecs(1)) Then
                                 ' set stateRecord
                                 stateRecord = StateRec.CheckSamp
 
@@ -521,7 +521,7 @@ Partial Public Class MainForm
                                     fStream.Close()
                                     fStream = Nothing
                                 End If
-                            ElseIf (curDayIndex(0) = curDayIndex(1)) Then
+                            ElseIf (sampleGapSecs(0) = sampleGapSecs(1)) Then
                                 If ((numRec + 1) = total) Then
                                     'add the last
                                     numSaveRec += 1
@@ -541,7 +541,7 @@ Partial Public Class MainForm
                                 End If
                             End If
                         Case StateRec.CheckSamp
-                            If (curDayIndex(0) <> curDayIndex(1)) Then
+                            If (sampleGapSecs(0) <> sampleGapSecs(1)) Then
                                 ' set stateRecord
                                 stateRecord = StateRec.ConfirmSamp
                                 ' The last record came right after a change, so the previous and
@@ -549,7 +549,7 @@ Partial Public Class MainForm
                                 ' interval.
                                 If ((numRec + 1) = total) Then
                                     fStream = File.Open(strFileName, IO.FileMode.Create)
-                                    numBufByte = CreateHeaderWDA(CInt(curDayIndex(1)), dtAllRec(1), bytFile)
+                                    numBufByte = CreateHeaderWDA(CInt(sampleGapSecs(1)), dtAllRec(1), bytFile)
                                     fStream.Write(bytFile, 0, numBufByte)
                                     numBufByte = 0
 
@@ -574,13 +574,13 @@ Partial Public Class MainForm
                                     fStream.Close()
                                     fStream = Nothing
                                 End If
-                            ElseIf (curDayIndex(0) = curDayIndex(1)) Then
+                            ElseIf (sampleGapSecs(0) = sampleGapSecs(1)) Then
                                 ' set stateRecord
                                 stateRecord = StateRec.RepeatSamp
                                 ' The interval repeats again, so a new run starts with the
                                 ' previous record. The current one is appended after the Select.
                                 fStream = File.Open(strFileName, IO.FileMode.Create)
-                                numBufByte = CreateHeaderWDA(CInt(curDayIndex(1)), dtAllRec(1), bytFile)
+                                numBufByte = CreateHeaderWDA(CInt(sampleGapSecs(1)), dtAllRec(1), bytFile)
                                 fStream.Write(bytFile, 0, numBufByte)
                                 numBufByte = 0
 
@@ -624,9 +624,9 @@ Partial Public Class MainForm
 
                     ' The window shifts only after the current record is handled, since the states
                     ' above read the older entries.
-                    intDayOfYear(0) = intDayOfYear(1)
+                    daysSince2012(0) = daysSince2012(1)
                     secondOfDay(0) = secondOfDay(1)
-                    curDayIndex(0) = curDayIndex(1)
+                    sampleGapSecs(0) = sampleGapSecs(1)
                     dtAllRec(0) = dtAllRec(1)
                     dtAllRec(1) = dtAllRec(2)
                     Array.Copy(ChnData(1), 0, ChnData(0), 0, 31)
