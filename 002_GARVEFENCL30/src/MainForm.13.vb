@@ -80,16 +80,16 @@ Partial Public Class MainForm
     Private Sub brushItvRec(ByRef bmp As Bitmap)
         Dim startHr, startMin, stopHr, stopMin As Integer       '@ recStartTime
         Dim recStartSecs1, recStopSecs1 As Integer              '@ recStartTime
-        Dim i, ypos, startPos, endPos As Integer
+        Dim i, ypos, barHeight, nextDayHeight As Integer
         Dim secs1, secs2 As Integer                             '@ recStartTime[i], recStopTime[i]
         Dim brush() As Brush
         Dim fnt As Font
-        Dim censoredStartTime As Boolean
+        Dim crossedMidnight As Boolean
         picBoxRec.Image = bmp
         fnt = New Font("Microsoft Sans Sarif", 8, FontStyle.Regular) 'marker font
         'all available brush colors - same as draw functions
         brush = New Brush() {Brushes.LightGray, Brushes.Tan, Brushes.Wheat, Brushes.Gold, Brushes.LimeGreen, Brushes.DodgerBlue}
-        censoredStartTime = False
+        crossedMidnight = False
         startHr = (tmRecStart1.Value.Hour) + 1          '@ recStartTime
         startMin = tmRecStart1.Value.Minute             '@ recStartTime
         stopHr = (tmRecStop1.Value.Hour) + 1            '@ recStopTime
@@ -97,8 +97,8 @@ Partial Public Class MainForm
         recStartSecs1 = startHr * 3600 + startMin * 60  '@ recStartTime
         recStopSecs1 = stopHr * 3600 + startMin * 60        '@ recStopTime
         ypos = startHr * YHEIGH + startMin + 1
-        startPos = 0
-        endPos = 0
+        barHeight = 0
+        nextDayHeight = 0
         ' Until the period arrays exist, only the empty table is shown.
         If (IsNothing(recStartTime) = False) Then
             ' brush holds six colours indexed by period, so numTotalRec.Value must not exceed 6.
@@ -112,9 +112,9 @@ Partial Public Class MainForm
                 secs2 = stopHr * (3600) + stopMin * (60)
 
                 'adjusts censored periods
-                If (censoredStartTime = False AndAlso i > 0) Then
+                If (crossedMidnight = False AndAlso i > 0) Then
                     If (((recStopTime(i - 1).Value.Hour * 3600) + (recStopTime(i - 1).Value.Minute * 60)) > secs1) Then
-                        censoredStartTime = True
+                        crossedMidnight = True
                     End If
                 End If
 
@@ -126,32 +126,32 @@ Partial Public Class MainForm
                 ' One row down for the header, then the minute pixels; 08:25 gives 9 * 12 + 5 + 1
                 ' = 114.
                 ypos = (startHr + 1) * YHEIGH + startMin + 1
-                startPos = 0
-                endPos = 0
+                barHeight = 0
+                nextDayHeight = 0
 
                 If (startMin > 0) Then
-                    ' startPos is a bar height, not a coordinate. A part hour adds the pixels left
-                    ' in its row and moves counting to the next full hour. For 08:25 to 10:40 this
-                    ' gives 7, then 12 for hour 9, then 8 for the stop minutes: 27 pixels in all.
-                    startPos = startPos + (YHEIGH - startMin)
+                    ' A part hour adds the pixels left in its row and moves counting to the next
+                    ' full hour. For 08:25 to 10:40 this gives 7, then 12 for hour 9, then 8 for the
+                    ' stop minutes: 27 pixels in all.
+                    barHeight = barHeight + (YHEIGH - startMin)
                     startHr = startHr + 1
                 End If
                 ' Equal start and stop is drawn as a full 24 hours only for the first period. For
                 ' later periods it adds nothing beyond the part-hour piece.
                 If (secs1 = secs2) Then
                     If i = 0 Then
-                        startPos = startPos + (24 - startHr) * YHEIGH
-                        endPos += (stopHr * YHEIGH) + stopMin
+                        barHeight = barHeight + (24 - startHr) * YHEIGH
+                        nextDayHeight += (stopHr * YHEIGH) + stopMin
                     End If
                 ElseIf (secs1 < secs2) Then
-                    startPos = startPos + (stopHr - startHr) * YHEIGH
-                    startPos = startPos + stopMin
+                    barHeight = barHeight + (stopHr - startHr) * YHEIGH
+                    barHeight = barHeight + stopMin
                 Else
                     ' A stop earlier than the start runs past midnight. The bar runs to the bottom
-                    ' of the start day, and endPos is the height drawn from 00:00 of the next day.
-                    ' 22:00 to 02:30 gives 24 pixels, then 2 * 12 + 6 = 30.
-                    startPos = startPos + (24 - startHr) * YHEIGH
-                    endPos += (stopHr * YHEIGH) + stopMin
+                    ' of the start day, and nextDayHeight is the height drawn from 00:00 of the next
+                    ' day. 22:00 to 02:30 gives 24 pixels, then 2 * 12 + 6 = 30.
+                    barHeight = barHeight + (24 - startHr) * YHEIGH
+                    nextDayHeight += (stopHr * YHEIGH) + stopMin
                 End If
 
                 Using g As Graphics = Graphics.FromImage(picBoxRec.Image)
@@ -160,47 +160,47 @@ Partial Public Class MainForm
                         ' index 0 is Sunday.
                         If chkRecWeeks(j - 1).Checked Then
                             ' A censored period is drawn one column to the right, on the following
-                            ' day, and its endPos spillover is not drawn.
-                            If censoredStartTime = True Then
+                            ' day, and its nextDayHeight spillover is not drawn.
+                            If crossedMidnight = True Then
                                 ' Saturday has no column to its right, so the bar wraps to the
                                 ' Sunday column at x = 41.
                                 If j = 7 Then 'for Saturday
-                                    g.FillRectangle(brush(i), New Rectangle(41, ypos, 39, startPos))
-                                    If (startPos > 0) Then
+                                    g.FillRectangle(brush(i), New Rectangle(41, ypos, 39, barHeight))
+                                    If (barHeight > 0) Then
                                         ' Borders sit one pixel above the bar and on its last
                                         ' pixel row.
                                         g.DrawLine(Pens.Black, XWIDTH, ypos - 1, (XWIDTH * 2), ypos - 1)
-                                        g.DrawLine(Pens.Black, XWIDTH, ypos + startPos - 1, (XWIDTH * 2), ypos + startPos - 1)
+                                        g.DrawLine(Pens.Black, XWIDTH, ypos + barHeight - 1, (XWIDTH * 2), ypos + barHeight - 1)
                                     End If
                                 Else
-                                    g.FillRectangle(brush(i), New Rectangle(((j + 1) * XWIDTH) + 1, ypos, XWIDTH - 1, startPos))
-                                    If (startPos > 0) Then
+                                    g.FillRectangle(brush(i), New Rectangle(((j + 1) * XWIDTH) + 1, ypos, XWIDTH - 1, barHeight))
+                                    If (barHeight > 0) Then
                                         g.DrawLine(Pens.Black, (j + 1) * XWIDTH, ypos - 1, (j + 2) * XWIDTH, ypos - 1)
-                                        g.DrawLine(Pens.Black, (j + 1) * XWIDTH, ypos + startPos - 1, (j + 2) * XWIDTH, ypos + startPos - 1)
+                                        g.DrawLine(Pens.Black, (j + 1) * XWIDTH, ypos + barHeight - 1, (j + 2) * XWIDTH, ypos + barHeight - 1)
                                     End If
                                 End If
                             Else ' start time does not cross from one day to the next
-                                g.FillRectangle(brush(i), New Rectangle((j * XWIDTH) + 1, ypos, XWIDTH - 1, startPos))
-                                If (startPos > 0) Then
+                                g.FillRectangle(brush(i), New Rectangle((j * XWIDTH) + 1, ypos, XWIDTH - 1, barHeight))
+                                If (barHeight > 0) Then
                                     g.DrawLine(Pens.Black, j * XWIDTH, ypos - 1, (j + 1) * XWIDTH, ypos - 1)
-                                    g.DrawLine(Pens.Black, j * XWIDTH, ypos + startPos - 1, (j + 1) * XWIDTH, ypos + startPos - 1)
+                                    g.DrawLine(Pens.Black, j * XWIDTH, ypos + barHeight - 1, (j + 1) * XWIDTH, ypos + barHeight - 1)
                                 End If
-                                If (endPos > 0) Then
+                                If (nextDayHeight > 0) Then
                                     If j = 7 Then 'for Saturday
                                         ' YHEIGH + 1 is the first pixel under the header, which is
                                         ' the 00:00 row.
-                                        g.FillRectangle(brush(i), New Rectangle(41, YHEIGH + 1, 39, endPos))
-                                        If endPos > 0 Then
+                                        g.FillRectangle(brush(i), New Rectangle(41, YHEIGH + 1, 39, nextDayHeight))
+                                        If nextDayHeight > 0 Then
                                             ' The top border at y = YHEIGH is the bottom edge of
                                             ' the header.
                                             g.DrawLine(Pens.Black, XWIDTH, YHEIGH, 2 * XWIDTH, YHEIGH)
-                                            g.DrawLine(Pens.Black, XWIDTH, YHEIGH + endPos, 2 * XWIDTH, YHEIGH + endPos)
+                                            g.DrawLine(Pens.Black, XWIDTH, YHEIGH + nextDayHeight, 2 * XWIDTH, YHEIGH + nextDayHeight)
                                         End If
                                     Else
-                                        g.FillRectangle(brush(i), New Rectangle(((j + 1) * XWIDTH) + 1, YHEIGH + 1, XWIDTH - 1, endPos))
-                                        If endPos > 0 Then
+                                        g.FillRectangle(brush(i), New Rectangle(((j + 1) * XWIDTH) + 1, YHEIGH + 1, XWIDTH - 1, nextDayHeight))
+                                        If nextDayHeight > 0 Then
                                             g.DrawLine(Pens.Black, (j + 1) * XWIDTH, YHEIGH, (j + 2) * XWIDTH, YHEIGH)
-                                            g.DrawLine(Pens.Black, (j + 1) * XWIDTH, YHEIGH + endPos, (j + 2) * XWIDTH, YHEIGH + endPos)
+                                            g.DrawLine(Pens.Black, (j + 1) * XWIDTH, YHEIGH + nextDayHeight, (j + 2) * XWIDTH, YHEIGH + nextDayHeight)
                                         End If
                                     End If
                                 End If
@@ -212,7 +212,7 @@ Partial Public Class MainForm
                 ' This is checked after drawing, so the period that crosses midnight is drawn in
                 ' its own column and only the periods after it shift.
                 If secs1 > secs2 Then
-                    censoredStartTime = True
+                    crossedMidnight = True
                 End If
             Next
         End If
