@@ -62,12 +62,12 @@ Partial Public Class MainForm
             Me.txtDiOffs(index).Text = Me.bdDiInfos(index).DataSource.Message_Off
             Me.txtDiOns(index).Text = Me.bdDiInfos(index).DataSource.Message_On
             Me.chkDiCtrls(index).Checked = Me.bdDiInfos(index).DataSource.Control
-            Dim user_cnt_conf As Byte = Me.bdDiInfos(index).DataSource.Type
+            Dim diType As Byte = Me.bdDiInfos(index).DataSource.Type
             ' A Type other than 0 or 1 leaves both radio buttons as they were.
-            If user_cnt_conf = 0 Then
+            If diType = 0 Then
                 Me.radDiCounters(index).Checked = True
                 Me.radDiStatuses(index).Checked = False
-            ElseIf user_cnt_conf = 1 Then
+            ElseIf diType = 1 Then
                 Me.radDiCounters(index).Checked = False
                 Me.radDiStatuses(index).Checked = True
             End If

@@ -86,44 +86,44 @@ Partial Public Class MainForm
 
         ''Record Weekdays
 
-        Dim i_temp As UShort = 0
+        Dim dayBit As UShort = 0
         ' Bit n is set when the nth box in chkRecWeeks is checked, e.g. first and third
         ' checked gives 1 + 4 = 5. Adding works like Or only because each bit is added once.
         ' The bit order follows the array order, so reordering the array changes the stored
         ' mask.
-        Dim bit_temp As UShort = 0
+        Dim dayMask As UShort = 0
         For Each chk As CheckBox In chkRecWeeks
             If chk.Checked Then
-                bit_temp += (1 << i_temp)
+                dayMask += (1 << dayBit)
             End If
-            i_temp += 1
+            dayBit += 1
         Next
-        BscRecordCtrl.DataSource.Record_Day_Week = bit_temp
+        BscRecordCtrl.DataSource.Record_Day_Week = dayMask
 
         ''Upload Weekdays
-        i_temp = 0
-        bit_temp = 0
+        dayBit = 0
+        dayMask = 0
         For Each chk As CheckBox In chkUplWeeks
             If chk.Checked Then
-                bit_temp += (1 << i_temp)
+                dayMask += (1 << dayBit)
             End If
-            i_temp += 1
+            dayBit += 1
         Next
-        BscUploadCtrl.DataSource.Upload_Day_Week = bit_temp
+        BscUploadCtrl.DataSource.Upload_Day_Week = dayMask
 
         ''Record Hour Day
-        Dim i_hour As UShort = 0
+        Dim hourBit As UShort = 0
         ' UInteger holds more bits than the UShort weekday mask. The shift is Integer
         ' arithmetic, so only box positions 0 to 30 give a positive bit. Example: hours 0 and
         ' 23 checked gives 1 + 8388608 = 8388609.
-        Dim bit_hour As UInteger = 0
+        Dim hourMask As UInteger = 0
         For Each chk As CheckBox In chkRecHours
             If chk.Checked Then
-                bit_hour += (1 << i_hour)
+                hourMask += (1 << hourBit)
             End If
-            i_hour += 1
+            hourBit += 1
         Next
-        BscRecordCtrl.DataSource.Record_Hour_Day = bit_hour
+        BscRecordCtrl.DataSource.Record_Hour_Day = hourMask
 
         ''Roll Over
         If fullMode.SelectedIndex = 0 Then
@@ -139,15 +139,15 @@ Partial Public Class MainForm
         BscRecordCtrl.DataSource.Average = cbxAverage.Text
 
         ''Upload Hour Day
-        i_hour = 0
-        bit_hour = 0
+        hourBit = 0
+        hourMask = 0
         For Each chk As CheckBox In chkUplHours
             If chk.Checked Then
-                bit_hour += (1 << i_hour)
+                hourMask += (1 << hourBit)
             End If
-            i_hour += 1
+            hourBit += 1
         Next
-        BscUploadCtrl.DataSource.Upload_Hour_Day = bit_hour
+        BscUploadCtrl.DataSource.Upload_Hour_Day = hourMask
 
         ''Record Interval
         For tmi = 0 To 5
