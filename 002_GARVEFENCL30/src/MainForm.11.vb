@@ -59,10 +59,10 @@ Partial Public Class MainForm
             btnRdSignal.Enabled = False
             progressBar.PerformStep()
 
-            Dim cmdMCTL() As Byte = System.Text.Encoding.ASCII.GetBytes("#FFMCTL01" & vbCr)
+            Dim cmdBytes() As Byte = System.Text.Encoding.ASCII.GetBytes("#FFMCTL01" & vbCr)
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
 
-            If Not mHwConfig.CurrentChannel.SendMessage(cmdMCTL) Then
+            If Not mHwConfig.CurrentChannel.SendMessage(cmdBytes) Then
                 Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
             End If
             progressBar.PerformStep() '-- 1
@@ -108,10 +108,10 @@ Partial Public Class MainForm
             ' skipped and RSGL is still sent.
             progressBar.PerformStep() '---7 
             '-- #FF(SG)RSGL
-            cmdMCTL = System.Text.Encoding.ASCII.GetBytes("#FFRSGL" & vbCr)
+            cmdBytes = System.Text.Encoding.ASCII.GetBytes("#FFRSGL" & vbCr)
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
 
-            If Not mHwConfig.CurrentChannel.SendMessage(cmdMCTL) Then
+            If Not mHwConfig.CurrentChannel.SendMessage(cmdBytes) Then
                 Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
             End If
             progressBar.PerformStep() '-- 8
@@ -139,9 +139,9 @@ Partial Public Class MainForm
             txtSignal.Text = strSgl
             progressBar.PerformStep() '------ 10
             '---- #FF(SG)CREG
-            cmdMCTL = System.Text.Encoding.ASCII.GetBytes("#FFCREG" & vbCr)
+            cmdBytes = System.Text.Encoding.ASCII.GetBytes("#FFCREG" & vbCr)
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
-            If Not mHwConfig.CurrentChannel.SendMessage(cmdMCTL) Then
+            If Not mHwConfig.CurrentChannel.SendMessage(cmdBytes) Then
                 Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
             End If
             progressBar.PerformStep() '-- 11
@@ -160,9 +160,9 @@ Partial Public Class MainForm
             progressBar.PerformStep() '--- 15
 
             ' MCTL00 is sent only if every earlier step succeeded. Any exception above skips it.
-            cmdMCTL = System.Text.Encoding.ASCII.GetBytes("#FFMCTL00" & vbCr)
+            cmdBytes = System.Text.Encoding.ASCII.GetBytes("#FFMCTL00" & vbCr)
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
-            If Not mHwConfig.CurrentChannel.SendMessage(cmdMCTL) Then
+            If Not mHwConfig.CurrentChannel.SendMessage(cmdBytes) Then
                 Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
             End If
             byteTmp = mHwConfig.CurrentChannel.GetByteData()

@@ -477,12 +477,12 @@ Partial Public Class MainForm
 
                 End While
 
-                Dim iTime, iTemp As Integer
+                Dim iYear, iTemp As Integer
                 Dim iMonth, iDate As Integer
                 Dim fTmp As Single
                 Dim iPos As Integer = 0
                 While dblock > 0
-                    iTime = BitConverter.ToUInt16(dByte, iPos)
+                    iYear = BitConverter.ToUInt16(dByte, iPos)
                     iPos += 2
                     iMonth = dByte(iPos)
                     iPos += 1
@@ -490,7 +490,7 @@ Partial Public Class MainForm
                     iPos += 1
                     ' The date is written day/month/year, and the year is printed as read, without
                     ' padding.
-                    strWrite = iDate.ToString("00") & "/" & iMonth.ToString("00") & "/" & CStr(iTime) & ","
+                    strWrite = iDate.ToString("00") & "/" & iMonth.ToString("00") & "/" & CStr(iYear) & ","
                     iTemp = dByte(iPos)
                     iPos += 1
                     strWrite = strWrite & iTemp.ToString("00") & ":"

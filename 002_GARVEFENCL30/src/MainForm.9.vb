@@ -336,8 +336,8 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub btnAccess_Click(sender As System.Object, e As System.EventArgs) Handles btnAccess.Click
-        Dim mSendData() As Byte
-        Dim mRecv() As Byte
+        Dim sendData() As Byte
+        Dim recv() As Byte
 
         Dim sMessage As String
 
@@ -358,35 +358,35 @@ Partial Public Class MainForm
         If btnAccess.Text = "Access" Then   'Access is disable, Release is enable
             ' GetBytes on an Integer yields four bytes in machine order, for example 1 gives 01 00
             ' 00 00.
-            mSendData = BitConverter.GetBytes(1)
+            sendData = BitConverter.GetBytes(1)
         Else    'status is release
-            mSendData = BitConverter.GetBytes(0)
+            sendData = BitConverter.GetBytes(0)
         End If
 
-        sMessage = ConvByteToAscii(mSendData)
-        mSendData = System.Text.Encoding.ASCII.GetBytes("#FFSTCL" + sMessage + vbCr)
+        sMessage = ConvByteToAscii(sendData)
+        sendData = System.Text.Encoding.ASCII.GetBytes("#FFSTCL" + sMessage + vbCr)
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
 
-        If Not mHwConfig.CurrentChannel.SendMessage(mSendData) Then
+        If Not mHwConfig.CurrentChannel.SendMessage(sendData) Then
             MsgBox(mHwConfig.CurrentChannel.ErrMessage)
             Return
         End If
 
         ' The reply to the set command is read but not checked; the query that follows confirms
         ' the state.
-        mRecv = mHwConfig.CurrentChannel.GetByteData()
-        sMessage = System.Text.Encoding.ASCII.GetString(mRecv)
+        recv = mHwConfig.CurrentChannel.GetByteData()
+        sMessage = System.Text.Encoding.ASCII.GetString(recv)
 
-        mSendData = System.Text.Encoding.ASCII.GetBytes("#FFGTCL" + vbCr)
+        sendData = System.Text.Encoding.ASCII.GetBytes("#FFGTCL" + vbCr)
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
 
-        If Not mHwConfig.CurrentChannel.SendMessage(mSendData) Then
+        If Not mHwConfig.CurrentChannel.SendMessage(sendData) Then
             MsgBox(mHwConfig.CurrentChannel.ErrMessage)
             Return
         End If
 
-        mRecv = mHwConfig.CurrentChannel.GetByteData()
-        sMessage = System.Text.Encoding.ASCII.GetString(mRecv)
+        recv = mHwConfig.CurrentChannel.GetByteData()
+        sMessage = System.Text.Encoding.ASCII.GetString(recv)
 
         ' The form follows the state the device reports, not the one requested; a reply matching
         ' neither pattern leaves the button and group unchanged.
@@ -402,8 +402,8 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub btnWrSerial_Click(sender As System.Object, e As System.EventArgs) Handles btnWrSerial.Click
-        Dim mSendData() As Byte
-        Dim mRecv() As Byte
+        Dim sendData() As Byte
+        Dim recv() As Byte
 
         Dim sMessage As String
         Dim sTmp As String
@@ -431,29 +431,29 @@ Partial Public Class MainForm
 
         sTmp = txtWrSerial.Text
 
-        mSendData = System.Text.Encoding.ASCII.GetBytes("#FFWSER" + sTmp + vbCr)
+        sendData = System.Text.Encoding.ASCII.GetBytes("#FFWSER" + sTmp + vbCr)
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
 
-        If Not mHwConfig.CurrentChannel.SendMessage(mSendData) Then
+        If Not mHwConfig.CurrentChannel.SendMessage(sendData) Then
             MsgBox(mHwConfig.CurrentChannel.ErrMessage)
             Return
         End If
 
-        mRecv = mHwConfig.CurrentChannel.GetByteData()
-        sMessage = System.Text.Encoding.ASCII.GetString(mRecv)
+        recv = mHwConfig.CurrentChannel.GetByteData()
+        sMessage = System.Text.Encoding.ASCII.GetString(recv)
 
         ' Success is shown only when the reply to this second command contains SVCR>OK; any other
         ' reply ends silently.
-        mSendData = System.Text.Encoding.ASCII.GetBytes("#FFSVCR" + vbCr)
+        sendData = System.Text.Encoding.ASCII.GetBytes("#FFSVCR" + vbCr)
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
 
-        If Not mHwConfig.CurrentChannel.SendMessage(mSendData) Then
+        If Not mHwConfig.CurrentChannel.SendMessage(sendData) Then
             MsgBox(mHwConfig.CurrentChannel.ErrMessage)
             Return
         End If
 
-        mRecv = mHwConfig.CurrentChannel.GetByteData()
-        sMessage = System.Text.Encoding.ASCII.GetString(mRecv)
+        recv = mHwConfig.CurrentChannel.GetByteData()
+        sMessage = System.Text.Encoding.ASCII.GetString(recv)
 
         If sMessage.Contains("SVCR>OK") Then
             MsgBox("Write serial number completely, Please disconnect USB, and then reset module")
