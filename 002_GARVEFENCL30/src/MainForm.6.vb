@@ -240,7 +240,6 @@ Partial Public Class MainForm
                 Me.Cursor = Cursors.WaitCursor
                 svRec.Filter = "Text Files ( *.txt )|*.txt"
                 If svRec.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                    Dim bytDst(64) As Byte
                     Dim sWrite As System.IO.StreamWriter
                     ' False overwrites an existing file.
                     sWrite = My.Computer.FileSystem.OpenTextFileWriter(svRec.FileName, False)
@@ -437,7 +436,7 @@ Partial Public Class MainForm
                 ASCII = dblock.ToString("X4")
                 dByte = System.Text.Encoding.ASCII.GetBytes("#FFRRE2" & ASCII & vbCr)
                 mHwConfig.CurrentChannel.ReceiveTimeout = 1000
-                Dim bytesCount As Integer = CInt(dblock * 31)
+                Dim bytesCount As Integer = dblock * 31
 
                 Dim streamReadFlag As Boolean = True
 

@@ -66,7 +66,7 @@ Partial Public Class MainForm
         intDstSz += 4
 
         ' Read End of Header to File
-        Array.ConstrainedCopy(New Byte() {CByte(&HAA), CByte(&H55)}, 0, bytDst, intDstSz, 2)
+        Array.ConstrainedCopy(New Byte() {&HAA, &H55}, 0, bytDst, intDstSz, 2)
         intDstSz += 2
 
         Return intDstSz
@@ -364,7 +364,7 @@ Partial Public Class MainForm
                                 If ((numRec + 1) = total) Then
 
                                     fStream = File.Open(strFileName, IO.FileMode.Create)
-                                    numBufByte = CreateHeaderWDA(CInt(sampleGapSecs(1)), dtAllRec(1), bytFile)
+                                    numBufByte = CreateHeaderWDA(sampleGapSecs(1), dtAllRec(1), bytFile)
                                     fStream.Write(bytFile, 0, numBufByte)
                                     numBufByte = 0
 
@@ -549,7 +549,7 @@ Partial Public Class MainForm
                                 ' interval.
                                 If ((numRec + 1) = total) Then
                                     fStream = File.Open(strFileName, IO.FileMode.Create)
-                                    numBufByte = CreateHeaderWDA(CInt(sampleGapSecs(1)), dtAllRec(1), bytFile)
+                                    numBufByte = CreateHeaderWDA(sampleGapSecs(1), dtAllRec(1), bytFile)
                                     fStream.Write(bytFile, 0, numBufByte)
                                     numBufByte = 0
 
@@ -580,7 +580,7 @@ Partial Public Class MainForm
                                 ' The interval repeats again, so a new run starts with the
                                 ' previous record. The current one is appended after the Select.
                                 fStream = File.Open(strFileName, IO.FileMode.Create)
-                                numBufByte = CreateHeaderWDA(CInt(sampleGapSecs(1)), dtAllRec(1), bytFile)
+                                numBufByte = CreateHeaderWDA(sampleGapSecs(1), dtAllRec(1), bytFile)
                                 fStream.Write(bytFile, 0, numBufByte)
                                 numBufByte = 0
 
@@ -810,7 +810,7 @@ Partial Public Class MainForm
         End If
 
         ' Set logger state index
-        bytCmd = BitConverter.GetBytes(CInt(0))
+        bytCmd = BitConverter.GetBytes(0)
         strTmp = ConvByteToAscii(bytCmd)
 
         bytCmd = System.Text.Encoding.ASCII.GetBytes("#FFLOGM" & strTmp & vbCr)
@@ -866,8 +866,6 @@ Partial Public Class MainForm
             svRec.Filter = "Text Files ( *.txt )|*.txt"
 
             If (svRec.ShowDialog() = Windows.Forms.DialogResult.OK) Then
-                Dim fCodes(64) As Byte
-
                 Dim outF As IO.StreamWriter
                 ' False overwrites any existing file rather than appending.
                 outF = My.Computer.FileSystem.OpenTextFileWriter(svRec.FileName, False)
