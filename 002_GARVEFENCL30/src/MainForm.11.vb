@@ -15,14 +15,6 @@ Partial Public Class MainForm
 #Region "Form Event Handling"
     Private Sub btnCalPresur_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCalPresur.Click
         '-- #FF(SP‑1)(SG)CBAR
-        Dim ASP() As Byte = BitConverter.GetBytes(CByte(Convert.ToByte(numChannel.Value) - 1))
-        Array.Resize(ASP, 1)
-        Dim cmdsp As String = ConvByteToAscii(ASP)
-
-        Dim ASG() As Byte = BitConverter.GetBytes(cbxGain.SelectedIndex)
-        Array.Resize(ASG, 1)
-        Dim cmdsg As String = ConvByteToAscii(ASG)
-
         Dim cmdCBAR() As Byte = System.Text.Encoding.ASCII.GetBytes("#FFCBAR03" & vbCr)
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
 

@@ -79,14 +79,11 @@ Partial Public Class MainForm
     End Sub
     Private Sub brushItvRec(ByRef bmp As Bitmap)
         Dim startHr, startMin, stopHr, stopMin As Integer       '@ recStartTime
-        Dim recStartSecs1, recStopSecs1 As Integer              '@ recStartTime
         Dim i, ypos, barHeight, nextDayHeight As Integer
         Dim secs1, secs2 As Integer                             '@ recStartTime[i], recStopTime[i]
         Dim brush() As Brush
-        Dim fnt As Font
         Dim crossedMidnight As Boolean
         picBoxRec.Image = bmp
-        fnt = New Font("Microsoft Sans Sarif", 8, FontStyle.Regular) 'marker font
         'all available brush colors - same as draw functions
         brush = New Brush() {Brushes.LightGray, Brushes.Tan, Brushes.Wheat, Brushes.Gold, Brushes.LimeGreen, Brushes.DodgerBlue}
         crossedMidnight = False
@@ -94,8 +91,6 @@ Partial Public Class MainForm
         startMin = tmRecStart1.Value.Minute             '@ recStartTime
         stopHr = (tmRecStop1.Value.Hour) + 1            '@ recStopTime
         stopMin = tmRecStop1.Value.Minute               '@ recStopTime
-        recStartSecs1 = startHr * 3600 + startMin * 60  '@ recStartTime
-        recStopSecs1 = stopHr * 3600 + startMin * 60        '@ recStopTime
         ypos = startHr * YHEIGH + startMin + 1
         barHeight = 0
         nextDayHeight = 0

@@ -406,7 +406,6 @@ Partial Public Class MainForm
         Dim recv() As Byte
 
         Dim sMessage As String
-        Dim sTmp As String
 
         If IsNothing(mHwConfig.CurrentChannel) Then
             MsgBox("USB Port is disconnected")
@@ -429,9 +428,7 @@ Partial Public Class MainForm
             Exit Sub
         End If
 
-        sTmp = txtWrSerial.Text
-
-        sendData = System.Text.Encoding.ASCII.GetBytes("#FFWSER" + sTmp + vbCr)
+        sendData = System.Text.Encoding.ASCII.GetBytes("#FFWSER" + txtWrSerial.Text + vbCr)
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
 
         If Not mHwConfig.CurrentChannel.SendMessage(sendData) Then
