@@ -175,7 +175,7 @@ Partial Public Class MainForm
 
     Private Sub btnSvFlsh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSvFlsh.Click
         ' Style 4 is MsgBoxStyle.YesNo, so the answer is only Yes or No.
-        If MsgBox("Do you want to save register into flash?", 4) = MsgBoxResult.No Then
+        If MsgBox("Do you want to save register into flash?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
             Exit Sub
         End If
 
@@ -216,7 +216,7 @@ Partial Public Class MainForm
         End If
 
         ' Style 4 is Yes/No; No leaves before anything is sent to the logger.
-        If MsgBox("Do you want to set up modem?", 4) = MsgBoxResult.No Then
+        If MsgBox("Do you want to set up modem?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
             Exit Sub
         End If
 
@@ -283,7 +283,7 @@ Partial Public Class MainForm
             message = "Set up modem fail. "
         End If
         ' Saving is offered on failure too, so the log of a failed run can be kept.
-        If MsgBox(message & "Do you want to save it?", 4) = MsgBoxResult.Yes Then
+        If MsgBox(message & "Do you want to save it?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             Try
                 ' The wait cursor is set inside Try so the Finally always restores it, even if the
                 ' dialog or the write throws.

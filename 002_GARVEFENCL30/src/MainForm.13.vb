@@ -160,7 +160,7 @@ Partial Public Class MainForm
                                 ' Saturday has no column to its right, so the bar wraps to the
                                 ' Sunday column at x = 41.
                                 If j = 7 Then 'for Saturday
-                                    g.FillRectangle(brush(i), New Rectangle(41, ypos, 39, barHeight))
+                                    g.FillRectangle(brush(i), New Rectangle(XWIDTH + 1, ypos, XWIDTH - 1, barHeight))
                                     If (barHeight > 0) Then
                                         ' Borders sit one pixel above the bar and on its last
                                         ' pixel row.
@@ -184,7 +184,7 @@ Partial Public Class MainForm
                                     If j = 7 Then 'for Saturday
                                         ' YHEIGH + 1 is the first pixel under the header, which is
                                         ' the 00:00 row.
-                                        g.FillRectangle(brush(i), New Rectangle(41, YHEIGH + 1, 39, nextDayHeight))
+                                        g.FillRectangle(brush(i), New Rectangle(XWIDTH + 1, YHEIGH + 1, XWIDTH - 1, nextDayHeight))
                                         If nextDayHeight > 0 Then
                                             ' The top border at y = YHEIGH is the bottom edge of
                                             ' the header.
