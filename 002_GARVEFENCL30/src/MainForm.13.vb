@@ -27,10 +27,9 @@ Partial Public Class MainForm
         Using g As Graphics = Graphics.FromImage(picBoxRec.Image)
             ' 321 by 301 covers 8 columns of 40 and 25 rows of 12, plus the closing border pixel.
             g.FillRectangle(Brushes.White, New Rectangle(0, 0, 321, 301))
-            ' The row count reuses YHEIGH: 2 * 12 gives 24 hour rows plus the header row. Changing
-            ' the cell height therefore changes the number of rows, and the 5-minute pixel scale
-            ' in brushItvRec relies on the height being 12.
-            For i = 0 To YHEIGH * 2
+            ' Row 0 is the day header and rows 1 to 24 are the hours. The 5-minute pixel scale in
+            ' brushItvRec relies on the cell height YHEIGH being 12.
+            For i = 0 To 24
                 For j = 0 To 7
                     'fill a single cell
                     Dim rect As New Rectangle((j * XWIDTH) + 1, (i * YHEIGH) + 1, XWIDTH - 1, YHEIGH - 1)
@@ -53,7 +52,7 @@ Partial Public Class MainForm
                         If i > 0 Then
                             ' Rows 1 to 12 are hours 00 to 11 and are filled green; rows 13 to 24
                             ' are hours 12 to 23 and are filled coral.
-                            If i > YHEIGH Then
+                            If i > 12 Then
                                 g.FillRectangle(Brushes.LightCoral, rect)
                             Else
                                 g.FillRectangle(Brushes.SpringGreen, rect)
@@ -68,7 +67,7 @@ Partial Public Class MainForm
                         g.DrawLine(Pens.Khaki, j * XWIDTH, (i + 1) * YHEIGH, (j + 1) * XWIDTH, (i + 1) * YHEIGH)
                         ' Only the last row gets a black bottom edge; inner rows are separated by
                         ' the khaki line.
-                        If i = YHEIGH * 2 Then 'draws line under censored part of table
+                        If i = 24 Then 'draws line under censored part of table
                             g.DrawLine(Pens.Black, j * XWIDTH, (i + 1) * YHEIGH, (j + 1) * XWIDTH, (i + 1) * YHEIGH)
                         End If
                     End If

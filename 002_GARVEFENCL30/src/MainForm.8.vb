@@ -38,8 +38,8 @@ Partial Public Class MainForm
 				' Nothing string throws at .Length. A string longer than its slot spills into the
 				' next field's bytes.
 				System.Text.Encoding.ASCII.GetBytes(TmpStr, 0, TmpStr.Length, FileBuffer, iX)
-				' Every later offset in this section shifts with YHEIGH.
-				iX = iX + YHEIGH
+				' The Model Name slot is 12 bytes; every later offset in this section follows it.
+				iX = iX + 12
 				'FW Version 7 Bytes
 				TmpStr = BscSystemInfo.DataSource.FW_Version
 				System.Text.Encoding.ASCII.GetBytes(TmpStr, 0, TmpStr.Length, FileBuffer, iX)
@@ -163,7 +163,7 @@ Partial Public Class MainForm
 					' Digital Input Unit String Length = 5 Byte
 					TmpStr = bdDiInfos(di).DataSource.Unit
 					System.Text.Encoding.ASCII.GetBytes(TmpStr, 0, TmpStr.Length, FileBuffer, iX)
-					iX = iX + YHEIGH
+					iX = iX + 12
 					' Digital Input Decimal Point = 1 Byte
 					Array.ConstrainedCopy(BitConverter.GetBytes(bdDiInfos(di).DataSource.Point), 0, FileBuffer, iX, 1)
 					iX = iX + 1
@@ -181,7 +181,7 @@ Partial Public Class MainForm
 					' Digital Input Message to Trigger On 5 Byte
 					TmpStr = bdDiInfos(di).DataSource.Message_On
 					System.Text.Encoding.ASCII.GetBytes(TmpStr, 0, TmpStr.Length, FileBuffer, iX)
-					iX = iX + YHEIGH
+					iX = iX + 12
 					' Digital Input Message To Trigger Off 16 Byte
 					TmpStr = bdDiInfos(di).DataSource.Message_Off
 					System.Text.Encoding.ASCII.GetBytes(TmpStr, 0, TmpStr.Length, FileBuffer, iX)
@@ -202,7 +202,7 @@ Partial Public Class MainForm
 					' Analog Input Unit String Length = 5 Byte
 					TmpStr = bdAnalogs(ai).DataSource.Unit
 					System.Text.Encoding.ASCII.GetBytes(TmpStr, 0, TmpStr.Length, FileBuffer, iX)
-					iX = iX + YHEIGH
+					iX = iX + 12
 
 					' Analog Input Decimal Point = 1 Byte
 					Array.ConstrainedCopy(BitConverter.GetBytes(bdAnalogs(ai).DataSource.Point), 0, FileBuffer, iX, 1)
@@ -376,9 +376,9 @@ Partial Public Class MainForm
 				iX = iX + 4
 				'Upload on Hour day 4 Byte
 				Array.ConstrainedCopy(BitConverter.GetBytes(BscUploadCtrl.DataSource.Upload_Hour_Day), 0, FileBuffer, iX, 4)
-				' After the 4-byte copy, the advance is YHEIGH, so this section's length is 52
-				' plus YHEIGH.
-				iX = iX + YHEIGH
+				' After the 4-byte copy, the advance is 12, so this section's length is 52 plus
+				' 12.
+				iX = iX + 12
 				FileOut.Write(FileBuffer, 0, iX)
 
 				'AI Z1 Z2 Z3 Z4 S1 S2 S3 S4

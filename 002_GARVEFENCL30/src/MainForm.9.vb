@@ -35,11 +35,11 @@ Partial Public Class MainForm
                 i = 0
                 ' Text is decoded as ASCII and not trimmed, so padding bytes after the text stay
                 ' in the value, and bytes above 127 become '?'.
-                sTemp = System.Text.Encoding.ASCII.GetString(dtb, i, YHEIGH)
+                sTemp = System.Text.Encoding.ASCII.GetString(dtb, i, 12)
                 ' DataSource is typed Object, so these assignments bind at run time; a misnamed
                 ' member fails only when its line runs, and the Catch below reports it.
                 BscSystemInfo.DataSource.Model_Name = sTemp
-                i += YHEIGH
+                i += 12
 
                 sTemp = System.Text.Encoding.ASCII.GetString(dtb, i, 8)
                 BscSystemInfo.DataSource.FW_Version = sTemp
@@ -55,7 +55,7 @@ Partial Public Class MainForm
                 ' Module_Name starts at offset 42 (12+8+6+16).
                 i += 16
 
-                sTemp = System.Text.Encoding.ASCII.GetString(dtb, i, YHEIGH)
+                sTemp = System.Text.Encoding.ASCII.GetString(dtb, i, 12)
                 BscSystemInfo.DataSource.Module_Name = sTemp
                 ' Module_Name takes 12 bytes of a 22-byte slot; 42+22 ends the block at 64.
                 i += 22
@@ -129,9 +129,9 @@ Partial Public Class MainForm
                     bdDiInfos(j).DataSource.Name = sTemp
                     i += 16
 
-                    sTemp = System.Text.Encoding.ASCII.GetString(dtb, i, YHEIGH)
+                    sTemp = System.Text.Encoding.ASCII.GetString(dtb, i, 12)
                     bdDiInfos(j).DataSource.Unit = sTemp
-                    i += YHEIGH
+                    i += 12
 
                     ' Point, Type and Control are single bytes at 28-30, right after Name (16) and
                     ' Unit (12); byte 31 is padding, hence i += 4 to reach the float at 32.
@@ -143,11 +143,11 @@ Partial Public Class MainForm
                     bdDiInfos(j).DataSource.Multiply = BitConverter.ToSingle(dtb, i)
                     i += 4
 
-                    sTemp = System.Text.Encoding.ASCII.GetString(dtb, i, YHEIGH)
+                    sTemp = System.Text.Encoding.ASCII.GetString(dtb, i, 12)
                     bdDiInfos(j).DataSource.Message_On = sTemp
-                    i += YHEIGH
+                    i += 12
 
-                    sTemp = System.Text.Encoding.ASCII.GetString(dtb, i, YHEIGH)
+                    sTemp = System.Text.Encoding.ASCII.GetString(dtb, i, 12)
                     bdDiInfos(j).DataSource.Message_Off = sTemp
                     ' Message_On sits at 36-47 and Message_Off at 48-59; the extra 4 bytes in this
                     ' step pad the block to 64.
@@ -162,9 +162,9 @@ Partial Public Class MainForm
                     bdAnalogs(j).DataSource.Name = sTemp
                     i += 16
 
-                    sTemp = System.Text.Encoding.ASCII.GetString(dtb, i, YHEIGH)
+                    sTemp = System.Text.Encoding.ASCII.GetString(dtb, i, 12)
                     bdAnalogs(j).DataSource.Unit = sTemp
-                    i += YHEIGH
+                    i += 12
 
                     bdAnalogs(j).DataSource.Point = dtb(28)
                     bdAnalogs(j).DataSource.Type = dtb(29)
@@ -270,7 +270,7 @@ Partial Public Class MainForm
 
                 BscUploadCtrl.DataSource.Upload_Hour_Day = BitConverter.ToUInt32(dtb, i)
                 ' Upload_Hour_Day sits at 52-55; the last 8 bytes of the block are not used.
-                i += YHEIGH
+                i += 12
 
                 'Read Analog Cal setting
                 fs.Read(dtb, 0, 64)
