@@ -150,7 +150,7 @@ Partial Class MainForm
         Me.txtDi2Multiply.DataBindings.Add(New System.Windows.Forms.Binding("Text", Me.BscDigitalInfo2, "Multiply", True))
         Me.txtDi2Multiply.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(222, Byte))
         Me.txtDi2Multiply.Location = New System.Drawing.Point(93, 113)
-        Me.txtDi2Multiply.MaxLength = YHEIGH
+        Me.txtDi2Multiply.MaxLength = 12
         Me.txtDi2Multiply.Name = "txtDi2Multiply"
         Me.txtDi2Multiply.Size = New System.Drawing.Size(41, 20)
         Me.txtDi2Multiply.TabIndex = 255
@@ -287,7 +287,7 @@ Partial Class MainForm
         Me.chkAi2.Location = New System.Drawing.Point(16, 19)
         Me.chkAi2.Name = "chkAi2"
         Me.chkAi2.Size = New System.Drawing.Size(59, 17)
-        Me.chkAi2.TabIndex = YHEIGH
+        Me.chkAi2.TabIndex = 12
         Me.chkAi2.Text = "Enable"
         Me.chkAi2.UseVisualStyleBackColor = True
         '
@@ -401,7 +401,7 @@ Partial Class MainForm
         Me.gpbAi1Input.Location = New System.Drawing.Point(8, 88)
         Me.gpbAi1Input.Name = "gpbAi1Input"
         Me.gpbAi1Input.Size = New System.Drawing.Size(250, 243)
-        Me.gpbAi1Input.TabIndex = YHEIGH
+        Me.gpbAi1Input.TabIndex = 12
         Me.gpbAi1Input.TabStop = False
         Me.gpbAi1Input.Text = "AI1"
         '
@@ -1207,7 +1207,7 @@ Partial Class MainForm
         Me.chkRec12.Location = New System.Drawing.Point(232, 16)
         Me.chkRec12.Name = "chkRec12"
         Me.chkRec12.Size = New System.Drawing.Size(53, 17)
-        Me.chkRec12.TabIndex = YHEIGH
+        Me.chkRec12.TabIndex = 12
         Me.chkRec12.Text = "12:00"
         Me.chkRec12.UseVisualStyleBackColor = True
         '
@@ -1274,7 +1274,7 @@ Partial Class MainForm
         'chkRec07
         '
         Me.chkRec07.AutoSize = True
-        Me.chkRec07.Location = New System.Drawing.Point(124, XWIDTH)
+        Me.chkRec07.Location = New System.Drawing.Point(124, 40)
         Me.chkRec07.Name = "chkRec07"
         Me.chkRec07.Size = New System.Drawing.Size(53, 17)
         Me.chkRec07.TabIndex = 7

@@ -378,7 +378,7 @@ Partial Class MainForm
         Me.chkUpl12.Location = New System.Drawing.Point(232, 16)
         Me.chkUpl12.Name = "chkUpl12"
         Me.chkUpl12.Size = New System.Drawing.Size(53, 17)
-        Me.chkUpl12.TabIndex = YHEIGH
+        Me.chkUpl12.TabIndex = 12
         Me.chkUpl12.Text = "12:00"
         Me.chkUpl12.UseVisualStyleBackColor = True
         '
@@ -445,7 +445,7 @@ Partial Class MainForm
         'chkUpl07
         '
         Me.chkUpl07.AutoSize = True
-        Me.chkUpl07.Location = New System.Drawing.Point(124, XWIDTH)
+        Me.chkUpl07.Location = New System.Drawing.Point(124, 40)
         Me.chkUpl07.Name = "chkUpl07"
         Me.chkUpl07.Size = New System.Drawing.Size(53, 17)
         Me.chkUpl07.TabIndex = 7
@@ -1126,7 +1126,7 @@ Partial Class MainForm
         '
         'btnStartCmd
         '
-        Me.btnStartCmd.Location = New System.Drawing.Point(384, YHEIGH)
+        Me.btnStartCmd.Location = New System.Drawing.Point(384, 12)
         Me.btnStartCmd.Name = "btnStartCmd"
         Me.btnStartCmd.Size = New System.Drawing.Size(114, 23)
         Me.btnStartCmd.TabIndex = 17
@@ -1213,7 +1213,7 @@ Partial Class MainForm
         Me.txtxxxx.MaxLength = 31
         Me.txtxxxx.Name = "txtxxxx"
         Me.txtxxxx.Size = New System.Drawing.Size(188, 20)
-        Me.txtxxxx.TabIndex = YHEIGH
+        Me.txtxxxx.TabIndex = 12
         '
         'Label34
         '

@@ -247,7 +247,7 @@ Partial Class MainForm
         Me.Label62.BackColor = System.Drawing.Color.Transparent
         Me.Label62.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(222, Byte))
         Me.Label62.ForeColor = System.Drawing.Color.Blue
-        Me.Label62.Location = New System.Drawing.Point(YHEIGH, 22)
+        Me.Label62.Location = New System.Drawing.Point(12, 22)
         Me.Label62.Name = "Label62"
         Me.Label62.Size = New System.Drawing.Size(76, 13)
         Me.Label62.TabIndex = 325
@@ -414,7 +414,7 @@ Partial Class MainForm
         Me.Label76.Location = New System.Drawing.Point(255, 40)
         Me.Label76.Name = "Label76"
         Me.Label76.Size = New System.Drawing.Size(48, 13)
-        Me.Label76.TabIndex = XWIDTH
+        Me.Label76.TabIndex = 40
         Me.Label76.Text = "Pressure"
         '
         'Label74
@@ -740,7 +740,7 @@ Partial Class MainForm
         Me.txtSpan1V.Name = "txtSpan1V"
         Me.txtSpan1V.ReadOnly = True
         Me.txtSpan1V.Size = New System.Drawing.Size(86, 20)
-        Me.txtSpan1V.TabIndex = YHEIGH
+        Me.txtSpan1V.TabIndex = 12
         '
         'cbxGain
         '
@@ -1091,7 +1091,7 @@ Partial Class MainForm
         'HelpToolStripMenuItem
         '
         Me.HelpToolStripMenuItem.Name = "HelpToolStripMenuItem"
-        Me.HelpToolStripMenuItem.Size = New System.Drawing.Size(XWIDTH, 20)
+        Me.HelpToolStripMenuItem.Size = New System.Drawing.Size(40, 20)
         Me.HelpToolStripMenuItem.Text = "Help"
         '
         'HelpToolStripMenuItem1
@@ -1150,7 +1150,7 @@ Partial Class MainForm
         'HelpToolStripMenuItem2
         '
         Me.HelpToolStripMenuItem2.Name = "HelpToolStripMenuItem2"
-        Me.HelpToolStripMenuItem2.Size = New System.Drawing.Size(XWIDTH, 20)
+        Me.HelpToolStripMenuItem2.Size = New System.Drawing.Size(40, 20)
         Me.HelpToolStripMenuItem2.Text = "Help"
         '
         'ViewHelpToolStripMenuItem
@@ -1209,7 +1209,7 @@ Partial Class MainForm
         'HelpToolStripMenuItem3
         '
         Me.HelpToolStripMenuItem3.Name = "HelpToolStripMenuItem3"
-        Me.HelpToolStripMenuItem3.Size = New System.Drawing.Size(XWIDTH, 20)
+        Me.HelpToolStripMenuItem3.Size = New System.Drawing.Size(40, 20)
         Me.HelpToolStripMenuItem3.Text = "Help"
         '
         'ViewHelpToolStripMenuItem1

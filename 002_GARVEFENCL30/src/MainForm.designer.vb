@@ -779,7 +779,7 @@ Partial Class MainForm
 		Me.txtDi1Multiply.DataBindings.Add(New System.Windows.Forms.Binding("Text", Me.BscDigitalInfo1, "Multiply", True))
 		Me.txtDi1Multiply.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(222, Byte))
 		Me.txtDi1Multiply.Location = New System.Drawing.Point(92, 113)
-		Me.txtDi1Multiply.MaxLength = YHEIGH
+		Me.txtDi1Multiply.MaxLength = 12
 		Me.txtDi1Multiply.Name = "txtDi1Multiply"
 		Me.txtDi1Multiply.Size = New System.Drawing.Size(41, 20)
 		Me.txtDi1Multiply.TabIndex = 252
