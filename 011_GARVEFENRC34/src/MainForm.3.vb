@@ -267,15 +267,16 @@ Partial Public Class MainForm
             End If
             '****************************************************
 
-            mCount = 21
+            mRebootTicksLeft = 21
             tmrReboot.Interval = 500
             tmrReboot.Enabled = True
             ' Spins the message loop so tmrReboot, a Windows Forms timer, can tick on this thread.
-            ' Without DoEvents mCount never reaches 0 and this loop never exits. Starting from 21,
-            ' the wait is 20 ticks of 500 ms plus one of 1000 ms, about 11 seconds.
+            ' Without DoEvents mRebootTicksLeft never reaches 0 and this loop never exits.
+            ' Starting from 21, the wait is 20 ticks of 500 ms plus one of 1000 ms, about 11
+            ' seconds.
             Do
                 Application.DoEvents()
-            Loop Until mCount = 0
+            Loop Until mRebootTicksLeft = 0
 
             '****************************************************
             '// do read reg process
@@ -366,15 +367,15 @@ Partial Public Class MainForm
             ProgressBar.Value = 0
             ProgressBar.Visible = True
 
-            mCount = 21
+            mRebootTicksLeft = 21
             tmrReboot.Interval = 500
             tmrReboot.Enabled = True
 
             ' Same wait as after a write: about 11 seconds of pumped messages until tmrReboot
-            ' brings mCount to 0.
+            ' brings mRebootTicksLeft to 0.
             Do
                 Application.DoEvents()
-            Loop Until mCount = 0
+            Loop Until mRebootTicksLeft = 0
 
             '****************************************************
             '// do read reg process
@@ -468,17 +469,17 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Counts mCount down from 21. Ticks that leave 20 down to 2 advance the bar. The tick that
-    ''' leaves 1 fills the bar and stretches the last interval to 1000 ms. The tick that leaves 0
-    ''' stops the timer, which ends the wait loop.
+    ''' Counts mRebootTicksLeft down from 21. Ticks that leave 20 down to 2 advance the bar. The
+    ''' tick that leaves 1 fills the bar and stretches the last interval to 1000 ms. The tick that
+    ''' leaves 0 stops the timer, which ends the wait loop.
     ''' </summary>
     Private Sub tmrReboot_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrReboot.Tick
 
-        mCount -= 1
-        If mCount = 1 Then
+        mRebootTicksLeft -= 1
+        If mRebootTicksLeft = 1 Then
             ProgressBar.Value = ProgressBar.Maximum
             tmrReboot.Interval = 1000
-        ElseIf mCount = 0 Then
+        ElseIf mRebootTicksLeft = 0 Then
             tmrReboot.Enabled = False
         Else
             ' With a Maximum of 100, each tick adds 500 / 100 = 5, so 19 ticks reach 95 before the

@@ -33,7 +33,7 @@ Partial Public Class MainForm
     ''' Integer fields start at zero, so any count kept here reads zero until code in this class
     ''' changes it.
     ''' </summary>
-    Private mCount As Integer
+    Private mRebootTicksLeft As Integer
     ''' <summary>
     ''' mLanPort is not declared WithEvents, so Handles clauses cannot bind to its events. Handlers
     ''' for it need AddHandler and a matching RemoveHandler, or they outlive the object they were
