@@ -203,7 +203,7 @@ Partial Public Class MainForm
 #End Region
 
 #Region "Event"
-    Private Sub SystemInfo_Changed() Handles mSystem.SystemInfo_GetDataSource
+    Private Sub SystemInfo_GetDataSource() Handles mSystem.SystemInfo_GetDataSource
         txtMonMac.Text = mSystem.MAC_Address
         txtWrMacAddr.Text = mSystem.MAC_Address
         txtWrSerial.Text = mSystem.Serial_Number
