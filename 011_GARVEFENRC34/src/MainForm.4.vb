@@ -945,7 +945,7 @@ Partial Public Class MainForm
             lblSIM.Text = str
         End Sub
 
-        Private Sub UpdateSignal(ByVal snl As Byte)
+        Private Sub UpdateSignal(ByVal xSignalLevel As Byte)
             '0~31 bits  -> X --> 0~100% convert
             'X=  31*bits --> 31~ 0 / 0~ 31 --> 0~100*bits
             Dim si As Single = 0
@@ -956,7 +956,7 @@ Partial Public Class MainForm
             ' Maps 0..31 linearly onto 0..100. VB "/" divides as floating point, so the factor is
             ' 100/31 = 3.2258 and not 3; e.g. 15 gives 48.387, shown as "48.4", and 31 gives
             ' "100.0".
-            si = (PctY2 - PctY1) / (PctX2 - PctX1) * (snl - PctX1) + PctY1
+            si = (PctY2 - PctY1) / (PctX2 - PctX1) * (xSignalLevel - PctX1) + PctY1
 
             ' One decimal place.
             lblSignal.Text = si.ToString("0.0")
