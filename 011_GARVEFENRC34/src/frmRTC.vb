@@ -52,7 +52,7 @@ Public Class frmRTC
     Private Sub Read_Time()
         If ((mHwConfig.CurrentChannel IsNot Nothing) AndAlso (mHwConfig.CurrentChannel.Connected = True)) Then
             Dim mResponse As Byte()
-            Dim mCommandHeader As Byte()
+            Dim xFrame As Byte()
             Dim xSendMsg As String
             Dim strConvert As String
 
@@ -68,21 +68,21 @@ Public Class frmRTC
 
             ' New Byte(13) has 14 elements, just the framed MAC; the command is appended from
             ' index 14.
-            mCommandHeader = New Byte(13) {}
-            System.Text.ASCIIEncoding.ASCII.GetBytes(strConvert, 0, strConvert.Length, mCommandHeader, 0)
+            xFrame = New Byte(13) {}
+            System.Text.ASCIIEncoding.ASCII.GetBytes(strConvert, 0, strConvert.Length, xFrame, 0)
 
             xSendMsg = "#FFRRTC" & vbCr
 
             ' Grows to 14 plus the command length; "#FFRRTC" with CR is 8 characters, giving 22
             ' bytes.
-            ReDim Preserve mCommandHeader(13 + xSendMsg.Length)
-            ASCIIEncoding.ASCII.GetBytes(xSendMsg, 0, xSendMsg.Length, mCommandHeader, 14)
+            ReDim Preserve xFrame(13 + xSendMsg.Length)
+            ASCIIEncoding.ASCII.GetBytes(xSendMsg, 0, xSendMsg.Length, xFrame, 14)
 
             mSystem = CType(mHwConfig.MainDisp.BscSystemInfo.DataSource, bcSystemInfo)
 
             Try
 
-                If mHwConfig.CurrentChannel.SendMessage(mCommandHeader) = True Then
+                If mHwConfig.CurrentChannel.SendMessage(xFrame) = True Then
 
                     mResponse = mHwConfig.CurrentChannel.GetByteData
                     strConvert = ASCIIEncoding.ASCII.GetString(mResponse)
