@@ -20,7 +20,7 @@ import datetime
 import time
 
 # Register addresses (RC34.rgt / RC33.rgt).
-LOCAL_IP, LOCAL_GATEWAY, LOCAL_NETMASK, LOCAL_DNS1, LOCAL_DNS2, MON = 80, 84, 88, 92, 96, 100
+LOCAL_IP, LOCAL_GATEWAY, LOCAL_NETMASK, LOCAL_DNS1, LOCAL_DNS2, MON_LOCAL_IP = 80, 84, 88, 92, 96, 100
 CTRL_DHCP, CTRL_DNS, LAN_LINK, MODEM_STATUS = 120, 121, 124, 125
 REMOTE_HOST = 128
 SIGNAL, MODEM_STATE, DATA_STATE, REDIRECT, REG_STATUS = 208, 209, 210, 211, 212
@@ -48,7 +48,7 @@ def lan(module, address):
                         (LOCAL_NETMASK, bytes([255, 0, 0, 0])), (LOCAL_DNS1, bytes([127, 0, 0, 1])),
                         (LOCAL_DNS2, bytes(4))):
         module.mem[addr:addr + 4] = value
-        module.mem[addr + MON - LOCAL_IP:addr + MON - LOCAL_IP + 4] = value
+        module.mem[addr + MON_LOCAL_IP - LOCAL_IP:addr + MON_LOCAL_IP - LOCAL_IP + 4] = value
     module.mem[CTRL_DHCP], module.mem[CTRL_DNS], module.mem[LAN_LINK] = 0, 1, 1
     module.mem[SIGNAL], module.mem[MODEM_STATE], module.mem[REG_STATUS], module.mem[SIM_STATUS] = 18, 1, 1, 1
     module.set_text(OPERATOR, 16, 'Stand-in Mobile')
