@@ -30,7 +30,6 @@ Partial Public Class MainForm
                 If svRec.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
                     Dim data(63) As Byte
-                    Dim rawData(63) As Byte
 
                     ' FileMode.Create replaces any existing file of that name.
                     dataStream = File.Open(svRec.FileName, FileMode.Create)

@@ -61,8 +61,7 @@ Partial Public Class MainForm
     ''' <remarks></remarks>
 
     Private Sub btnRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefresh.Click
-        Dim arr() As Byte
-        Dim s1 As String, ex As Exception
+        Dim ex As Exception
 
         ' The status timer stays off during the refresh and is turned back on once the reads and
         ' bindings are done.
@@ -344,7 +343,7 @@ Partial Public Class MainForm
 
         'load parameters to data
         Try
-            Dim src() As Byte = Nothing, sUser As String, sPwd As String
+            Dim src() As Byte = Nothing
             Dim s1 As String = "", s2 As String = ""
 
             ' MAC address in differents format will caused different cmd string

@@ -39,7 +39,6 @@ Public Class frmAbout
             ' mSystem, which the model check below needs.
             RefreshAllBindingSource()
             GetFromNonBindingData()
-            Dim xModelIndex As bcChannel = mHwConfig.CurrentChannel
 
             ' Any other model name keeps the designer text "RC34".
             If mSystem.Model_Name = "RC33" Then

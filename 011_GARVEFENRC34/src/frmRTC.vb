@@ -36,8 +36,6 @@ Public Class frmRTC
             mHwConfig = value
             RefreshAllBindingSource()
             GetFromNonBindingData()
-
-            Dim xChannel As bcChannel = mHwConfig.CurrentChannel
         End Set
     End Property
 
