@@ -808,11 +808,9 @@ Partial Public Class MainForm
     End Function
 
     Public Shared Function ConvIPV4StringToVal(ByVal xValue As String) As Byte()
-        Dim xS As String
-        xS = xValue
-        Dim xD1 As Integer = xS.IndexOf(".")
-        Dim xD2 As Integer = xS.IndexOf(".", xD1 + 1)
-        Dim xD3 As Integer = xS.IndexOf(".", xD2 + 1)
+        Dim xD1 As Integer = xValue.IndexOf(".")
+        Dim xD2 As Integer = xValue.IndexOf(".", xD1 + 1)
+        Dim xD3 As Integer = xValue.IndexOf(".", xD2 + 1)
         Dim xB() As Byte
         xB = New Byte(3) {}
         If xD1 < 0 Then
@@ -826,10 +824,10 @@ Partial Public Class MainForm
         If xD3 <= xD2 Then
             Return xB
         End If
-        xB(0) = xS.Substring(0, xD1)
-        xB(1) = xS.Substring(xD1 + 1, xD2 - xD1 - 1)
-        xB(2) = xS.Substring(xD2 + 1, xD3 - xD2 - 1)
-        xB(3) = xS.Substring(xD3 + 1)
+        xB(0) = xValue.Substring(0, xD1)
+        xB(1) = xValue.Substring(xD1 + 1, xD2 - xD1 - 1)
+        xB(2) = xValue.Substring(xD2 + 1, xD3 - xD2 - 1)
+        xB(3) = xValue.Substring(xD3 + 1)
         Return xB
     End Function
 #End Region

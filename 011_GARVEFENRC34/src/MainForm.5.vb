@@ -251,8 +251,7 @@ Partial Public Class MainForm
         ' The caret moves to the end of the text so the newest reply stays in view. This covers
         ' the string overload as well, which does not move the caret itself.
         Dim tb As TextBox = CType(sender, TextBox)
-        Dim pos As Integer = tb.Text.Length
-        tb.SelectionStart = pos
+        tb.SelectionStart = tb.Text.Length
         tb.ScrollToCaret()
     End Sub
     ''' <summary>
@@ -261,12 +260,10 @@ Partial Public Class MainForm
     ''' <param name="dt"></param>
     ''' <remarks></remarks>
     Private Sub UpdateModemResponse(ByVal dt() As Byte)
-        Dim s As String, t As String
+        Dim s As String
         If dt Is Nothing = False Then
             s = System.Text.Encoding.ASCII.GetString(dt)
-            t = txtResp.Text
-            t = t + s
-            txtResp.Text = t
+            txtResp.Text = txtResp.Text + s
             ' SelectionStart is set again here, after the TextChanged handler has already run.
             txtResp.SelectionStart = txtResp.Text.Length
         End If
@@ -277,11 +274,7 @@ Partial Public Class MainForm
     ''' <param name="s"></param>
     ''' <remarks></remarks>
     Private Sub UpdateModemResponse(ByVal s As String)
-        Dim t As String
-
-        t = txtResp.Text
-        t = t + s
-        txtResp.Text = t
+        txtResp.Text = txtResp.Text + s
 
     End Sub
     ''' <summary>
@@ -290,15 +283,14 @@ Partial Public Class MainForm
     ''' <param name="str"></param>
     ''' <remarks></remarks>
     Private Sub SendCommand(ByVal str As String)
-        Dim s1 As String = "", src(255) As Byte
+        Dim src(255) As Byte
 
         ' Without an open LAN port, the command is dropped without any message.
         If mLanPort Is Nothing = False Then
-            s1 = str
             ' ReDim src(n) gives n + 1 bytes, so one zero byte follows the text. For example, "AT"
             ' plus CR is sent as 4 bytes.
-            ReDim src(s1.Length)
-            System.Text.Encoding.ASCII.GetBytes(s1, 0, s1.Length, src, 0)
+            ReDim src(str.Length)
+            System.Text.Encoding.ASCII.GetBytes(str, 0, str.Length, src, 0)
             mLanPort.ReceiveTimeout = 5
             If mLanPort.SendMessage(src, mLanPort.IPAddress) = False Then
                 Throw New Exception(mHwConfig.ErrMessage)

@@ -60,12 +60,9 @@ Public Class frmAbout
     End Sub
 
     Private Sub GetFromNonBindingData()
-        Dim xFWVersion As String
-
         ' DataSource must hold a bcSystemInfo for this cast to succeed.
         mSystem = CType(mHwConfig.MainDisp.BscSystemInfo.DataSource, bcSystemInfo)
-        xFWVersion = mSystem.FW_Version
-        txtVersion.Text = xFWVersion
+        txtVersion.Text = mSystem.FW_Version
 
         txtSerial.Text = mSystem.Serial_Number
 

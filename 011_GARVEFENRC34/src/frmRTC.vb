@@ -141,8 +141,7 @@ Public Class frmRTC
             Dim xConv As Byte()
             Dim xIndex As Integer
 
-            Dim pTime As DateTime = Now
-            Dim xTime As DateTime = pTime.Add(TimeSpan.FromSeconds(0))
+            Dim xTime As DateTime = Now
 
             'Year
             xConv = BitConverter.GetBytes(xTime.Year)
