@@ -221,7 +221,7 @@ Partial Public Class MainForm
             ' "*001122334455*". A MAC with more than 12 digits does not fit, and GetBytes throws.
             xCmd = New Byte(13) {}
             Encoding.ASCII.GetBytes(xMacString, 0, xMacString.Length, xCmd, 0)
-            xCmdString = "#FFSVCR" & Chr(13)
+            xCmdString = "#FFSVCR" & ControlChars.Cr
             ' Grows the buffer to 14 + command length and keeps the header. The command is written
             ' at offset 14. "#FFSVCR" plus CR is 8 bytes, so the packet is 22 bytes.
             ReDim Preserve xCmd(13 + xCmdString.Length)
@@ -250,7 +250,7 @@ Partial Public Class MainForm
             ' xMacString still carries its two asterisks from the save packet, so it is reused as
             ' is. Wrapping it again would give 16 characters, too many for the 14-byte header.
             Encoding.ASCII.GetBytes(xMacString, 0, xMacString.Length, xCmd, 0)
-            xCmdString = "#FFREST" & Chr(13)
+            xCmdString = "#FFREST" & ControlChars.Cr
             ReDim Preserve xCmd(13 + xCmdString.Length)
             Encoding.ASCII.GetBytes(xCmdString, 0, xCmdString.Length, xCmd, 14)
 
@@ -347,7 +347,7 @@ Partial Public Class MainForm
             xMacString = "*" & xMacString & "*"
             xCmd = New Byte(13) {}
             Encoding.ASCII.GetBytes(xMacString, 0, xMacString.Length, xCmd, 0)
-            xCmdString = "#FFREST" & Chr(13)
+            xCmdString = "#FFREST" & ControlChars.Cr
             ReDim Preserve xCmd(13 + xCmdString.Length)
             Encoding.ASCII.GetBytes(xCmdString, 0, xCmdString.Length, xCmd, 14)
 
@@ -527,7 +527,7 @@ Partial Public Class MainForm
             xMacString = "*" & xMacString & "*"
             xCmd = New Byte(13) {}
             Encoding.ASCII.GetBytes(xMacString, 0, xMacString.Length, xCmd, 0)
-            xCmdString = "#FFRLOG" & Chr(13)
+            xCmdString = "#FFRLOG" & ControlChars.Cr
             ReDim Preserve xCmd(13 + xCmdString.Length)
             Encoding.ASCII.GetBytes(xCmdString, 0, xCmdString.Length, xCmd, 14)
 
@@ -627,7 +627,7 @@ Partial Public Class MainForm
             xMacString = "*" & xMacString & "*"
             xCmd = New Byte(13) {}
             Encoding.ASCII.GetBytes(xMacString, 0, xMacString.Length, xCmd, 0)
-            xCmdString = "#FFCLOG" & Chr(13)
+            xCmdString = "#FFCLOG" & ControlChars.Cr
             ReDim Preserve xCmd(13 + xCmdString.Length)
             Encoding.ASCII.GetBytes(xCmdString, 0, xCmdString.Length, xCmd, 14)
 
@@ -689,7 +689,7 @@ Partial Public Class MainForm
             xMacText = xMacText.Remove(xMacText.IndexOf("-"), 1)
             xMacText = xMacText.Remove(xMacText.IndexOf("-"), 1)
 
-            xCmdString = "#FFWMAC" & xMacText & Chr(13)
+            xCmdString = "#FFWMAC" & xMacText & ControlChars.Cr
             ReDim Preserve xCmd(13 + xCmdString.Length)
             Encoding.ASCII.GetBytes(xCmdString, 0, xCmdString.Length, xCmd, 14)
 
@@ -739,7 +739,7 @@ Partial Public Class MainForm
             xSerialText = txtWrSerial.Text
             ' The serial text is sent as typed. Encoding.ASCII turns any non-ASCII character into
             ' '?', and an empty box sends a bare "#FFWSER" plus CR.
-            xCmdString = "#FFWSER" & xSerialText & Chr(13)
+            xCmdString = "#FFWSER" & xSerialText & ControlChars.Cr
             ReDim Preserve xCmd(13 + xCmdString.Length)
             Encoding.ASCII.GetBytes(xCmdString, 0, xCmdString.Length, xCmd, 14)
 

@@ -545,7 +545,7 @@ Partial Public Class MainForm
                 ' Model Name
                 strTmp = System.Text.Encoding.ASCII.GetString(data, ind, 12)
                 ' The field's zero padding is dropped, or the model checks below match neither model.
-                mSystem.Model_Name = strTmp.TrimEnd(Chr(0))
+                mSystem.Model_Name = strTmp.TrimEnd(ControlChars.NullChar)
                 ind += 12
 
                 ' FW Version

@@ -149,21 +149,21 @@ Public Class frmModem
                 End If
 
                 'write access point
-                strResp = "#FFWAPN" & Chr(&HD)
+                strResp = "#FFWAPN" & ControlChars.Cr
 
             ElseIf cbxCommand.Text.Contains("Register device") Then
-                ' Every command ends with a carriage return, Chr(&HD).
-                strResp = "#FFREGT" & Chr(&HD)
+                ' Every command ends with a carriage return, ControlChars.Cr.
+                strResp = "#FFREGT" & ControlChars.Cr
             ElseIf cbxCommand.Text.Contains("Synchronise current time") Then
-                strResp = "#FFRTIM" & Chr(&HD)
+                strResp = "#FFRTIM" & ControlChars.Cr
             ElseIf cbxCommand.Text.Contains("Download config file from server") Then
-                strResp = "#FFDCFG" & Chr(&HD)
+                strResp = "#FFDCFG" & ControlChars.Cr
             ElseIf cbxCommand.Text.Contains("Upload config file to server") Then
-                strResp = "#FFUCFG" & Chr(&HD)
+                strResp = "#FFUCFG" & ControlChars.Cr
             ElseIf cbxCommand.Text.Contains("Upload log file to server") Then
-                strResp = "#FFULOG" & Chr(&HD)
+                strResp = "#FFULOG" & ControlChars.Cr
             ElseIf cbxCommand.Text.Contains("Download firmware file from server") Then
-                strResp = "#FFDFIR" & Chr(&HD)
+                strResp = "#FFDFIR" & ControlChars.Cr
             Else
                 strResp = ""
 
@@ -317,7 +317,7 @@ Public Class frmModem
             Encoding.ASCII.GetBytes(strMac, 0, strMac.Length, SendBuf, 0)
 
             'svcr
-            strResp = "#FFSVCR" & Chr(&HD)
+            strResp = "#FFSVCR" & ControlChars.Cr
 
             ReDim Preserve SendBuf(12 + strResp.Length + 1)
             Encoding.ASCII.GetBytes(strResp, 0, strResp.Length, SendBuf, 14)
@@ -334,7 +334,7 @@ Public Class frmModem
 
 
             '#FFWAPN
-            strResp = "#FFWAPN" & Chr(&HD)
+            strResp = "#FFWAPN" & ControlChars.Cr
 
             ' This rebuilds the same 14-byte header and command layout as in btnStartCmd.
             strMac = Me.mSystem.MAC_Address
