@@ -8,7 +8,7 @@ Partial Public Class MainForm
         '
         ' Variables
         '
-        ' Built from MainForm.2.vb, which holds the full RC34 property.
+        ' Built from MainForm.DataBinding.vb, which holds the full RC34 property.
 #If False Then
         Public Property RC34 As RC34
 #End If
