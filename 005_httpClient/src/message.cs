@@ -14,10 +14,10 @@ namespace httpClient
 			set { mId = value; }
 		}
 
-		private string mForm = string.Empty;
+		private string mFrom = string.Empty;
 		public string Source {
-			get { return mForm; }
-			set { mForm = value; }
+			get { return mFrom; }
+			set { mFrom = value; }
 		}
 		private string mTo = string.Empty;
 		/// <summary>
