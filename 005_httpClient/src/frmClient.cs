@@ -445,7 +445,7 @@ namespace httpClient
         {
             return Port;
         }
-        private string getWisserveSerial()
+        private string getWisservVersion()
         {
             return Wisserv;
         }
@@ -555,7 +555,7 @@ namespace httpClient
             string server_name = getServerName();
             string server_path = getPath();
             string server_port = getPort();
-            string wisserv_ver = getWisserveSerial();
+            string wisserv_ver = getWisservVersion();
             string group_name = getGroupName();
             string group_key = getGroupKey();
 
@@ -585,7 +585,7 @@ namespace httpClient
             string server_path = getPath();
             string server_port = getPort();
 
-            string wisserv_ver = getWisserveSerial();
+            string wisserv_ver = getWisservVersion();
             string group_name = getGroupName();
             string group_key = getGroupKey();
             try
@@ -610,7 +610,7 @@ namespace httpClient
             string server_port = getPort();
             string server_path = getPath();
 
-            string wisserv_ver = getWisserveSerial();
+            string wisserv_ver = getWisservVersion();
             string group_name = getGroupName();
             string group_key = getGroupKey();
 
@@ -638,7 +638,7 @@ namespace httpClient
             string server_path = getPath();
             string server_port = getPort();
 
-            string wisserv_name = getWisserveSerial();
+            string wisserv_ver = getWisservVersion();
             string group_name = getGroupName();
             string group_key = getGroupKey();
             foreach (device dev in lstDev)
@@ -647,7 +647,7 @@ namespace httpClient
                 {
                     msgLst = cmdObj.getMessageList("", dev.Model, dev.SerialNumber,
                                                    server_name, server_path, server_port,
-                                                   wisserv_name, group_name, group_key,
+                                                   wisserv_ver, group_name, group_key,
                                                    ref fRefresh);
                 }
                 catch (Exception ex)
@@ -676,7 +676,7 @@ namespace httpClient
                 string server_path = getPath();
                 string server_port = getPort();
 
-                string wisserv_name = getWisserveSerial();
+                string wisserv_ver = getWisservVersion();
                 string group_name = getGroupName();
                 string group_key = getGroupKey();
                 try
@@ -688,7 +688,7 @@ namespace httpClient
                                 server_name, 
                                 server_path, 
                                 server_port,
-                                wisserv_name, 
+                                wisserv_ver, 
                                 group_name, 
                                 group_key, 
                                 ref fRefresh);
@@ -715,7 +715,7 @@ namespace httpClient
                 string server_path = getPath();
                 string server_port = getPort();
 
-                string wisserv_name = getWisserveSerial();
+                string wisserv_ver = getWisservVersion();
                 string group_name = getGroupName();
                 string group_key = getGroupKey();
                 try
@@ -727,7 +727,7 @@ namespace httpClient
                                 server_name, 
                                 server_path, 
                                 server_port,
-                                wisserv_name, 
+                                wisserv_ver, 
                                 group_name, 
                                 group_key, 
                                 ref fRefresh);
@@ -1567,7 +1567,7 @@ namespace httpClient
             string server_port = getPort();
             string server_path = getPath();
 
-            string wisserv_ver = getWisserveSerial();
+            string wisserv_ver = getWisservVersion();
             string group_name = getGroupName();
             string group_key = getGroupKey();
             if (!int.TryParse(server_port, out tmpport))
@@ -2027,7 +2027,7 @@ namespace httpClient
             string server_name = getServerName();
             string server_path = getPath();
             string server_port = getPort();
-            string wisserv_ver = getWisserveSerial();
+            string wisserv_ver = getWisservVersion();
             string group_name = getGroupName();
             string group_key = getGroupKey();
             string[] attach = null;
@@ -2447,7 +2447,7 @@ namespace httpClient
             string server_name = getServerName();
             string server_path = getPath();
             string server_port = getPort();
-            string wisserv_ver = getWisserveSerial();
+            string wisserv_ver = getWisservVersion();
             string group_name = getGroupName();
             string group_key = getGroupKey();
             string strResponse = string.Empty;
@@ -2466,7 +2466,7 @@ namespace httpClient
             string server_name = getServerName();
             string server_path = getPath();
             string server_port = getPort();
-            string wisserv_ver = getWisserveSerial();
+            string wisserv_ver = getWisservVersion();
             string group_name = getGroupName();
             string group_key = getGroupKey();
             string strResponse = string.Empty;
@@ -3192,7 +3192,7 @@ namespace httpClient
             string server_name = getServerName();
             string server_port = getPort();
             string server_path = getPath();
-            string wisserv_ver = getWisserveSerial();
+            string wisserv_ver = getWisservVersion();
             string group_name = getGroupName();
             string group_key = getGroupKey();
             string devModel = getDeviceModel();
