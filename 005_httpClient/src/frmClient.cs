@@ -1457,7 +1457,7 @@ namespace httpClient
         /// Rebuilds the tree from mLstDev. An empty filter field matches any device. A filled one
         /// must equal the device's Name or SerialNumber exactly, case included. For example, name
         /// "" and serial "A1" keep only devices with serial "A1". Each device node's Tag is set to
-        /// its device, which UploadSelectFunction reads through the outbox node's Parent.
+        /// its device, which getSelectedOutboxSerial reads through the outbox node's Parent.
         /// </summary>
         private void refreshTreeview(string name, string serialNumber)
         {
@@ -2585,7 +2585,7 @@ namespace httpClient
         /// Returns the serial of the device whose OUTBOX node is selected, and string.Empty for any
         /// other selection. Upload and send-command both take their device from here.
         /// </summary>
-        private string UploadSelectFunction()
+        private string getSelectedOutboxSerial()
         {
             if (devSelectedNode.nodeType != NODE_SELECT.MSGBOXNODE)
             {
@@ -2606,7 +2606,7 @@ namespace httpClient
         /// </summary>
         private void createMessageUploadFile()
         {
-            string strDevSerial = UploadSelectFunction();
+            string strDevSerial = getSelectedOutboxSerial();
             inactiveMouseCursor();
             frmSelectFile mDiaSelectFile = null;
             string strDevModel = getDeviceModel();
@@ -3196,7 +3196,7 @@ namespace httpClient
             string group_name = getGroupName();
             string group_key = getGroupKey();
             string devModel = getDeviceModel();
-            string strDevSerial = UploadSelectFunction();
+            string strDevSerial = getSelectedOutboxSerial();
             string strResponse = 
                 mCmdObj.sendCommandControl(
                 tmpType, 
