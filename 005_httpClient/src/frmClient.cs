@@ -107,9 +107,9 @@ namespace httpClient
 
         private frmAbout mAboutFrm;
 
-        private Cursor mTmpCursor = null;
+        private Cursor mSavedCursor = null;
 
-        private clearInstanceNumber mDelegateFunc = null;
+        private clearInstanceNumber mClearInstance = null;
 
         private string mProgramName = string.Empty;
 
@@ -154,8 +154,8 @@ namespace httpClient
         /// </summary>
         public clearInstanceNumber clearInstance
         {
-            get { return mDelegateFunc; }
-            set { mDelegateFunc = value; }
+            get { return mClearInstance; }
+            set { mClearInstance = value; }
         }
         #endregion
 
@@ -512,14 +512,14 @@ namespace httpClient
         /// </summary>
         private void inactiveMouseCursor()
         {
-            mTmpCursor = Cursor.Current;
+            mSavedCursor = Cursor.Current;
             Cursor.Current = Cursors.WaitCursor;
         }
 
         private void activeMouseCursor()
         {
-            Cursor.Current = mTmpCursor;
-            mTmpCursor = null;
+            Cursor.Current = mSavedCursor;
+            mSavedCursor = null;
         }
 
         private string[] getMessageID()
@@ -2782,9 +2782,9 @@ namespace httpClient
             {
                 mLstMsg = null;
             }
-            if (mDelegateFunc != null)
+            if (mClearInstance != null)
             {
-                mDelegateFunc();
+                mClearInstance();
             }
         }
         /// <summary>
