@@ -214,12 +214,12 @@ namespace httpClient
         private bool mEnableUploadConfig = true;
         private bool mEnableSendCommand = false;
         /// <summary>
-        /// Progress run state: TmrCount counts the ticks of the current run, progressVal is its
+        /// Progress run state: mTickCount counts the ticks of the current run, mTickLimit is its
         /// tick limit and step is added to the bar on each tick.
         /// </summary>
-        private int TmrCount = 0;
+        private int mTickCount = 0;
         private int step = 1;
-        private int progressVal = 0;
+        private int mTickLimit = 0;
 
         public bool ProgessStatus
         {
@@ -288,7 +288,7 @@ namespace httpClient
         #region ProcessGUI
 
         /// <summary>
-        /// Adds step to the bar once per tick, for at most progressVal ticks. Example with step 1,
+        /// Adds step to the bar once per tick, for at most mTickLimit ticks. Example with step 1,
         /// a bar starting at 0 and the default Maximum of 100: ticks 1 to 99 set values 1 to 99.
         /// Tick 100 computes 100, which is not below Maximum, so the bar stays at 99, ProgessStatus
         /// becomes true and the timer stops. At the 10 ms interval set by updateProgressbar that is
@@ -297,10 +297,10 @@ namespace httpClient
         private void tmrProcess_Tick(object sender, EventArgs e)
         {
             int val = this.tsmProgress.Value;
-            if (TmrCount < progressVal)
+            if (mTickCount < mTickLimit)
             {
                 this.ProgessStatus = false;
-                TmrCount += 1;
+                mTickCount += 1;
                 val += this.step;
                 if (val < tsmProgress.Maximum)
                 {
@@ -366,18 +366,18 @@ namespace httpClient
             }
         }
         /// <summary>
-        /// percent is not a share of the bar but the tick limit, progressVal. Zero or less resets
+        /// tickLimit is not a share of the bar but the tick limit, mTickLimit. Zero or less resets
         /// the counters, value, step and status and stops the timer. A positive value restarts the
         /// tick count but keeps the bar's current value, so the animation goes on from wherever the
         /// bar stands. Callers that want it to start from 0 call clearProcessStatus first.
         /// </summary>
-        public void updateProgressbar(int percent)
+        public void updateProgressbar(int tickLimit)
         {
             showProgressBar();
-            if (percent <= 0)
+            if (tickLimit <= 0)
             {
-                TmrCount = 0;
-                progressVal = 0;
+                mTickCount = 0;
+                mTickLimit = 0;
                 tsmProgress.Value = 0;
                 ProgessStatus = false;
                 step = 1;
@@ -389,8 +389,8 @@ namespace httpClient
                 // have changed it during an earlier request.
                 tmrProcess.Enabled = true;
                 tmrProcess.Interval = 10;
-                TmrCount = 0;
-                progressVal = percent;
+                mTickCount = 0;
+                mTickLimit = tickLimit;
                 this.tmrProcess.Start();
             }
         }
@@ -399,7 +399,7 @@ namespace httpClient
         /// Blocks the caller until the progress timer has pushed the bar to its Maximum. It pumps
         /// the message queue with Application.DoEvents so that tmrProcess_Tick can run on this same
         /// UI thread. ProgessStatus turns true only inside the tick handler, when the next value
-        /// would reach Maximum. A run that uses up its progressVal ticks before that point leaves
+        /// would reach Maximum. A run that uses up its mTickLimit ticks before that point leaves
         /// it false. While this loops, clicks and other UI events are dispatched, so a handler can
         /// be entered again before the first call returns.
         /// </summary>
