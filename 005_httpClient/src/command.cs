@@ -44,8 +44,8 @@ namespace httpClient
         private bool AsyncWriteComplete;
         private updateProgress mProgress;
         private updateLabel mLabel;
-        private waitProgress mWaitProcess;
-        private stopProgress mStopProcess;
+        private waitProgress mWaitProgress;
+        private stopProgress mStopProgress;
         private hideProgressBar mHideProgressBar;
         private showProgressBar mShowProgressBar;
         private progressSpeed mProgressSpeed;
@@ -100,22 +100,22 @@ namespace httpClient
         {
             get
             {
-                return mWaitProcess;
+                return mWaitProgress;
             }
             set
             {
-                mWaitProcess = value;
+                mWaitProgress = value;
             }
         }
         public stopProgress stopProgress
         {
             get
             {
-                return mStopProcess;
+                return mStopProgress;
             }
             set
             {
-                mStopProcess = value;
+                mStopProgress = value;
             }
         }
         public hideProgressBar hideProgressBar
@@ -163,9 +163,9 @@ namespace httpClient
             mHideProgressBar = HideFunc;
             mProgressStep = StepFunc;
             mProgressSpeed = SpeedFunc;
-            mWaitProcess = WaitFunc;
+            mWaitProgress = WaitFunc;
             mLabel = UpdateLblFunc;
-            mStopProcess = StopFunc;
+            mStopProgress = StopFunc;
         }
 
         ~Command()
