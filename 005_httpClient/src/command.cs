@@ -1632,7 +1632,7 @@ namespace httpClient
         /// Left-pads a hex string with '0' to at least 8 characters and returns longer input
         /// unchanged. Example: 6699 becomes "1a2b" through Convert.ToString, then "00001a2b".
         /// </summary>
-        private string checkLength(string msg)
+        private string padHex8(string msg)
         {
             while (msg.Length < 8)
             {
@@ -1677,8 +1677,8 @@ namespace httpClient
             string strLength = Convert.ToString(fileLength,16);
             string strChecksum = Convert.ToString(checksumValue,16);
 
-            strLength = checkLength(strLength);
-            strChecksum = checkLength(strChecksum);
+            strLength = padHex8(strLength);
+            strChecksum = padHex8(strChecksum);
 
             // ATTACH carries "name:size:checksum", with both numbers as 8-digit lowercase hex. For
             // a 6699-byte file cfg.bin it starts "cfg.bin:00001a2b:", followed by the padded
@@ -1784,10 +1784,10 @@ namespace httpClient
             string strFwLength = Convert.ToString(fwFileLength,16);
             string strFwChecksum = Convert.ToString(fwSumValue,16);
 
-            strCfgLength = checkLength(strCfgLength);
-            strCfgChecksum = checkLength(strCfgChecksum);
-            strFwLength = checkLength(strFwLength);
-            strFwChecksum = checkLength(strFwChecksum);
+            strCfgLength = padHex8(strCfgLength);
+            strCfgChecksum = padHex8(strCfgChecksum);
+            strFwLength = padHex8(strFwLength);
+            strFwChecksum = padHex8(strFwChecksum);
 
             // The two attachments are joined by a comma, each in name:size:checksum form: "<cfg
             // name>:<size>:<sum>,<fw name>:<size>:<sum>".
