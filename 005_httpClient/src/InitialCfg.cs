@@ -18,7 +18,7 @@ namespace httpClient
 		/// </summary>
 		private string mFirmwarePath = "C:";
 		private string mConfigPath = "C:";
-		private string mConfigFilePath = String.Empty;
+		private string mSettingsFilePath = String.Empty;
 		private const string mConfigFileName = "httpClientConfig.xml";
 		private string mHost = String.Empty;
 		private string mPort = String.Empty;
@@ -50,7 +50,7 @@ namespace httpClient
 			String initPath = System.IO.Path.GetDirectoryName(exePath);
 			// The settings file is always looked for beside the running assembly, not in the
 			// current working directory.
-			mConfigFilePath = initPath + "\\" + mConfigFileName;
+			mSettingsFilePath = initPath + "\\" + mConfigFileName;
 		}
 		/******************************************
          * Firmware path
@@ -116,7 +116,7 @@ namespace httpClient
 			FileStream fIni = null;
 			try {
 				// FileMode.Open throws if the settings file is missing; it is never created here.
-				fIni = new FileStream(mConfigFilePath, FileMode.Open);
+				fIni = new FileStream(mSettingsFilePath, FileMode.Open);
 			}catch(Exception e) {
 				throw e;
 			}
@@ -195,7 +195,7 @@ namespace httpClient
 			// No resolver, so loading never fetches external DTDs or entities.
 			doc.XmlResolver = null;
 			try {
-				doc.Load(mConfigFilePath);
+				doc.Load(mSettingsFilePath);
 			}catch(Exception e) {
 				throw e;
 			}
@@ -209,7 +209,7 @@ namespace httpClient
 			node = doc.SelectSingleNode("//SavePath");
 			if(node != null) node.InnerText = SavePath;
 			try {
-				doc.Save(mConfigFilePath);
+				doc.Save(mSettingsFilePath);
 			}catch(Exception e) {
 				throw e;
 			}
