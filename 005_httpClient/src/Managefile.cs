@@ -10,7 +10,7 @@ namespace httpClient
  ********************************************************/
 	class Managefile
 	{
-		private InitialCfg initPath = new InitialCfg();
+		private InitialCfg mSettings = new InitialCfg();
 		private string savePath = "C:";
 		/***************************************
 		 * Read the default save path from the
@@ -19,18 +19,18 @@ namespace httpClient
 		public Managefile() {
 				// Throws if the settings file is missing, so constructing this class needs the XML
 				// file present.
-				initPath.readInitialFile(); // read initial path from Initial file
+				mSettings.readInitialFile(); // read initial path from Initial file
 				// An empty SavePath keeps the "C:" default.
-				if(initPath.SavePath != string.Empty) {
-					savePath = initPath.SavePath;
+				if(mSettings.SavePath != string.Empty) {
+					savePath = mSettings.SavePath;
 				}
 		}
 	  /// <summary>
 	  /// Only drops a managed reference; no unmanaged resources are held.
 	  /// </summary>
 	  ~Managefile() {
-			if(initPath != null) {
-				initPath = null;
+			if(mSettings != null) {
+				mSettings = null;
 			}
 		}
 		/****************************************
@@ -65,9 +65,9 @@ namespace httpClient
 			sDlg.ShowDialog();
 			// The dialog result is not checked; an empty FileName is what signals a cancel.
 			if(sDlg.FileName != string.Empty) {
-				initPath.SavePath = Path.GetDirectoryName(sDlg.FileName);
-				initPath.writeInitialFile();
-				initPath = null;
+				mSettings.SavePath = Path.GetDirectoryName(sDlg.FileName);
+				mSettings.writeInitialFile();
+				mSettings = null;
 			}
 			return sDlg.FileName;
 		}
@@ -99,9 +99,9 @@ namespace httpClient
 			// returned.
 			if(dlgResult != DialogResult.Cancel) {
 				fname = sDlg.FileName;
-				initPath.SavePath = Path.GetDirectoryName(sDlg.FileName);
-				initPath.writeInitialFile();
-				initPath = null;
+				mSettings.SavePath = Path.GetDirectoryName(sDlg.FileName);
+				mSettings.writeInitialFile();
+				mSettings = null;
 			}else {
 				fname = string.Empty;
 			}
