@@ -1656,16 +1656,14 @@ namespace httpClient
                 Group = GroupName;
             }
             string from = "UTIL";
-            // The local names are swapped against the keys they fill: 'to' holds the command and
-            // goes under COMMAND, while 'cmd' holds the device name and goes under TO.
-            string to = "PUTMSG";
-            if (to == string.Empty)
+            string cmd = "PUTMSG";
+            if (cmd == string.Empty)
             {
                 MessageBox.Show("Command is empty.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error);
                 return string.Empty;
             }
 
-            string cmd = deviceName;
+            string to = deviceName;
                                    
             FileInfo info = new FileInfo(fileName);
             Errordetection checkSum = new Errordetection();
@@ -1693,8 +1691,8 @@ namespace httpClient
             cmdLst.Add(new CmdAttribute("WISSERV", Wisserv));
             cmdLst.Add(new CmdAttribute("GROUP", Group));
             cmdLst.Add(new CmdAttribute("FROM", from));
-            cmdLst.Add(new CmdAttribute("COMMAND", to));
-            cmdLst.Add(new CmdAttribute("TO", cmd));
+            cmdLst.Add(new CmdAttribute("COMMAND", cmd));
+            cmdLst.Add(new CmdAttribute("TO", to));
             cmdLst.Add(new CmdAttribute("TITLE", title));
             cmdLst.Add(new CmdAttribute("ATTACH", msgCommand));
             // MESSAGE is a bare CRLF. Together with the line break getStringCmdList adds, the text
@@ -1724,21 +1722,21 @@ namespace httpClient
                 Group = GroupName;
             }
             string from = "UTIL";
-            string to = "PUTMSG";
-            if (to == string.Empty)
+            string cmd = "PUTMSG";
+            if (cmd == string.Empty)
             {
                 MessageBox.Show("Command is empty.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error);
                 return string.Empty;
             }
 
-            string cmd = deviceName;
+            string to = deviceName;
 
             List<CmdAttribute> cmdLst = new List<CmdAttribute>();
             cmdLst.Add(new CmdAttribute("WISSERV", Wisserv));
             cmdLst.Add(new CmdAttribute("GROUP", Group));
             cmdLst.Add(new CmdAttribute("FROM", from));
-            cmdLst.Add(new CmdAttribute("COMMAND", to));
-            cmdLst.Add(new CmdAttribute("TO", cmd));
+            cmdLst.Add(new CmdAttribute("COMMAND", cmd));
+            cmdLst.Add(new CmdAttribute("TO", to));
             cmdLst.Add(new CmdAttribute("TITLE", title));
             cmdLst.Add(new CmdAttribute("MESSAGE", msgCommand));
 
@@ -1764,7 +1762,7 @@ namespace httpClient
             }
 
             string from = "UTIL";
-            string to = "PUTMSG";
+            string cmd = "PUTMSG";
 
             FileInfo cfgInfo = new FileInfo(cfg);
             FileInfo fwInfo = new FileInfo(fw);
@@ -1798,7 +1796,7 @@ namespace httpClient
             cmdLst.Add(new CmdAttribute("WISSERV", Wisserv));
             cmdLst.Add(new CmdAttribute("GROUP", Group));
             cmdLst.Add(new CmdAttribute("FROM", from));
-            cmdLst.Add(new CmdAttribute("COMMAND", to));
+            cmdLst.Add(new CmdAttribute("COMMAND", cmd));
             cmdLst.Add(new CmdAttribute("TO", deviceName));
             cmdLst.Add(new CmdAttribute("TITLE", title));
             cmdLst.Add(new CmdAttribute("ATTACH", msgline));
