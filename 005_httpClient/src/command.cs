@@ -1984,7 +1984,7 @@ namespace httpClient
                 return response;
             }
 
-            int ReplyLength = 0;
+            int fileCount = 0;
 
             if (response.Contains("OK:GETMSG") == true)
             {
@@ -1992,25 +1992,25 @@ namespace httpClient
                 // detect a reply with zero files.
                 string strLength = response.Substring(response.IndexOf(',') + 1, 1);
 
-                ReplyLength = Convert.ToInt32(strLength);
+                fileCount = Convert.ToInt32(strLength);
 
-                if (ReplyLength == 0)
+                if (fileCount == 0)
                 {                    
                     builder = null;
                     return "There is no file for this device.";
                 }
             }
 
-            string[] Msg = response.Split(spltStr, StringSplitOptions.None);
+            string[] replyPieces = response.Split(spltStr, StringSplitOptions.None);
 
-            string strMsgLength = Msg[0].Substring(Msg[0].IndexOf(',') + 1);
+            string strMsgLength = replyPieces[0].Substring(replyPieces[0].IndexOf(',') + 1);
 
             int iLength = Convert.ToInt32(strMsgLength);
 
             // The header is replaced so that it matches no key in getMessageInfo.
-            Msg[0] = "S";
+            replyPieces[0] = "S";
 
-            MessageInfo msginfo = getMessageInfo(Msg);
+            MessageInfo msginfo = getMessageInfo(replyPieces);
 
             DownloadFile down = new DownloadFile();
             frmGUI.updateLbl("", "");
@@ -2020,13 +2020,13 @@ namespace httpClient
             char[] chrName = { ':' };
             char[] chrPath = { '/' };
 
-            string[] name = msginfo.Attach.Split(chrName);
-            string[] path2 = path.Split(chrPath);
+            string[] attachFields = msginfo.Attach.Split(chrName);
+            string[] pathSegments = path.Split(chrPath);
 
             // The download path is the first segment of the configured path, then the message's
             // PATH, then the file name from ATTACH. With path "srv/put", PATH "files/" and name
             // "a.bin" the URL path is "srv/files/a.bin".
-            builder.Path = path2[0] + "/" + msginfo.Path + name[0];
+            builder.Path = pathSegments[0] + "/" + msginfo.Path + attachFields[0];
 
             string newPath = string.Empty;
             Managefile file = new Managefile();
@@ -2066,11 +2066,8 @@ namespace httpClient
                 return "Download failed.";
             }
 
-            // Despite the names, checkSumFile holds ATTACH field 1, the size, and fileLength holds
-            // field 2, the checksum. This matches the name:size:checksum order that
-            // putMessageCommandFile writes, and the comparison below pairs them the same way.
-            int checkSumFile = Convert.ToInt32(name[1], 16);
-            int fileLength = Convert.ToInt32(name[2], 16);
+            int attachSize = Convert.ToInt32(attachFields[1], 16);
+            int attachChecksum = Convert.ToInt32(attachFields[2], 16);
 
             FileInfo info = null;
             try
@@ -2093,13 +2090,13 @@ namespace httpClient
 
             // Size is tested before checksum, so a file that is wrong in both reports only the
             // size mismatch.
-            if (checkSumFile != len || fileLength != sum)
+            if (attachSize != len || attachChecksum != sum)
             {
-                if(checkSumFile != len)
+                if(attachSize != len)
                 {
                     return "File size not match.";
                 }
-                else if(fileLength != sum)
+                else if(attachChecksum != sum)
                 {
                     return "Checksum not match.";
                 }
