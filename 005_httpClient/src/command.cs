@@ -1819,16 +1819,16 @@ namespace httpClient
         public string upload(string serverName, string path, string port, string title, string fileName, string deviceName,
             string wisserv, string groupName, string groupKey, string indicate)
         {
-            int portLen = 0;
+            int portNum = 0;
 
-            if (Int32.TryParse(port, out portLen) == false)
+            if (Int32.TryParse(port, out portNum) == false)
             {
                 return "Invalid port number.";
             }
             // UriBuilder defaults to the http scheme, so no scheme is set here.
             UriBuilder builder = new UriBuilder();
             builder.Host = serverName;
-            builder.Port = portLen;
+            builder.Port = portNum;
             builder.Path = path;
 
             string uploadCmd = putMessageCommandFile(title,fileName, deviceName,wisserv,groupName,groupKey);
@@ -1876,15 +1876,15 @@ namespace httpClient
         public string upload(string serverName, string path, string port, string title, string cfg, string fw, string deviceName,
             string wisserv, string groupName, string groupKey, string indicate)
         {
-            int portLen = 0;
+            int portNum = 0;
 
-            if (Int32.TryParse(port, out portLen) == false)
+            if (Int32.TryParse(port, out portNum) == false)
             {
                 return "Invalid port number.";
             }
             UriBuilder builder = new UriBuilder();
             builder.Host = serverName;
-            builder.Port = portLen;
+            builder.Port = portNum;
             builder.Path = path;
 
             string uploadCmd = putMessageCommand(title,cfg, fw, deviceName,wisserv,groupName,groupKey);
@@ -1933,9 +1933,9 @@ namespace httpClient
         public string download(string serverName, string path, string port, string serialNumber, string wisserv, string groupName,
             string groupKey, string indicate)
         {
-            int portLen = 0;
+            int portNum = 0;
 
-            if (Int32.TryParse(port, out portLen) == false)
+            if (Int32.TryParse(port, out portNum) == false)
             {
                 return "Invalid port number.";
             }
@@ -1945,7 +1945,7 @@ namespace httpClient
             UriBuilder builder = new UriBuilder();
             builder.Scheme = "http";
             builder.Host = serverName;
-            builder.Port = portLen;
+            builder.Port = portNum;
             builder.Path = path;
 
             string cmdMsg = getMessageCommand(wisserv, groupName, groupKey, serialNumber);
@@ -1957,7 +1957,7 @@ namespace httpClient
             frmGUI.updateLbl("", indicate);
             try
             {
-                response = postRequest("http", serverName, portLen.ToString(), path, cmdMsg);
+                response = postRequest("http", serverName, portNum.ToString(), path, cmdMsg);
             }
             catch (Exception err)
             {
