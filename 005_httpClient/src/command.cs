@@ -1149,9 +1149,9 @@ namespace httpClient
             {
                 msgUpper = msgUpper.Substring(msgUpper.IndexOf(":") + 1);
 
-                char[] chrTrim = { ',' };
+                char[] commaSeparator = { ',' };
 
-                string[] strLine = response.Split(chrTrim);
+                string[] strLine = response.Split(commaSeparator);
 
                 string strField = string.Empty;
                 string strErrType = string.Empty;
@@ -1297,9 +1297,9 @@ namespace httpClient
             {
                 msgUpper = msgUpper.Substring(msgUpper.IndexOf(":") + 1);
 
-                char[] chrTrim = { ',' };
+                char[] commaSeparator = { ',' };
 
-                string[] strLine = response.Split(chrTrim);
+                string[] strLine = response.Split(commaSeparator);
 
                 string strField = string.Empty;
                 string strErrType = string.Empty;
@@ -1505,12 +1505,12 @@ namespace httpClient
             {
                 msgUpper = msgUpper.Substring(msgUpper.IndexOf(":") + 1);
 
-                char[] chrTrim = { ',' };
+                char[] commaSeparator = { ',' };
 
                 // Here the fields come from the uppercased text after the first colon. The indices
                 // line up with the list parsers as long as that colon comes before the first
                 // comma.
-                string[] strLine = msgUpper.Split(chrTrim);
+                string[] strLine = msgUpper.Split(commaSeparator);
 
                 string strField = string.Empty;
                 string strErrType = string.Empty;
@@ -1572,9 +1572,9 @@ namespace httpClient
             {
                 msgUpper = msgUpper.Substring(msgUpper.IndexOf(":") + 1);
 
-                char[] chrTrim = { ',' };
+                char[] commaSeparator = { ',' };
 
-                string[] strLine = msgUpper.Split(chrTrim);
+                string[] strLine = msgUpper.Split(commaSeparator);
 
                 string strField = string.Empty;
                 string strErrType = string.Empty;
