@@ -1771,8 +1771,8 @@ namespace httpClient
             long cfgFileLength = cfgInfo.Length;
             long fwFileLength = fwInfo.Length;
 
-            string cfgFileNameisUpdate = cfgInfo.Name;
-            string fwFileNameisUpdate = fwInfo.Name;
+            string cfgFileName = cfgInfo.Name;
+            string fwFileName = fwInfo.Name;
 
             uint cfgSumValue = checkSum.checksum32(cfg);
             uint fwSumValue = checkSum.checksum32(fw);
@@ -1789,8 +1789,8 @@ namespace httpClient
 
             // The two attachments are joined by a comma, each in name:size:checksum form: "<cfg
             // name>:<size>:<sum>,<fw name>:<size>:<sum>".
-            string msgline = cfgFileNameisUpdate + ":" + strCfgLength + ":" + strCfgChecksum
-                + "," + fwFileNameisUpdate + ":" + strFwLength + ":" + strFwChecksum;
+            string msgline = cfgFileName + ":" + strCfgLength + ":" + strCfgChecksum
+                + "," + fwFileName + ":" + strFwLength + ":" + strFwChecksum;
 
             List<CmdAttribute> cmdLst = new List<CmdAttribute>();
             cmdLst.Add(new CmdAttribute("WISSERV", Wisserv));
