@@ -630,7 +630,7 @@ namespace httpClient
         /// </summary>
         private List<Message> getMessageForAll(List<device> lstDev, ref Command cmdObj)
         {
-            List<Message> tempMovie = new List<Message>();
+            List<Message> messages = new List<Message>();
             List<Message> msgLst = null;
             bool fRefresh = false;
 
@@ -652,20 +652,20 @@ namespace httpClient
                 }
                 catch (Exception ex)
                 {
-                    tempMovie = null;
+                    messages = null;
                     throw ex;
                 }
                 foreach (Message tempMsg in msgLst)
                 {
-                    tempMovie.Add(tempMsg);
+                    messages.Add(tempMsg);
                 }
             }
             msgLst.Clear();
-            return tempMovie;
+            return messages;
         }
         private List<Message> getMessageForDevice(List<device> lstDev, ref Command cmdObj)
         {
-            List<Message> tempMovie = new List<Message>();
+            List<Message> messages = new List<Message>();
             int n;
             n = 0;
             bool fRefresh = false;
@@ -695,20 +695,20 @@ namespace httpClient
                 }
                 catch (Exception ex)
                 {
-                    tempMovie = null;
+                    messages = null;
                     throw ex;
                 }
                 foreach (Message tempMsg in msgLst)
                 {
-                    tempMovie.Add(tempMsg);
+                    messages.Add(tempMsg);
                 }
                 msgLst.Clear();
             }
-            return tempMovie;
+            return messages;
         }
         private List<Message> getMessageForDevice(string dev, string serialNum, ref Command cmdObj)
         {
-            List<Message> tempMovie = new List<Message>();
+            List<Message> messages = new List<Message>();
             bool fRefresh = false;
             List<Message> msgLst = null;
                 string server_name = getServerName();
@@ -734,15 +734,15 @@ namespace httpClient
                 }
                 catch (Exception ex)
                 {
-                    tempMovie = null;
+                    messages = null;
                     throw ex;
                 }
                 foreach (Message tempMsg in msgLst)
                 {
-                    tempMovie.Add(tempMsg);
+                    messages.Add(tempMsg);
                 }
                 msgLst.Clear();
-            return tempMovie;
+            return messages;
         }
         /// <summary>
         /// With an empty serial, one request is made per listed device and the results are joined.
