@@ -1729,21 +1729,21 @@ namespace httpClient
             this.updateLbl("", "Dowloading file from Server.....");
             this.updateProgressbar(100);
             bool dnStatus = false;
-            DownloadFile doddF = new DownloadFile();
+            DownloadFile downloader = new DownloadFile();
             try
             {
-                dnStatus = doddF.Download(httpbuilder.Uri, saveTo, updateLbl);
+                dnStatus = downloader.Download(httpbuilder.Uri, saveTo, updateLbl);
             }
             catch (Exception ex)
             {
                 httpbuilder = null;
-                doddF = null;
+                downloader = null;
                 throw ex;
             }
             if (dnStatus == false)
             {
                 httpbuilder = null;
-                doddF = null;
+                downloader = null;
                 tmpMsg = new guiMessage();
                 tmpMsg.Type = 0;
                 tmpMsg.MessageHeader = "Downloading File Error";
@@ -1764,7 +1764,7 @@ namespace httpClient
             {
                 mFile = null;
                 httpbuilder = null;
-                doddF = null;
+                downloader = null;
                 throw ex;
             }
             Errordetection errdt = new Errordetection();
@@ -1833,21 +1833,21 @@ namespace httpClient
             this.updateLbl("", "Dowloading file from Server.....");
             this.updateProgressbar(100);
             bool dnStatus = false;
-            DownloadFile doddF = new DownloadFile();
+            DownloadFile downloader = new DownloadFile();
             try
             {
-                dnStatus = doddF.Download(httpbuilder.Uri, saveTo, updateLbl);
+                dnStatus = downloader.Download(httpbuilder.Uri, saveTo, updateLbl);
             }
             catch (Exception ex)
             {
                 httpbuilder = null;
-                doddF = null;
+                downloader = null;
                 throw ex;
             }
             if (dnStatus == false)
             {
                 httpbuilder = null;
-                doddF = null;
+                downloader = null;
                 tmpMsg = new guiMessage();
                 tmpMsg.Type = 0;
                 tmpMsg.MessageHeader = "Downloading File Error";
@@ -1865,7 +1865,7 @@ namespace httpClient
             {
                 mFile = null;
                 httpbuilder = null;
-                doddF = null;
+                downloader = null;
                 throw ex;
             }
             Errordetection errdt = new Errordetection();
@@ -1949,21 +1949,21 @@ namespace httpClient
             this.updateLbl("", "Dowloading file.....");
             this.updateProgressbar(100);
             bool dnStatus = false;
-            DownloadFile doddF = new DownloadFile();
+            DownloadFile downloader = new DownloadFile();
             try
             {
-                dnStatus = doddF.Download(httpbuilder.Uri, saveTo, updateLbl);
+                dnStatus = downloader.Download(httpbuilder.Uri, saveTo, updateLbl);
             }
             catch (Exception ex)
             {
                 httpbuilder = null;
-                doddF = null;
+                downloader = null;
                 throw ex;
             }
             if (dnStatus == false)
             {
                 httpbuilder = null;
-                doddF = null;
+                downloader = null;
                 tmpMsg = new guiMessage();
                 tmpMsg.Type = 0;
                 tmpMsg.MessageHeader = "Downloading File Error";
@@ -1981,7 +1981,7 @@ namespace httpClient
             {
                 mFile = null;
                 httpbuilder = null;
-                doddF = null;
+                downloader = null;
                 throw ex;
             }
             Errordetection errdt = new Errordetection();
