@@ -1658,17 +1658,17 @@ namespace httpClient
                     return tmpMsg;
                 }
             }
-            string[] Resultlines = null;
+            string[] replyLines = null;
             // Split response string.
-            string[] strline = { "\r\n<BR>" };
-            Resultlines = response.Split(strline, StringSplitOptions.None);
+            string[] replySeparator = { "\r\n<BR>" };
+            replyLines = response.Split(replySeparator, StringSplitOptions.None);
             // The text after the first comma of the first reply line must parse as an integer. The
             // value is not kept, but Convert.ToInt32 throws FormatException when it does not
             // parse, before the rest of the reply is read.
-            string strvalue = Resultlines[0].Substring(Resultlines[0].IndexOf(',') + 1);
+            string strvalue = replyLines[0].Substring(replyLines[0].IndexOf(',') + 1);
             Convert.ToInt32(strvalue);
-            Resultlines[0] = "S";
-            msgInfo = cmdObj.getMessageInfo(Resultlines);
+            replyLines[0] = "S";
+            msgInfo = cmdObj.getMessageInfo(replyLines);
             this.updateLbl("", "");
             this.hideProgressBar();
             // Extract attached and server path
@@ -2150,8 +2150,8 @@ namespace httpClient
                 return tmpMsg;
             }
             string[] result = null;
-            string[] mDeplit = { "\r\n<BR>" };
-            result = strResponse.Split(mDeplit, StringSplitOptions.None);
+            string[] replySeparator = { "\r\n<BR>" };
+            result = strResponse.Split(replySeparator, StringSplitOptions.None);
             if (result.Length > 1)
             {
                 if (result[0].Contains("WARNING:") &&
@@ -3249,8 +3249,8 @@ namespace httpClient
                 return guiMsg;
             }
             string[] result = null;
-            string[] mDeplit = { "\r\n<BR>" };
-            result = charResponse.Split(mDeplit, StringSplitOptions.None);
+            string[] replySeparator = { "\r\n<BR>" };
+            result = charResponse.Split(replySeparator, StringSplitOptions.None);
             if (result.Length > 1)
             {
                 if (result[0].Contains("WARNING:") &&
