@@ -980,8 +980,8 @@ namespace httpClient
             {
                 string tmpInfo = attach[i];
                 attinfo = tmpInfo.Split(Delim2);
-                string strdate = attinfo[1];
-                attachAr[i] = strdate;
+                string attachName = attinfo[1];
+                attachAr[i] = attachName;
             }
             return attachAr;
         }
@@ -997,9 +997,9 @@ namespace httpClient
             }
             char[] Delim = new char[1];
             Delim[0] = ',';
-            string[] alarm = null;
-            alarm = msgInfo.Split(Delim);
-            return alarm;
+            string[] msgItems = null;
+            msgItems = msgInfo.Split(Delim);
+            return msgItems;
         }
         private void refreshTreeview()
         {
