@@ -3188,7 +3188,7 @@ namespace httpClient
         private string sendControlCommand(string command)
         {
             bool refreshFlg = false;
-            string tmpType = cCommandText;
+            string title = cCommandText;
             string server_name = getServerName();
             string server_port = getPort();
             string server_path = getPath();
@@ -3199,7 +3199,7 @@ namespace httpClient
             string strDevSerial = getSelectedOutboxSerial();
             string strResponse = 
                 mCmdObj.sendCommandControl(
-                tmpType, 
+                title, 
                 command,
                 devModel,
                 strDevSerial,
@@ -3220,10 +3220,10 @@ namespace httpClient
         /// </summary>
         private guiMessage sendCommandProcess(string command)
         {
-            string charResponse = string.Empty; 
+            string response = string.Empty; 
             try
             {
-                charResponse  = sendControlCommand(command);
+                response  = sendControlCommand(command);
             }
             catch (Exception ex)
             {
@@ -3239,8 +3239,8 @@ namespace httpClient
                 return null;
             }
             guiMessage guiMsg = null;
-            charResponse = charResponse.ToUpper();
-            if (charResponse == string.Empty)
+            response = response.ToUpper();
+            if (response == string.Empty)
             {
                 guiMsg = new guiMessage();
                 guiMsg.Type = 5;
@@ -3250,7 +3250,7 @@ namespace httpClient
             }
             string[] result = null;
             string[] replySeparator = { "\r\n<BR>" };
-            result = charResponse.Split(replySeparator, StringSplitOptions.None);
+            result = response.Split(replySeparator, StringSplitOptions.None);
             if (result.Length > 1)
             {
                 if (result[0].Contains("WARNING:") &&
