@@ -1561,7 +1561,7 @@ namespace httpClient
         /// </summary>
         private string getMessage(ref Command cmdObj)
         {
-            int tmpport = 0;
+            int portNum = 0;
 
             string server_name = getServerName();
             string server_port = getPort();
@@ -1570,21 +1570,21 @@ namespace httpClient
             string wisserv_ver = getWisservVersion();
             string group_name = getGroupName();
             string group_key = getGroupKey();
-            if (!int.TryParse(server_port, out tmpport))
+            if (!int.TryParse(server_port, out portNum))
             {
                 return "Invalid port number.";
             }
             UriBuilder builder = new UriBuilder();
             builder.Scheme = "http";
             builder.Host = server_name;
-            builder.Port = tmpport;
+            builder.Port = portNum;
             builder.Path = server_path;
             // Find parent node for device if user select attach of message.
             TreeNode tmpNode = devSelectedNode.selectNode.Parent;
             Message tmpMsg = (Message)tmpNode.Tag;
-            string dev_ID = tmpMsg.Source;
+            string deviceSerial = tmpMsg.Source;
 
-            string getMsgStr = cmdObj.getMessageCommand(wisserv_ver, group_name, group_key, dev_ID);
+            string getMsgStr = cmdObj.getMessageCommand(wisserv_ver, group_name, group_key, deviceSerial);
             clearProcessStatus();
             // Starts a 100-tick run from 0. waitProgress below holds the reply until the run
             // completes, about 100 × 10 ms.
