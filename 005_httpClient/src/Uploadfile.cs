@@ -58,7 +58,7 @@ namespace httpClient
             {
                 throw new Exception("Create URL Error", ex);
             }
-            AsyncCallback mm = new AsyncCallback(writeStreamComplete);
+            AsyncCallback writeCallback = new AsyncCallback(writeStreamComplete);
             FileInfo fi;
             try
             {
@@ -67,7 +67,7 @@ namespace httpClient
             }
             catch (Exception ex)
             {
-                mm = null;
+                writeCallback = null;
                 throw ex;
             }
             //initial Hreq property
@@ -105,12 +105,12 @@ namespace httpClient
                 throw ex;
             }
             //write parameter to request stream
-            writeDataToStream(ref rs, boundarybytes, boundarybytes.Length, mm);
-            writeDataToStream(ref rs, MSG_str, MSG_str.Length, mm);
-            writeDataToStream(ref rs, MSG_data, MSG_data.Length, mm);
-            writeDataToStream(ref rs, newLineBytes, newLineBytes.Length, mm);
+            writeDataToStream(ref rs, boundarybytes, boundarybytes.Length, writeCallback);
+            writeDataToStream(ref rs, MSG_str, MSG_str.Length, writeCallback);
+            writeDataToStream(ref rs, MSG_data, MSG_data.Length, writeCallback);
+            writeDataToStream(ref rs, newLineBytes, newLineBytes.Length, writeCallback);
             //write file
-            writeDataToStream(ref rs, headerbytes, headerbytes.Length, mm);
+            writeDataToStream(ref rs, headerbytes, headerbytes.Length, writeCallback);
             FileStream fs;
             try
             {
@@ -139,13 +139,13 @@ namespace httpClient
                 bytesRead = fs.Read(buffer, 0, buffer.Length);
                 // Passes bytesRead rather than buffer.Length so the last chunk is not padded. A
                 // 10000-byte file goes out as 4096, 4096 and 1808 bytes.
-                writeDataToStream(ref rs, buffer, bytesRead, mm);
+                writeDataToStream(ref rs, buffer, bytesRead, writeCallback);
                 rs.Flush();
                 byteSend += bytesRead;
             }
 
             //write boundary end
-            writeDataToStream(ref rs, boundaryEnd, boundaryEnd.Length, mm);
+            writeDataToStream(ref rs, boundaryEnd, boundaryEnd.Length, writeCallback);
             // Closing the request stream ends the body before the response is requested.
             rs.Dispose();
             fs.Close();
@@ -205,7 +205,7 @@ namespace httpClient
             {
                 throw new Exception("Create URL Error.", ex);
             }
-            AsyncCallback mm = new AsyncCallback(writeStreamComplete);
+            AsyncCallback writeCallback = new AsyncCallback(writeStreamComplete);
 
             FileInfo fi1;
             FileInfo fi2;
@@ -216,7 +216,7 @@ namespace httpClient
             }
             catch (Exception ex)
             {
-                mm = null;
+                writeCallback = null;
                 throw ex;
             }
             try
@@ -226,7 +226,7 @@ namespace httpClient
             }
             catch (Exception ex)
             {
-                mm = null;
+                writeCallback = null;
                 throw ex;
             }
             //initial httpReq property
@@ -264,15 +264,15 @@ namespace httpClient
             }
             catch (Exception ex)
             {
-                mm = null;
+                writeCallback = null;
                 fi1 = null;
                 throw ex;
             }
-            writeDataToStream(ref rs, boundarybytes, boundarybytes.Length, mm);
-            writeDataToStream(ref rs, MSG_str, MSG_str.Length, mm);
-            writeDataToStream(ref rs, MSG_data, MSG_data.Length, mm);
-            writeDataToStream(ref rs, newLineBytes, newLineBytes.Length, mm);
-            writeDataToStream(ref rs, headerbytes1, headerbytes1.Length, mm);
+            writeDataToStream(ref rs, boundarybytes, boundarybytes.Length, writeCallback);
+            writeDataToStream(ref rs, MSG_str, MSG_str.Length, writeCallback);
+            writeDataToStream(ref rs, MSG_data, MSG_data.Length, writeCallback);
+            writeDataToStream(ref rs, newLineBytes, newLineBytes.Length, writeCallback);
+            writeDataToStream(ref rs, headerbytes1, headerbytes1.Length, writeCallback);
             FileStream fs;
             try
             {
@@ -280,7 +280,7 @@ namespace httpClient
             }
             catch (Exception ex)
             {
-                mm = null;
+                writeCallback = null;
                 fi1 = null;
                 throw new Exception("File Stream Error.", ex);
             }
@@ -292,7 +292,7 @@ namespace httpClient
             catch (Exception ex)
             {
                 fs = null;
-                mm = null;
+                writeCallback = null;
                 fi1 = null;
                 throw new Exception("Allocate Memory Error.", ex);
             }
@@ -301,15 +301,15 @@ namespace httpClient
             while (byteSend < fi1.Length)
             {
                 bytesRead = fs.Read(buffer, 0, buffer.Length);
-                writeDataToStream(ref rs, buffer, bytesRead, mm);
+                writeDataToStream(ref rs, buffer, bytesRead, writeCallback);
                 rs.Flush();
                 byteSend += bytesRead;
             }
             fs.Close();
             // Separator between the configuration part and the firmware part. It is written only
             // after the first file has been fully sent and closed.
-            writeDataToStream(ref rs, newLineBytes, newLineBytes.Length, mm);
-            writeDataToStream(ref rs, headerbytes2, headerbytes2.Length, mm);
+            writeDataToStream(ref rs, newLineBytes, newLineBytes.Length, writeCallback);
+            writeDataToStream(ref rs, headerbytes2, headerbytes2.Length, writeCallback);
             try
             {
                 // fs is reused for the firmware file now that the configuration file is closed.
@@ -319,7 +319,7 @@ namespace httpClient
             {
                 buffer = null;
                 fs = null;
-                mm = null;
+                writeCallback = null;
                 fi1 = null;
                 throw new Exception("File Stream Error", ex);
             }
@@ -330,11 +330,11 @@ namespace httpClient
             while (byteSend < fi2.Length)
             {
                 bytesRead = fs.Read(buffer, 0, buffer.Length);
-                writeDataToStream(ref rs, buffer, bytesRead, mm);
+                writeDataToStream(ref rs, buffer, bytesRead, writeCallback);
                 rs.Flush();
                 byteSend += bytesRead;
             }
-            writeDataToStream(ref rs, boundaryEnd, boundaryEnd.Length, mm);
+            writeDataToStream(ref rs, boundaryEnd, boundaryEnd.Length, writeCallback);
             rs.Dispose();
             fs.Close();
 
@@ -348,7 +348,7 @@ namespace httpClient
                 fs = null;
                 buffer = null;
                 fs = null;
-                mm = null;
+                writeCallback = null;
                 fi1 = null;
                 throw ex;
             }
@@ -363,7 +363,7 @@ namespace httpClient
                 fs = null;
                 buffer = null;
                 fs = null;
-                mm = null;
+                writeCallback = null;
                 fi1 = null;
                 throw new Exception("Http Get Response Stream Error", ex);
             }
@@ -377,7 +377,7 @@ namespace httpClient
                 fs = null;
                 buffer = null;
                 fs = null;
-                mm = null;
+                writeCallback = null;
                 fi1 = null;
                 throw new Exception("Create Response Stream Object Error", ex);
             }
@@ -388,7 +388,7 @@ namespace httpClient
             fs = null;
             buffer = null;
             fs = null;
-            mm = null;
+            writeCallback = null;
             fi1 = null;
             sr = null;
             return backstr;
