@@ -178,11 +178,11 @@ namespace httpClient
             {
                 throw new Exception("Create Response Stream Object Error", ex);
             }
-            string backstr = sr.ReadToEnd();
+            string responseText = sr.ReadToEnd();
             sr.Close();
             s.Close();
             wr.Close();
-            return backstr;
+            return responseText;
         }
 
         /// <summary>
@@ -381,7 +381,7 @@ namespace httpClient
                 fi1 = null;
                 throw new Exception("Create Response Stream Object Error", ex);
             }
-            string backstr = sr.ReadToEnd();
+            string responseText = sr.ReadToEnd();
             sr.Close();
             s.Close();
             wr.Close();
@@ -391,7 +391,7 @@ namespace httpClient
             writeCallback = null;
             fi1 = null;
             sr = null;
-            return backstr;
+            return responseText;
         }
     }
 }
