@@ -130,18 +130,18 @@ namespace httpClient
                 throw new Exception("Allocate Memory Error", ex);
             }
             int bytesRead = 0;                          //for Read(buffer, index, count)
-            int byteSend = 0;                          //for Read(buffer, index, count)
+            int bytesSent = 0;                          //for Read(buffer, index, count)
             // Stops at the length FileInfo reported, which also went into ContentLength. The file
             // must not change size between those two points or the declared and sent lengths
             // disagree.
-            while (byteSend < fi.Length)
+            while (bytesSent < fi.Length)
             {
                 bytesRead = fs.Read(buffer, 0, buffer.Length);
                 // Passes bytesRead rather than buffer.Length so the last chunk is not padded. A
                 // 10000-byte file goes out as 4096, 4096 and 1808 bytes.
                 writeDataToStream(ref rs, buffer, bytesRead, writeCallback);
                 rs.Flush();
-                byteSend += bytesRead;
+                bytesSent += bytesRead;
             }
 
             //write boundary end
@@ -297,13 +297,13 @@ namespace httpClient
                 throw new Exception("Allocate Memory Error.", ex);
             }
             int bytesRead = 0;                          //for Read(buffer, index, count)
-            int byteSend = 0;                          //for Read(buffer, index, count)
-            while (byteSend < fi1.Length)
+            int bytesSent = 0;                          //for Read(buffer, index, count)
+            while (bytesSent < fi1.Length)
             {
                 bytesRead = fs.Read(buffer, 0, buffer.Length);
                 writeDataToStream(ref rs, buffer, bytesRead, writeCallback);
                 rs.Flush();
-                byteSend += bytesRead;
+                bytesSent += bytesRead;
             }
             fs.Close();
             // Separator between the configuration part and the firmware part. It is written only
@@ -324,15 +324,15 @@ namespace httpClient
                 throw new Exception("File Stream Error", ex);
             }
             bytesRead = 0;                          //for Read(buffer, index, count)
-            byteSend = 0;                          //for Read(buffer, index, count)
-            // Counts against the firmware file's own length. byteSend was reset to zero for this
+            bytesSent = 0;                          //for Read(buffer, index, count)
+            // Counts against the firmware file's own length. bytesSent was reset to zero for this
             // file.
-            while (byteSend < fi2.Length)
+            while (bytesSent < fi2.Length)
             {
                 bytesRead = fs.Read(buffer, 0, buffer.Length);
                 writeDataToStream(ref rs, buffer, bytesRead, writeCallback);
                 rs.Flush();
-                byteSend += bytesRead;
+                bytesSent += bytesRead;
             }
             writeDataToStream(ref rs, boundaryEnd, boundaryEnd.Length, writeCallback);
             rs.Dispose();
