@@ -40,12 +40,12 @@ namespace httpClient
 			}
 			byte[] data = new byte[4096];
 			UInt32 n = 0;
-			UInt32 readBuf = 0;
+			UInt32 totalRead = 0;
 			UInt32 i = 0;
-			while((ulong)readBuf < (ulong)fi.Length)
+			while((ulong)totalRead < (ulong)fi.Length)
 			{
 				 n = (UInt32)fs.Read(data, 0, data.Length);
-				 readBuf = readBuf + n;
+				 totalRead = totalRead + n;
 				 for(i=0; i<n; i++) {
 					checksum +=data[i];
 				}
