@@ -535,7 +535,6 @@ namespace httpClient
         /// </summary>
         private bool deleteMessage(string[] msgID)
         {
-            string server = string.Empty;
             bool rv = false;
             int n = 0;
             for (int i = 0; i < msgID.Length; i++)
@@ -579,7 +578,6 @@ namespace httpClient
         /// </summary>
         private bool deleteMessage(string msgID)
         {
-            string server = string.Empty;
             bool rv = false;
             string server_name = getServerName();
             string server_path = getPath();
@@ -666,8 +664,6 @@ namespace httpClient
         private List<Message> getMessageForDevice(List<device> lstDev, ref Command cmdObj)
         {
             List<Message> messages = new List<Message>();
-            int n;
-            n = 0;
             bool fRefresh = false;
             foreach(device dev in lstDev)
             {
@@ -755,7 +751,6 @@ namespace httpClient
             {
                 return null;
             }
-            string server = string.Empty;
             List<Message> lstMsg = null;
                 if (serialNum == string.Empty)
                 {
@@ -1166,7 +1161,6 @@ namespace httpClient
                                     strMsg = tmpMsg.Title + ": " + tmpMsg.LastUpdate;
                                 }
                                 titleInboxNode.Text = strMsg;
-                                string strID = tmpMsg.ID;
                                 titleInboxNode.Tag = tmpMsg;
                                 string[] strAttach = null;
                                 try
@@ -1211,7 +1205,6 @@ namespace httpClient
                                 // click case, so it selects as NONE.
                                 strMsg = tmpMsg.Title + ": " + tmpMsg.Create;
                                 titleInboxNode.Text = strMsg;
-                                string strID = tmpMsg.ID;
                                 titleInboxNode.Tag = tmpMsg;
                                 TreeNode tmpNode = new TreeNode();
                                 tmpNode.NodeFont = new System.Drawing.Font("Microsoft Sans Serif", 8.25f, System.Drawing.FontStyle.Italic);
@@ -1273,7 +1266,6 @@ namespace httpClient
                                     strMsg = tmpMsg.Title + ": " + tmpMsg.LastUpdate;
                                 }
                                 titleOutboxNode.Text = strMsg;
-                                string strID = tmpMsg.ID;
                                 titleOutboxNode.Tag = tmpMsg;
                                 string[] strAttach = null;
                                 try
@@ -1324,7 +1316,6 @@ namespace httpClient
                                     strMsg = tmpMsg.Title + ": " + tmpMsg.LastUpdate;
                                 }
                                 titleOutboxNode.Text = strMsg;
-                                string strID = tmpMsg.ID;
                                 titleOutboxNode.Tag = tmpMsg;
                                 string[] strMsgInfo = null;
                                 try
@@ -1375,7 +1366,6 @@ namespace httpClient
                                     strMsg = tmpMsg.Title + ": " + tmpMsg.LastUpdate;
                                 }
                                 titleOutboxNode.Text = strMsg;
-                                string strID = tmpMsg.ID;
                                 titleOutboxNode.Tag = tmpMsg;
                                 string[] strMsgInfo = null;
                                 try
@@ -2415,7 +2405,6 @@ namespace httpClient
                 }
                 if (diaRes == DialogResult.OK)
                 {
-                    Message tmpMsg = (Message)devSelectedNode.selectNode.Tag;
                     deleteAllMsgSelection();
                 }
             }
@@ -3303,7 +3292,6 @@ namespace httpClient
         private void createSendCommandMsg()
         {
             string command= string.Empty;
-            string charResponse = string.Empty;
             guiMessage guiMsg = null;
             frmSndCommand frmCmdDlg = new frmSndCommand();
                 DialogResult diaRes = frmCmdDlg.ShowDialog();
