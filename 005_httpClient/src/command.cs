@@ -512,8 +512,6 @@ namespace httpClient
             string group = string.Empty;
             string from = "UTIL";
             string to = model;
-            string cmd = string.Empty;
-            string msg = string.Empty;
 
             lst.Add(new CmdAttribute("WISSERV", wisserv));
             lst.Add(new CmdAttribute("GROUP", group));
@@ -560,8 +558,6 @@ namespace httpClient
             string group = string.Empty;
             string from = "UTIL";
             string to = string.Empty;
-            string cmd = string.Empty;
-            string msg = string.Empty;
 
             lst.Add(new CmdAttribute("WISSERV", wisserv));
             lst.Add(new CmdAttribute("GROUP", group));
@@ -1669,7 +1665,6 @@ namespace httpClient
             Errordetection checkSum = new Errordetection();
 
             long fileLength = info.Length;
-            string fileNameisUpdate = info.Name;
             uint checksumValue = checkSum.checksum32(fileName);
 
             string strLength = Convert.ToString(fileLength,16);
@@ -1683,7 +1678,6 @@ namespace httpClient
             // checksum. The download side reads the fields back in this order.
             string msgCommand = info.Name +":"+ strLength +":"+ strChecksum;
 
-            string msg = string.Empty;
 
             info = null;
 
@@ -1940,7 +1934,6 @@ namespace httpClient
                 return "Invalid port number.";
             }
 
-            string msg = string.Empty;
 
             UriBuilder builder = new UriBuilder();
             builder.Scheme = "http";
