@@ -1149,12 +1149,8 @@ namespace httpClient
 
                 string[] strLine = response.Split(commaSeparator);
 
-                string strField = string.Empty;
                 string strErrType = string.Empty;
-                string strID = string.Empty;
 
-                strField = strLine[0];
-                strID = strLine[2];
                 strErrType = strLine[3];
 
                 if (strErrType == GRPNAME_ERR)
@@ -1297,12 +1293,8 @@ namespace httpClient
 
                 string[] strLine = response.Split(commaSeparator);
 
-                string strField = string.Empty;
                 string strErrType = string.Empty;
-                string strID = string.Empty;
 
-                strField = strLine[0];
-                strID = strLine[2];
                 strErrType = strLine[3];
 
                 if (strErrType == GRPNAME_ERR)
@@ -1508,12 +1500,8 @@ namespace httpClient
                 // comma.
                 string[] strLine = msgUpper.Split(commaSeparator);
 
-                string strField = string.Empty;
                 string strErrType = string.Empty;
-                string strID = string.Empty;
 
-                strField = strLine[0];
-                strID = strLine[2];
                 strErrType = strLine[3];
 
                 if (strErrType == GRPNAME_ERR)
@@ -1572,12 +1560,8 @@ namespace httpClient
 
                 string[] strLine = msgUpper.Split(commaSeparator);
 
-                string strField = string.Empty;
                 string strErrType = string.Empty;
-                string strID = string.Empty;
 
-                strField = strLine[0];
-                strID = strLine[2];
                 strErrType = strLine[3];
 
                 if (strErrType == GRPNAME_ERR)
@@ -1677,7 +1661,6 @@ namespace httpClient
             // a 6699-byte file cfg.bin it starts "cfg.bin:00001a2b:", followed by the padded
             // checksum. The download side reads the fields back in this order.
             string msgCommand = info.Name +":"+ strLength +":"+ strChecksum;
-
 
             info = null;
 
@@ -1933,7 +1916,6 @@ namespace httpClient
             {
                 return "Invalid port number.";
             }
-
 
             UriBuilder builder = new UriBuilder();
             builder.Scheme = "http";
