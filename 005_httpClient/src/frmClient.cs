@@ -1618,7 +1618,7 @@ namespace httpClient
             if (!tmpText.Contains(":GETMSG"))
             {
                 tmpMsg = new guiMessage();
-                tmpMsg.Type = 0;
+                tmpMsg.Type = guiMessage.ERROR_TYPE;
                 tmpMsg.Message = "Response from remote server not according to request command.";
                 tmpMsg.MessageHeader = "Get Message Error";
                 return tmpMsg;
@@ -1627,7 +1627,7 @@ namespace httpClient
             if (tmpText.Contains("ERROR:GETMSG"))
             {
                 tmpMsg = new guiMessage();
-                tmpMsg.Type = 0;
+                tmpMsg.Type = guiMessage.ERROR_TYPE;
                 tmpMsg.Message = "Cannot get message from server.";
                 tmpMsg.MessageHeader = "Get Message Error";
                 return tmpMsg;
@@ -1642,7 +1642,7 @@ namespace httpClient
                 if (cntMsg == 0)
                 {
                     tmpMsg = new guiMessage();
-                    tmpMsg.Type = 3;
+                    tmpMsg.Type = guiMessage.WARNNING_TYPE;
                     tmpMsg.Message = "There is no file for this device.";
                     tmpMsg.MessageHeader = "Downloading File Information";
                     return tmpMsg;
@@ -1674,7 +1674,7 @@ namespace httpClient
             path = serverPath.Split(Delim2);
 
             tmpMsg = new guiMessage();
-            tmpMsg.Type = 2;
+            tmpMsg.Type = guiMessage.RESPONSE_OK;
             tmpMsg.Message = String.Empty;
             tmpMsg.MessageHeader = String.Empty;
             return tmpMsg;
@@ -1696,7 +1696,7 @@ namespace httpClient
             {
                 mFile = null;
                 tmpMsg = new guiMessage();
-                tmpMsg.Type = 4;
+                tmpMsg.Type = guiMessage.CANCEL_TYPE;
                 tmpMsg.MessageHeader = "Downloading File Error";
                 tmpMsg.Message = "Invalid file name.";
                 return tmpMsg;
@@ -1735,7 +1735,7 @@ namespace httpClient
                 httpbuilder = null;
                 downloader = null;
                 tmpMsg = new guiMessage();
-                tmpMsg.Type = 0;
+                tmpMsg.Type = guiMessage.ERROR_TYPE;
                 tmpMsg.MessageHeader = "Downloading File Error";
                 tmpMsg.Message = "Download failed.";
                 return tmpMsg;
@@ -1771,7 +1771,7 @@ namespace httpClient
                 if (file_size != localsize)
                 {
                     tmpMsg = new guiMessage();
-                    tmpMsg.Type = 0;
+                    tmpMsg.Type = guiMessage.ERROR_TYPE;
                     tmpMsg.MessageHeader = "Downloading File Error";
                     tmpMsg.Message = "File size error.";
                     return tmpMsg;
@@ -1779,14 +1779,14 @@ namespace httpClient
                 else if (file_cs != localcs)
                 {
                     tmpMsg = new guiMessage();
-                    tmpMsg.Type = 0;
+                    tmpMsg.Type = guiMessage.ERROR_TYPE;
                     tmpMsg.MessageHeader = "Downloading File Error";
                     tmpMsg.Message = "Check sum error.";
                     return tmpMsg;
                 }
             }
             tmpMsg = new guiMessage();
-            tmpMsg.Type = 1;
+            tmpMsg.Type = guiMessage.INFORMATION_TYPE;
             tmpMsg.MessageHeader = "Downloading File Information.";
             tmpMsg.Message = "Download complete.";
             return tmpMsg;
@@ -1806,7 +1806,7 @@ namespace httpClient
             {
                 mFile = null;
                 tmpMsg = new guiMessage();
-                tmpMsg.Type = 0;
+                tmpMsg.Type = guiMessage.ERROR_TYPE;
                 tmpMsg.MessageHeader = "Downloading File Error";
                 tmpMsg.Message = "Invalid file name.";
                 return tmpMsg;
@@ -1839,7 +1839,7 @@ namespace httpClient
                 httpbuilder = null;
                 downloader = null;
                 tmpMsg = new guiMessage();
-                tmpMsg.Type = 0;
+                tmpMsg.Type = guiMessage.ERROR_TYPE;
                 tmpMsg.MessageHeader = "Downloading File Error";
                 tmpMsg.Message = "Download failed.";
                 return tmpMsg;
@@ -1868,7 +1868,7 @@ namespace httpClient
                 if (file_size != localsize)
                 {
                     tmpMsg = new guiMessage();
-                    tmpMsg.Type = 0;
+                    tmpMsg.Type = guiMessage.ERROR_TYPE;
                     tmpMsg.MessageHeader = "Downloading File Error";
                     tmpMsg.Message = "File size error.";
                     return tmpMsg;
@@ -1876,7 +1876,7 @@ namespace httpClient
                 else if (file_cs != localcs)
                 {
                     tmpMsg = new guiMessage();
-                    tmpMsg.Type = 0;
+                    tmpMsg.Type = guiMessage.ERROR_TYPE;
                     tmpMsg.MessageHeader = "Downloading File Error";
                     tmpMsg.Message = "Check sum error.";
                     return tmpMsg;
@@ -1906,7 +1906,7 @@ namespace httpClient
             if (index > viewcnt)
             {
                 tmpMsg = new guiMessage();
-                tmpMsg.Type = 0;
+                tmpMsg.Type = guiMessage.ERROR_TYPE;
                 tmpMsg.MessageHeader = "Downloading File Error";
                 tmpMsg.Message = "Check sum error.";
                 return tmpMsg;
@@ -1917,7 +1917,7 @@ namespace httpClient
             {
                 mFile = null;
                 tmpMsg = new guiMessage();
-                tmpMsg.Type = 4;
+                tmpMsg.Type = guiMessage.CANCEL_TYPE;
                 tmpMsg.MessageHeader = "Downloading File Error";
                 tmpMsg.Message = "Invalid file name.";
                 return tmpMsg;
@@ -1955,7 +1955,7 @@ namespace httpClient
                 httpbuilder = null;
                 downloader = null;
                 tmpMsg = new guiMessage();
-                tmpMsg.Type = 0;
+                tmpMsg.Type = guiMessage.ERROR_TYPE;
                 tmpMsg.MessageHeader = "Downloading File Error";
                 tmpMsg.Message = "Download failed.";
                 return tmpMsg;
@@ -1985,7 +1985,7 @@ namespace httpClient
                 {
                     this.clearProcessStatus();
                     tmpMsg = new guiMessage();
-                    tmpMsg.Type = 0;
+                    tmpMsg.Type = guiMessage.ERROR_TYPE;
                     tmpMsg.MessageHeader = "Downloading File Error";
                     tmpMsg.Message = "File size error.";
                     return tmpMsg;
@@ -1993,14 +1993,14 @@ namespace httpClient
                 else if (file_cs != localcs)
                 {
                     tmpMsg = new guiMessage();
-                    tmpMsg.Type = 0;
+                    tmpMsg.Type = guiMessage.ERROR_TYPE;
                     tmpMsg.MessageHeader = "Downloading File Error";
                     tmpMsg.Message = "Check sum error.";
                     return tmpMsg;
                 }
             }
             tmpMsg = new guiMessage();
-            tmpMsg.Type = 1;
+            tmpMsg.Type = guiMessage.INFORMATION_TYPE;
             tmpMsg.MessageHeader = "Downloading File Information.";
             tmpMsg.Message = "Download complete.";
             return tmpMsg;
@@ -2046,7 +2046,7 @@ namespace httpClient
             {
                 throw ex;
             }
-            if (tmpMsg.Type != 2)
+            if (tmpMsg.Type != guiMessage.RESPONSE_OK)
             {
                 return tmpMsg;
             }
@@ -2134,7 +2134,7 @@ namespace httpClient
             if (strResponse == string.Empty)
             {
                 tmpMsg = new guiMessage();
-                tmpMsg.Type = 5;
+                tmpMsg.Type = guiMessage.NO_RSP;
                 tmpMsg.Message = "There is no response from server";
                 tmpMsg.MessageHeader = "Server Response";
                 return tmpMsg;
@@ -2148,7 +2148,7 @@ namespace httpClient
                     result[1].Contains("OK:"))
                 {
                     tmpMsg = new guiMessage();
-                    tmpMsg.Type = 3;
+                    tmpMsg.Type = guiMessage.WARNNING_TYPE;
                     tmpMsg.Message = "There are pending file for this device.";
                     tmpMsg.MessageHeader = "Uploading File Information";
                     return tmpMsg;
@@ -2169,7 +2169,7 @@ namespace httpClient
                         throw ex;
                     }
                     tmpMsg= new guiMessage();
-                    tmpMsg.Type = 1;
+                    tmpMsg.Type = guiMessage.INFORMATION_TYPE;
                     tmpMsg.Message= "Uploading file has been completed."; 
                     tmpMsg.MessageHeader = "Uploading File Information";
                     return tmpMsg;
@@ -2177,7 +2177,7 @@ namespace httpClient
                 else if (result[0].Contains("ERROR:"))
                 {
                     tmpMsg = new guiMessage();
-                    tmpMsg.Type = 0;
+                    tmpMsg.Type = guiMessage.ERROR_TYPE;
                     tmpMsg.Message = "Cannot upload file to remote server.";
                     tmpMsg.MessageHeader = "Uploading File Error";
                     return tmpMsg;
@@ -2207,7 +2207,7 @@ namespace httpClient
                 MessageBox.Show(strErrMsg, strHeader, MessageBoxButtons.OK, MessageBoxIcon.Error);
                 goto Finish;
             }
-            if (tmpMsg.Type != 4)
+            if (tmpMsg.Type != guiMessage.CANCEL_TYPE)
             {
                 string strName = getDeviceName();
                 string strSerial = getDeviceSerial();
@@ -2215,13 +2215,13 @@ namespace httpClient
             }
             switch (tmpMsg.Type)
             {
-                case 1:
+                case guiMessage.INFORMATION_TYPE:
                     MessageBox.Show(tmpMsg.Message, tmpMsg.MessageHeader, MessageBoxButtons.OK, MessageBoxIcon.Information);
                     break;
-                case 0:
+                case guiMessage.ERROR_TYPE:
                     MessageBox.Show(tmpMsg.Message, tmpMsg.MessageHeader, MessageBoxButtons.OK, MessageBoxIcon.Error);
                     break;
-                case 3:
+                case guiMessage.WARNNING_TYPE:
                     MessageBox.Show(tmpMsg.Message, tmpMsg.MessageHeader, MessageBoxButtons.OK, MessageBoxIcon.Warning);
                     break;
                 default:
@@ -2249,7 +2249,7 @@ namespace httpClient
                 MessageBox.Show(strErrMsg, strHeader, MessageBoxButtons.OK, MessageBoxIcon.Error);
                 goto Finish;
             }
-            if (tmpMsg.Type != 4)
+            if (tmpMsg.Type != guiMessage.CANCEL_TYPE)
             {
                 string strName = getDeviceName();
                 string strSerial = getDeviceSerial();
@@ -2257,13 +2257,13 @@ namespace httpClient
             }
             switch (tmpMsg.Type)
             {
-                case 1:
+                case guiMessage.INFORMATION_TYPE:
                     MessageBox.Show(tmpMsg.Message, tmpMsg.MessageHeader, MessageBoxButtons.OK, MessageBoxIcon.Information);
                     break;
-                case 0:
+                case guiMessage.ERROR_TYPE:
                     MessageBox.Show(tmpMsg.Message, tmpMsg.MessageHeader, MessageBoxButtons.OK, MessageBoxIcon.Error);
                     break;
-                case 3:
+                case guiMessage.WARNNING_TYPE:
                     MessageBox.Show(tmpMsg.Message, tmpMsg.MessageHeader, MessageBoxButtons.OK, MessageBoxIcon.Warning);
                     break;
                 default:
@@ -2634,16 +2634,16 @@ namespace httpClient
                 clearProcessStatus();
                 switch (tmpMsg.Type)
                 {
-                    case 1:
+                    case guiMessage.INFORMATION_TYPE:
                         MessageBox.Show(tmpMsg.Message, tmpMsg.MessageHeader, MessageBoxButtons.OK, MessageBoxIcon.Information);
                         break;
-                    case 0:
+                    case guiMessage.ERROR_TYPE:
                         MessageBox.Show(tmpMsg.Message, tmpMsg.MessageHeader, MessageBoxButtons.OK, MessageBoxIcon.Error);
                         break;
-                    case 3:
+                    case guiMessage.WARNNING_TYPE:
                         MessageBox.Show(tmpMsg.Message, tmpMsg.MessageHeader, MessageBoxButtons.OK, MessageBoxIcon.Warning);
                         break;
-                    case 5:
+                    case guiMessage.NO_RSP:
                         MessageBox.Show(tmpMsg.Message, tmpMsg.MessageHeader, MessageBoxButtons.OK, MessageBoxIcon.Information);
                         break;
                     default:
@@ -2701,16 +2701,16 @@ namespace httpClient
                 this.stopProgress();
                 switch (tmpMsg.Type)
                 {
-                    case 1:
+                    case guiMessage.INFORMATION_TYPE:
                         MessageBox.Show(tmpMsg.Message, tmpMsg.MessageHeader, MessageBoxButtons.OK, MessageBoxIcon.Information);
                         break;
-                    case 0:
+                    case guiMessage.ERROR_TYPE:
                         MessageBox.Show(tmpMsg.Message, tmpMsg.MessageHeader, MessageBoxButtons.OK, MessageBoxIcon.Error);
                         break;
-                    case 3:
+                    case guiMessage.WARNNING_TYPE:
                         MessageBox.Show(tmpMsg.Message, tmpMsg.MessageHeader, MessageBoxButtons.OK, MessageBoxIcon.Warning);
                         break;
-                    case 5:
+                    case guiMessage.NO_RSP:
                         MessageBox.Show(tmpMsg.Message, tmpMsg.MessageHeader, MessageBoxButtons.OK, MessageBoxIcon.Information);
                         break;
                     default:
@@ -3232,7 +3232,7 @@ namespace httpClient
             if (response == string.Empty)
             {
                 guiMsg = new guiMessage();
-                guiMsg.Type = 5;
+                guiMsg.Type = guiMessage.NO_RSP;
                 guiMsg.Message = "There is no response from server";
                 guiMsg.MessageHeader = "Server Response";
                 return guiMsg;
@@ -3246,7 +3246,7 @@ namespace httpClient
                     result[1].Contains("OK:"))
                 {
                     guiMsg = new guiMessage();
-                    guiMsg.Type = 3;
+                    guiMsg.Type = guiMessage.WARNNING_TYPE;
                     guiMsg.Message = "There is pending command for this device.";
                     guiMsg.MessageHeader = "Sending Command Information";
                     return guiMsg;
@@ -3267,7 +3267,7 @@ namespace httpClient
                         throw ex;
                     }
                     guiMsg = new guiMessage();
-                    guiMsg.Type = 1;
+                    guiMsg.Type = guiMessage.INFORMATION_TYPE;
                     guiMsg.Message = "Command has been sent.";
                     guiMsg.MessageHeader = "Sending command Information";
                     return guiMsg;
@@ -3275,7 +3275,7 @@ namespace httpClient
                 else if (result[0].Contains("ERROR:"))
                 {
                     guiMsg = new guiMessage();
-                    guiMsg.Type = 0;
+                    guiMsg.Type = guiMessage.ERROR_TYPE;
                     guiMsg.Message = "Cannot send command to remote server.";
                     guiMsg.MessageHeader = "Sending command Error";
                     return guiMsg;
@@ -3348,16 +3348,16 @@ namespace httpClient
                         clearProcessStatus();
                         switch (guiMsg.Type)
                         {
-                            case 1:
+                            case guiMessage.INFORMATION_TYPE:
                                 MessageBox.Show(guiMsg.Message, guiMsg.MessageHeader, MessageBoxButtons.OK, MessageBoxIcon.Information);
                                 break;
-                            case 0:
+                            case guiMessage.ERROR_TYPE:
                                 MessageBox.Show(guiMsg.Message, guiMsg.MessageHeader, MessageBoxButtons.OK, MessageBoxIcon.Error);
                                 break;
-                            case 3:
+                            case guiMessage.WARNNING_TYPE:
                                 MessageBox.Show(guiMsg.Message, guiMsg.MessageHeader, MessageBoxButtons.OK, MessageBoxIcon.Warning);
                                 break;
-                            case 5:
+                            case guiMessage.NO_RSP:
                                 MessageBox.Show(guiMsg.Message, guiMsg.MessageHeader, MessageBoxButtons.OK, MessageBoxIcon.Information);
                                 break;
                             default:
