@@ -772,30 +772,30 @@ namespace httpClient
         private string indicateHeader(ref string exMsg)
         {
             string strheader = "Error";
-            if (!exMsg.Contains("CONNECTION_ERR#") && !exMsg.Contains("NETWORK_ERR#"))
+            if (!exMsg.Contains(Command.CONN_ERR) && !exMsg.Contains(Command.NW_ERR))
             {
                 exMsg = exMsg.Replace(Command.APP_ERR, "");
                 switch (exMsg)
                 {
-                    case "Group Key doesn't match.":
-                    case "Group Name doesn't match.":
-                    case "Group name and Group key don't match.":
-                    case "Unknown Error.":
-                        strheader = "VERIFY ERROR";
+                    case Command.GRPKEY_ERR_EX:
+                    case Command.GRPNAME_ERR_EX:
+                    case Command.GRP_ERR_EX:
+                    case Command.UNKWN_ERR_EX:
+                        strheader = Command.VR_ERR_HEAD;
                         break;
                     default:
-                        strheader = "VERIFY ERROR";
+                        strheader = Command.VR_ERR_HEAD;
                         break;
                 }
             }
-            else if (exMsg.Contains("NETWORK_ERR#"))
+            else if (exMsg.Contains(Command.NW_ERR))
             {
-                strheader = "NETWORK ERROR";
+                strheader = Command.NW_ERR_HEAD;
                 exMsg = exMsg.Substring(exMsg.IndexOf("#") + 1);
             }
-            else if (exMsg.Contains("CONNECTION_ERR#"))
+            else if (exMsg.Contains(Command.CONN_ERR))
             {
-                strheader = "CONNECTION ERROR";
+                strheader = Command.CN_ERR_HEAD;
                 exMsg = exMsg.Substring(exMsg.IndexOf("#") + 1);
             }
             return strheader;
