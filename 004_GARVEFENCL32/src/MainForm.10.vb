@@ -660,7 +660,7 @@ Partial Public Class MainForm
 
     End Sub
     'Multi-Interval
-    Private Sub tmRecStart2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart2.Validated
+    Private Sub tmRecStart2_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart2.Validated
 
         ' Runs on Validated, so the check happens when the picker loses focus, not on each value
         ' change. It applies only in Multi-Interval mode and only when interval 2 is counted.
@@ -719,7 +719,7 @@ Partial Public Class MainForm
     ''' Same rule for interval 3: start3 must not come before stop2, with both offsets still
     ''' measured from start1.
     ''' </summary>
-    Private Sub tmRecStart3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart3.Validated
+    Private Sub tmRecStart3_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart3.Validated
         If RecordMode.Text = "Multi-Interval" Then
             If numTotalRec.Value >= 3 Then
 
@@ -760,7 +760,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Same rule for interval 4 against stop3, anchored at start1.
     ''' </summary>
-    Private Sub tmRecStart4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart4.Validated
+    Private Sub tmRecStart4_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart4.Validated
         If RecordMode.Text = "Multi-Interval" Then
             If numTotalRec.Value >= 4 Then
 

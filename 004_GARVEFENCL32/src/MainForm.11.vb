@@ -17,7 +17,7 @@ Partial Public Class MainForm
     ''' still editing raise no message. It applies only in "Multi-Interval" record mode, matched as
     ''' exact text, and only when at least five intervals are set.
     ''' </summary>
-    Private Sub tmRecStart5_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart5.Validated
+    Private Sub tmRecStart5_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart5.Validated
         If (RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 5) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -69,7 +69,7 @@ Partial Public Class MainForm
     ''' This applies the same rule to interval 6 against stop 5. It applies only when at least six
     ''' intervals are set.
     ''' </summary>
-    Private Sub tmRecStart6_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart6.Validated
+    Private Sub tmRecStart6_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart6.Validated
         If (RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 6) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -103,7 +103,7 @@ Partial Public Class MainForm
     ''' This stop check compares stop 2 with start 2 of the same interval, both as offsets after
     ''' start 1. A rejected stop is reset to its own start, which leaves a zero-length interval.
     ''' </summary>
-    Private Sub tmRecStop2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop2.Validated
+    Private Sub tmRecStop2_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop2.Validated
         If (RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 2) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -137,7 +137,7 @@ Partial Public Class MainForm
     ''' This stop check applies the same rule to interval 3, with stop 3 not before start 3 and
     ''' offsets taken from start 1.
     ''' </summary>
-    Private Sub tmRecStop3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop3.Validated
+    Private Sub tmRecStop3_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop3.Validated
         If (RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 3) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -170,7 +170,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' This applies the same stop rule to interval 4. It needs at least four intervals.
     ''' </summary>
-    Private Sub tmRecStop4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop4.Validated
+    Private Sub tmRecStop4_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop4.Validated
         If (RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 4) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -202,7 +202,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' This applies the same stop rule to interval 5. It needs at least five intervals.
     ''' </summary>
-    Private Sub tmRecStop5_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop5.Validated
+    Private Sub tmRecStop5_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop5.Validated
         If (RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 5) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -234,7 +234,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' This applies the same stop rule to interval 6. It needs at least six intervals.
     ''' </summary>
-    Private Sub tmRecStop6_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop6.Validated
+    Private Sub tmRecStop6_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStop6.Validated
         If (RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 6) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -269,7 +269,7 @@ Partial Public Class MainForm
     ''' and both are measured as seconds after tmUplStart1 with the same midnight wrap. Unlike the
     ''' record handlers, it does not redraw any chart.
     ''' </summary>
-    Private Sub tmUplStart2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart2.Validated
+    Private Sub tmUplStart2_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart2.Validated
         If (UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 2) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -300,7 +300,7 @@ Partial Public Class MainForm
     ''' This is the upload start rule for interval 3 against stop 2. It needs at least three upload
     ''' intervals.
     ''' </summary>
-    Private Sub tmUplStart3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart3.Validated
+    Private Sub tmUplStart3_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart3.Validated
         If (UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 3) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -329,7 +329,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' This is the upload start rule for interval 4 against stop 3.
     ''' </summary>
-    Private Sub tmUplStart4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart4.Validated
+    Private Sub tmUplStart4_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart4.Validated
         If (UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 4) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -358,7 +358,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' This is the upload start rule for interval 5 against stop 4.
     ''' </summary>
-    Private Sub tmUplStart5_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart5.Validated
+    Private Sub tmUplStart5_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart5.Validated
         If (UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 5) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -387,7 +387,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' This is the upload start rule for interval 6 against stop 5.
     ''' </summary>
-    Private Sub tmUplStart6_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart6.Validated
+    Private Sub tmUplStart6_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStart6.Validated
         If (UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 6) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -419,7 +419,7 @@ Partial Public Class MainForm
     ''' This upload stop check requires stop 2 not to fall before start 2, with offsets taken from
     ''' tmUplStart1. A rejected stop is reset to its start.
     ''' </summary>
-    Private Sub tmUplStop2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop2.Validated
+    Private Sub tmUplStop2_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop2.Validated
         If (UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 2) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -448,7 +448,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' This is the upload stop rule for interval 3.
     ''' </summary>
-    Private Sub tmUplStop3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop3.Validated
+    Private Sub tmUplStop3_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop3.Validated
         If (UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 3) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -477,7 +477,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' This is the upload stop rule for interval 4.
     ''' </summary>
-    Private Sub tmUplStop4_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop4.Validated
+    Private Sub tmUplStop4_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop4.Validated
         If (UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 4) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -506,7 +506,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' This is the upload stop rule for interval 5.
     ''' </summary>
-    Private Sub tmUplStop5_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop5.Validated
+    Private Sub tmUplStop5_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop5.Validated
         If (UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 5) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0
@@ -535,7 +535,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' This is the upload stop rule for interval 6.
     ''' </summary>
-    Private Sub tmUplStop6_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop6.Validated
+    Private Sub tmUplStop6_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmUplStop6.Validated
         If (UploadMode.Text = "Multi-Interval" AndAlso numTotalUpl.Value >= 6) Then
             Dim tmpStartTime As Integer = 0
             Dim tmpStopTime As Integer = 0

@@ -836,7 +836,7 @@ Partial Public Class MainForm
     '   Called by	:   Event by operator
     '   Calls	    :   drawTableRec,brushItvRec
     '----------------------------------------------------------------------------------------------------------------------------------
-    Private Sub tmRecStart1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart1.Validated
+    Private Sub tmRecStart1_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRecStart1.Validated
         ' The grid must be drawn before the bars on the same new bitmap, as in every redraw
         ' handler.
         Dim newBmp As New Bitmap(picBoxRec.Width, picBoxRec.Height)
