@@ -24,21 +24,21 @@ Public Class CL32
     Private Sub CL29V2_OnLoaded() Handles MyBase.OnLoaded
         mDisplay = New MainForm()
         mDisplay.InitData(GarveFen, MyModelConfig)
-        mDisplay.CL29 = Me
+        mDisplay.CL32 = Me
         ' The main form doubles as the one exposed through MyConfigForm.
         MyConfigForm = mDisplay
         mRTCForm = New RTCForm()
         mRTCForm.InitData(GarveFen, MyModelConfig)
-        mRTCForm.CL29 = Me
+        mRTCForm.CL32 = Me
         mCompForm = New CompensateForm()
         mCompForm.InitData(GarveFen, MyModelConfig)
-        mCompForm.CL29 = Me
+        mCompForm.CL32 = Me
         mModemForm = New ModemForm()
         mModemForm.InitData(GarveFen, MyModelConfig)
-        mModemForm.CL29 = Me
+        mModemForm.CL32 = Me
         mUploadForm = New UploadForm()
         mUploadForm.InitData(GarveFen, MyModelConfig)
-        mUploadForm.CL29 = Me
+        mUploadForm.CL32 = Me
     End Sub
 
     Public ReadOnly Property MainDisp() As MainForm

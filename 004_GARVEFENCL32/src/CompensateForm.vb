@@ -24,7 +24,7 @@ Public Class CompensateForm
     ''' <summary>
     ''' Setting this rebinds all four channel sources and fills the three compensate boxes.
     ''' </summary>
-    Public Property CL29() As CL32
+    Public Property CL32() As CL32
         Get
             Return mHwConfig
         End Get
@@ -289,7 +289,7 @@ Public Class CompensateForm
     Private Sub numChCmp_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles numChCmp.ValueChanged
         txtAiValue.Text = ""
         tlsLabel.Text = ""
-        ' ValueChanged can fire before CL29 is assigned, while the sources still hold a Type
+        ' ValueChanged can fire before CL32 is assigned, while the sources still hold a Type
         ' instead of a bcAnalogWr.
         If Not mHwConfig Is Nothing Then
             Dim xValue As Single = 0.0

@@ -38,8 +38,8 @@ Partial Public Class MainForm
 
     mGarveFen = xGarvefen
     mModelConfig = xModelConfig
-    ' Array order is the bit position or channel index used by GetFromNonBindingData and the CL29
-    ' setter. The setter reads these arrays, so InitData must run before CL29 is assigned.
+    ' Array order is the bit position or channel index used by GetFromNonBindingData and the CL32
+    ' setter. The setter reads these arrays, so InitData must run before CL32 is assigned.
     chkRecWeeks = {chkRecSun, chkRecMon, chkRecTue, chkRecWed, chkRecThu, chkRecFri, chkRecSat}
     chkUplWeeks = {chkUplSun, chkUplMon, chkUplTue, chkUplWed, chkUplThu, chkUplFri, chkUplSat}
     chkRecHours = {chkRec00, chkRec01, chkRec02, chkRec03, chkRec04, chkRec05, chkRec06, chkRec07, _
@@ -89,7 +89,7 @@ Partial Public Class MainForm
   ''' Render Database to BindingSouce
   ''' </summary>
   ''' <value>Database</value>
-  Public Property CL29 As CL32
+  Public Property CL32 As CL32
     Get
       Return mHwConfig
     End Get

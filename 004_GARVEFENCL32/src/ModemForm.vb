@@ -21,7 +21,7 @@ Public Class ModemForm
     ''' command controls are disabled, so a command cannot be started from this form. The value must
     ''' not be Nothing.
     ''' </summary>
-    Property CL29() As CL32
+    Property CL32() As CL32
         Set(ByVal value As CL32)
             mHwConfig = value
             Me.RefreshAllBindingSource()
@@ -364,7 +364,7 @@ Public Class ModemForm
     End Sub
 
     ''' <summary>
-    ''' This repeats the reload done by the CL29 setter, so the fields reflect the data at the time
+    ''' This repeats the reload done by the CL32 setter, so the fields reflect the data at the time
     ''' the form is shown.
     ''' </summary>
     Private Sub ModemForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

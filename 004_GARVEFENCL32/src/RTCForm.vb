@@ -19,7 +19,7 @@ Public Class RTCForm
     ''' Must be assigned before the form loads. Load, Tick and both buttons use mHwConfig without
     ''' checking it for Nothing.
     ''' </summary>
-    Public Property CL29() As CL32
+    Public Property CL32() As CL32
         Get
             Return mHwConfig
         End Get

@@ -39,7 +39,7 @@ Public Class UploadForm
         Return True
     End Function
 
-    Public Property CL29() As CL32
+    Public Property CL32() As CL32
         Set(value As CL32)
             mHwConfig = value
         End Set
@@ -586,7 +586,7 @@ Public Class UploadForm
     End Sub
 
     ''' <summary>
-    ''' CL29 must be set before the form loads, because the channel controls come from its MainDisp.
+    ''' CL32 must be set before the form loads, because the channel controls come from its MainDisp.
     ''' </summary>
     Private Sub UploadForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         tlsLabel.Text = ""
