@@ -21,7 +21,7 @@ Public Class CL32
     ''' Each form receives GarveFen and MyModelConfig through InitData, then a back-reference to
     ''' this entry. A second OnLoaded replaces all five forms with new instances.
     ''' </summary>
-    Private Sub CL29V2_OnLoaded() Handles MyBase.OnLoaded
+    Private Sub CL32_OnLoaded() Handles MyBase.OnLoaded
         mDisplay = New MainForm()
         mDisplay.InitData(GarveFen, MyModelConfig)
         mDisplay.CL32 = Me
