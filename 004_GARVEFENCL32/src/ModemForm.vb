@@ -78,7 +78,7 @@ Public Class ModemForm
         Me.Refresh()
     End Sub
 
-    Private Sub btnSetupModem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartCmd.Click
+    Private Sub btnStartCmd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartCmd.Click
         ' Results from the previous run are cleared before the port is checked, so a refused start
         ' leaves a blank panel.
         txtCmdResp.Text = ""
