@@ -436,21 +436,21 @@ EndCmd:
         Return xByte
     End Function
 
-    Private Function get_inp_len(ByVal ty As Byte) As Integer
-        Dim ln As Integer = 4
-        If ty = 0 Then
-            ln = 4
-        ElseIf ty = 1 Then
-            ln = 4
+    Private Function GetInputReplyLength(ByVal counterType As Byte) As Integer
+        Dim counterBytes As Integer = 4
+        If counterType = 0 Then
+            counterBytes = 4
+        ElseIf counterType = 1 Then
+            counterBytes = 4
         Else
-            ln = 8
+            counterBytes = 8
         End If
 
         ' Hex-character length of the RINP payload. It is 32 fixed bytes (six Singles, battery,
         ' signal) plus two totals, two hex digits per byte. Each total is 4 bytes for types 0 and
         ' 1, or 8 bytes otherwise. Type 0 gives (32 + 8) * 2 = 80; type 2 gives (32 + 16) * 2 =
         ' 96.
-        Return (32 + (2 * ln)) * 2
+        Return (32 + (2 * counterBytes)) * 2
     End Function
 
     Private Sub ReadInput()
@@ -488,7 +488,7 @@ EndCmd:
         ' The length assumes both totals use gConterDataType, while the loop below sizes each
         ' total by its own tag data_type. If they differ, the battery and signal offsets no longer
         ' match the bytes read.
-        Dim xLen As Integer = get_inp_len(gConterDataType)
+        Dim xLen As Integer = GetInputReplyLength(gConterDataType)
         If xStringData.Contains("RINP>") Then
             Dim xByteData() As Byte, xPos As Integer
             Dim xSText As Single
