@@ -491,7 +491,7 @@ EndCmd:
         Dim xLen As Integer = GetInputReplyLength(gConterDataType)
         If xStringData.Contains("RINP>") Then
             Dim xByteData() As Byte, xPos As Integer
-            Dim xSText As Single
+            Dim xValue As Single
             ' The first five characters are skipped as the "RINP>" prefix, so the reply must start
             ' with it, not just contain it. A reply shorter than 5 + xLen characters makes
             ' Substring throw, and nothing in this method catches it.
@@ -501,29 +501,29 @@ EndCmd:
             ' Bytes go to BitConverter in received order, so values decode in the machine's byte
             ' order (little-endian on Windows x86/x64). The six Singles sit at offsets 0, 4, 8,
             ' 12, 16 and 20.
-            xSText = BitConverter.ToSingle(xByteData, xPos)
+            xValue = BitConverter.ToSingle(xByteData, xPos)
 
-            txtAi1Value.Text = xSText.ToString(Format_Point(numAi1Point.Value))
-
-            xPos = xPos + 4
-            xSText = BitConverter.ToSingle(xByteData, xPos)
-            txtAi2Value.Text = xSText.ToString(Format_Point(numAi2Point.Value))
+            txtAi1Value.Text = xValue.ToString(Format_Point(numAi1Point.Value))
 
             xPos = xPos + 4
-            xSText = BitConverter.ToSingle(xByteData, xPos)
-            txtAi3Value.Text = xSText.ToString(Format_Point(numAi3Point.Value))
+            xValue = BitConverter.ToSingle(xByteData, xPos)
+            txtAi2Value.Text = xValue.ToString(Format_Point(numAi2Point.Value))
 
             xPos = xPos + 4
-            xSText = BitConverter.ToSingle(xByteData, xPos)
-            txtAi4Value.Text = xSText.ToString(Format_Point(numAi4Point.Value))
+            xValue = BitConverter.ToSingle(xByteData, xPos)
+            txtAi3Value.Text = xValue.ToString(Format_Point(numAi3Point.Value))
 
             xPos = xPos + 4
-            xSText = BitConverter.ToSingle(xByteData, xPos)
-            txtDi1Value.Text = xSText.ToString(Format_Point(numDi1Point.Value))
+            xValue = BitConverter.ToSingle(xByteData, xPos)
+            txtAi4Value.Text = xValue.ToString(Format_Point(numAi4Point.Value))
 
             xPos = xPos + 4
-            xSText = BitConverter.ToSingle(xByteData, xPos)
-            txtDi2Value.Text = xSText.ToString(Format_Point(numDi2Point.Value))
+            xValue = BitConverter.ToSingle(xByteData, xPos)
+            txtDi1Value.Text = xValue.ToString(Format_Point(numDi1Point.Value))
+
+            xPos = xPos + 4
+            xValue = BitConverter.ToSingle(xByteData, xPos)
+            txtDi2Value.Text = xValue.ToString(Format_Point(numDi2Point.Value))
 
             ' Totals start at offset 24. With both totals 4 bytes, battery is at 32 and signal at
             ' 36; with both 8 bytes, they are at 40 and 44.
@@ -549,12 +549,12 @@ EndCmd:
                 End If
             Next
 
-            xSText = BitConverter.ToSingle(xByteData, xPos)
-            txtBattVal.Text = xSText.ToString(Format_Point(1))
+            xValue = BitConverter.ToSingle(xByteData, xPos)
+            txtBattVal.Text = xValue.ToString(Format_Point(1))
 
             xPos = xPos + 4
-            xSText = BitConverter.ToSingle(xByteData, xPos)
-            txtSignal.Text = xSText.ToString(Format_Point(1))
+            xValue = BitConverter.ToSingle(xByteData, xPos)
+            txtSignal.Text = xValue.ToString(Format_Point(1))
         End If
 
         'Get record number
