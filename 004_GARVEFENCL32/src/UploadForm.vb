@@ -258,7 +258,7 @@ Public Class UploadForm
     ''' <summary>
     ''' Adds one "2" per checked channel in AI-then-DI order, so the count matches the TAGS list.
     ''' </summary>
-    Private Sub trackFromStatus(ByRef str As String)
+    Private Sub BuildTagStatusList(ByRef str As String)
         str = ""
         For Each chk In chkAiCtrls
             If chk.Checked Then
@@ -277,7 +277,7 @@ Public Class UploadForm
     ''' Channels are numbered by position, 1-4 for AI and 5-6 for DI, even when unchecked. For
     ''' example, AI1, AI3 and DI2 checked give "1,3,6".
     ''' </summary>
-    Private Sub trackFromNtag(ByRef str As String)
+    Private Sub BuildTagNumberList(ByRef str As String)
         Dim i As Integer
         i = 1
         str = ""
@@ -300,7 +300,7 @@ Public Class UploadForm
     ''' 8 hex characters per checked channel, one 4-byte Single each, matching the values written
     ''' per record.
     ''' </summary>
-    Private Function trackGetSize() As Integer
+    Private Function GetRecordHexLength() As Integer
         Dim tmp As Integer
         tmp = 0
         For Each chk In chkAiCtrls
@@ -313,7 +313,7 @@ Public Class UploadForm
                 tmp = tmp + 8
             End If
         Next
-        trackGetSize = tmp
+        GetRecordHexLength = tmp
     End Function
     Private Function uploadData() As String
 
@@ -401,10 +401,10 @@ Public Class UploadForm
 
                 postData += "&DVINFO=MO:CL29,MN:" + StrDeviceName + "," + "TB:" + StrTableName + vbNewLine            'Insert Machine name and table name
 
-                trackFromStatus(RequestStr)
+                BuildTagStatusList(RequestStr)
                 postData += "&TAGSTS=" + RequestStr + vbNewLine
 
-                trackFromNtag(RequestStr)
+                BuildTagNumberList(RequestStr)
                 postData += "&TAGS=" + RequestStr + vbNewLine
 
                 ' RECNUM must equal the number of records that follow in this request.
@@ -429,7 +429,7 @@ Public Class UploadForm
                 ' 2 for type, 2 for the invalid flag and 4 for the id. Each checked channel adds
                 ' 8. For example, 3 checked channels and 1000 records give (18 + 24) * 1000 =
                 ' 42000, plus the form fields.
-                RequestLength = (18 + trackGetSize) * li_RecCount
+                RequestLength = (18 + GetRecordHexLength) * li_RecCount
                 RequestLength = RequestLength + postData.Length
                 ' The empty line ends the HTTP headers, and the form fields follow at once.
                 RequestStr = RequestStr & "Content-Length: " & RequestLength.ToString & vbNewLine & vbNewLine
@@ -479,7 +479,7 @@ Public Class UploadForm
                         If chk.Checked Then
                             ' i counts only checked channels, so the line's values must hold the
                             ' checked channels in AI-then-DI order. This is the same order used by
-                            ' trackFromNtag and trackGetSize.
+                            ' BuildTagNumberList and GetRecordHexLength.
                             Dim AiValue As Single = CSng(pData(i))
                             i = i + 1
                             buff = BitConverter.GetBytes(AiValue)
