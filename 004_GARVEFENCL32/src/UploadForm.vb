@@ -328,9 +328,9 @@ Public Class UploadForm
         Dim li_MM As Byte
         Dim li_YY As Byte
         Dim i As Integer
-        Dim NumOfFile As Integer = 0
-        Dim CurrNumFile As Integer = 0
-        Dim UploadNumFile As Integer = 0
+        Dim recordTotal As Integer = 0
+        Dim recordsSent As Integer = 0
+        Dim recordsLeft As Integer = 0
         ' The records file is read from the current directory as text lines.
         Dim fileName As String = My.Computer.FileSystem.CurrentDirectory & "\temp.bin"
         Dim Wissock As Socket = Nothing
@@ -368,19 +368,19 @@ Public Class UploadForm
         HttpScriptPath = HttpScriptPath.TrimEnd("/"c)
 
         Try
-            CurrNumFile = 0
+            recordsSent = 0
             ' Every line of temp.bin is one record. An empty file still sends one request with
             ' RECNUM=0, and then the loop ends.
-            NumOfFile = System.IO.File.ReadAllLines(fileName).Length
-            UploadNumFile = NumOfFile
+            recordTotal = System.IO.File.ReadAllLines(fileName).Length
+            recordsLeft = recordTotal
             mSrReader = New StreamReader(fileName)
 
             Do
                 ' At most 1000 records per request, and each batch opens its own connection.
-                If UploadNumFile > 1000 Then
+                If recordsLeft > 1000 Then
                     li_RecCount = 1000
                 Else
-                    li_RecCount = CUShort(UploadNumFile)
+                    li_RecCount = CUShort(recordsLeft)
                 End If
 
                 ' Create a socket object
@@ -505,8 +505,8 @@ Public Class UploadForm
                     Next
 
                     li_RecCount = CUShort(li_RecCount - 1)
-                    UploadNumFile = UploadNumFile - 1
-                    CurrNumFile = CurrNumFile + 1
+                    recordsLeft = recordsLeft - 1
+                    recordsSent = recordsSent + 1
 
                     ' The body is sent in pieces of just over 1200 characters. All pieces together
                     ' must match the Content-Length already sent.
@@ -538,7 +538,7 @@ Public Class UploadForm
                 If ResultString.Contains("Ok:UDTTG") = False Then
                     Throw New System.Exception("Upload data error!, please check network setting")
                 End If
-            Loop While CurrNumFile < NumOfFile
+            Loop While recordsSent < recordTotal
             mSrReader.Close()
             mSrReader = Nothing
 
