@@ -119,7 +119,7 @@ Public Class ModemForm
             Exit Sub
         End If
 
-        Dim bRec(1) As Byte
+        Dim bRec() As Byte
 
         If cbxCommand.Text.Contains("Synchronize current time") Then
             ' Each command is sent as ASCII text ending in a carriage return (Chr(13)).
@@ -340,7 +340,6 @@ Public Class ModemForm
                 Me.Cursor = Cursors.WaitCursor
                 svRec.Filter = "Text Files ( *.txt )|*.txt"
                 If svRec.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    Dim byArrData(64) As Byte
 
                     'Save file
                     Dim m_WrStream As IO.StreamWriter

@@ -318,8 +318,7 @@ Public Class UploadForm
     Private Function uploadData() As String
 
         Dim mSrReader As StreamReader = Nothing
-        Dim BinBuff(255) As Byte
-        Dim buff(255) As Byte
+        Dim buff() As Byte
         Dim li_RecCount As UShort = 0
         Dim li_IdCtrl As UShort
         Dim li_Invalid As Byte
