@@ -74,7 +74,7 @@ Partial Public Class MainForm
     recInterval = {cmbRecItv1, cmbRecItv2, cmbRecItv3, cmbRecItv4, cmbRecItv5, cmbRecItv6}
     recAverage = {cmbRecAvg1, cmbRecAvg2, cmbRecAvg3, cmbRecAvg4, cmbRecAvg5, cmbRecAvg6}
     chkTagEn = {chkTotal1En, chkTotal2En, chkBattEn, chkSignalEn}
-    TagName = {txtTotalName1, txtTotalName2, txtBattName, txtSignalName}
+    txtTagNames = {txtTotalName1, txtTotalName2, txtBattName, txtSignalName}
     TotalGrp = {grpTotal1, grpTotal2}
     ' Holds the same two controls as numDiPoints.
     DiPoint = {numDi1Point, numDi2Point}
@@ -389,7 +389,7 @@ Partial Public Class MainForm
         Else
           chkTagEn(i).Checked = False
         End If
-        TagName(i).Text = CType(bdTagInfo(i).DataSource, bcTagInfo).name
+        txtTagNames(i).Text = CType(bdTagInfo(i).DataSource, bcTagInfo).name
       Next
     Catch
     End Try

@@ -175,7 +175,7 @@ Partial Public Class MainForm
             Else
                 CType(bdTagInfo(i).DataSource, bcTagInfo).ctrl = 0
             End If
-            CType(bdTagInfo(i).DataSource, bcTagInfo).name = TagName(i).Text
+            CType(bdTagInfo(i).DataSource, bcTagInfo).name = txtTagNames(i).Text
         Next
     End Sub
     ''' <summary>

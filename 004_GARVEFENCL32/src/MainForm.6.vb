@@ -59,7 +59,7 @@ Partial Public Class MainForm
 
             For count = 0 To 4 - 1
                 If chkTagEn(count).Checked = True Then
-                    strHead += "," + TagName(count).Text
+                    strHead += "," + txtTagNames(count).Text
                 End If
             Next
 

@@ -96,7 +96,7 @@ Partial Public Class MainForm
   ''' every one of these arrays.
   ''' </summary>
   Private chkTagEn As CheckBox()
-  Private TagName As TextBox()
+  Private txtTagNames As TextBox()
   ''' <summary>
   ''' Only two total value boxes exist (txtTotal1Value and txtTotal2Value), one per __TOTAL_NUM.
   ''' This array is shorter than the four-slot tag arrays, so it must not be indexed with a battery
