@@ -73,28 +73,28 @@ Partial Public Class MainForm
 
             Dim CSV As String = ""
             Dim strProc As String
-            Dim temp_compt As Integer = 0
+            Dim rowsWritten As Integer = 0
 
-            Dim numberOfRec As Int32
+            Dim totalBytes As Int32
             Dim downtotal As Integer = 0
             Dim rc As Integer = 0
 
             progressBar.Value = 0
             progressBar.Visible = True
 
-            Dim numright As Integer = total
+            Dim recordsLeft As Integer = total
             ' Expected byte total, used only for progress. Example: 100 records of 43 bytes gives
             ' 4300.
-            numberOfRec = total * __RecSize
+            totalBytes = total * __RecSize
 
             Do
                 Dim num As UInt16 = 0
                 ' One RRE2 request fetches at most 32768 records, sent as four hex digits.
                 ' Example: a total of 70000 is read as 32768, 32768 and 4464.
-                If numright > 32768 Then
+                If recordsLeft > 32768 Then
                     num = 32768
                 Else
-                    num = CType(numright, UInt16)
+                    num = CType(recordsLeft, UInt16)
                 End If
 
                 strAscii = num.ToString("X4")
@@ -120,8 +120,8 @@ Partial Public Class MainForm
                     Ptr_data += rc
                     downtotal += rc
                     ' Example: 2150 of 4300 bytes with Maximum 100 gives 50.
-                    progressBar.Value = CInt((downtotal * (progressBar.Maximum)) / (numberOfRec))
-                    strProc = "Download " + downtotal.ToString + " of " + numberOfRec.ToString + " Bytes"
+                    progressBar.Value = CInt((downtotal * (progressBar.Maximum)) / (totalBytes))
+                    strProc = "Download " + downtotal.ToString + " of " + totalBytes.ToString + " Bytes"
                     tlsLabel.Text = strProc
                     Threading.Thread.Sleep(10)
                     If Ptr_data = Total_Buff Then
@@ -242,12 +242,12 @@ Partial Public Class MainForm
                     Array.ConstrainedCopy(bytCSV, 0, bytTmp, 0, CSV.Length)
                     FSdownload.Write(bytTmp, 0, CSV.Length)
 
-                    numright -= 1
+                    recordsLeft -= 1
                     num -= 1
-                    temp_compt += 1
+                    rowsWritten += 1
                     ' Ends after total rows. When a chunk is used up with rows still due, the Do
                     ' loop sends the next request.
-                    If temp_compt >= total Then
+                    If rowsWritten >= total Then
                         Exit Do
                     End If
                 End While
@@ -424,7 +424,7 @@ Partial Public Class MainForm
         Dim strByte As Integer = 7
 
         Dim compt As Integer
-        Dim usTemp2 As Byte
+        Dim statusBit As Byte
 
         'pass the Timestamp
         'Analog Inputs
@@ -437,7 +437,7 @@ Partial Public Class MainForm
         Next
 
         'Digital Inputs
-        usTemp2 = 0
+        statusBit = 0
 
         For compt = 0 To 1
             If chkDiCtrls(compt).Checked = True Then
@@ -447,15 +447,15 @@ Partial Public Class MainForm
 
                 ElseIf radDiStatuses(compt).Checked = True Then
 
-                    ' A zero value leaves the bit clear and anything else sets it. usTemp2 counts
+                    ' A zero value leaves the bit clear and anything else sets it. statusBit counts
                     ' statuses already packed, so the first goes in bit 0. Example: DI0 on and DI1
                     ' off gives 1. Bits are added, so this byte of bytDst must start at 0.
                     If BitConverter.ToSingle(vByte, strByte) = 0 Then
-                        bytDst(strPtr) += 0 << usTemp2
+                        bytDst(strPtr) += 0 << statusBit
                     Else
-                        bytDst(strPtr) += 1 << usTemp2
+                        bytDst(strPtr) += 1 << statusBit
                     End If
-                    usTemp2 += 1
+                    statusBit += 1
 
                     ' The status byte is closed only after the second digital input.
                     If compt = 1 Then strPtr += 1
