@@ -272,40 +272,40 @@ Partial Public Class MainForm
     ''' </summary>
     Private Function CreateHeaderWDA(ByVal samp As Integer, ByVal startTime As Date, ByRef bytDst() As Byte) As Integer
         Dim bytTmp(255) As Byte
-        Dim strPtr As Integer = 0
+        Dim dstPos As Integer = 0
 
-        System.Text.Encoding.ASCII.GetBytes("WISCO", 0, 5, bytDst, strPtr)
-        strPtr += 5
+        System.Text.Encoding.ASCII.GetBytes("WISCO", 0, 5, bytDst, dstPos)
+        dstPos += 5
 
-        Array.ConstrainedCopy(New Byte() {1, 0, 0, &H41}, 0, bytDst, strPtr, 4)
-        strPtr += 4
+        Array.ConstrainedCopy(New Byte() {1, 0, 0, &H41}, 0, bytDst, dstPos, 4)
+        dstPos += 4
 
-        System.Text.Encoding.ASCII.GetBytes("CL29 ", 0, 5, bytDst, strPtr)
-        strPtr += 5
+        System.Text.Encoding.ASCII.GetBytes("CL29 ", 0, 5, bytDst, dstPos)
+        dstPos += 5
 
         Dim strTmp As String = ""
         strTmp = txtVersion.Text
-        System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, bytDst, strPtr)
-        strPtr += (15)
+        System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, bytDst, dstPos)
+        dstPos += (15)
 
         ' Only the low two bytes of samp are stored; 70000 is written as 4464.
-        Array.ConstrainedCopy(BitConverter.GetBytes(samp), 0, bytDst, strPtr, 2)
-        strPtr += 2
-        bytDst(strPtr) = startTime.Second
-        strPtr += 1
-        bytDst(strPtr) = startTime.Minute
-        strPtr += 1
-        bytDst(strPtr) = startTime.Hour
-        strPtr += 1
-        bytDst(strPtr) = startTime.Day
-        strPtr += 1
-        bytDst(strPtr) = startTime.Month
-        strPtr += 1
+        Array.ConstrainedCopy(BitConverter.GetBytes(samp), 0, bytDst, dstPos, 2)
+        dstPos += 2
+        bytDst(dstPos) = startTime.Second
+        dstPos += 1
+        bytDst(dstPos) = startTime.Minute
+        dstPos += 1
+        bytDst(dstPos) = startTime.Hour
+        dstPos += 1
+        bytDst(dstPos) = startTime.Day
+        dstPos += 1
+        bytDst(dstPos) = startTime.Month
+        dstPos += 1
         ' One byte holds the year minus 2000; years outside 2000 to 2255 raise an
         ' OverflowException.
         Dim iYear As Integer = startTime.Year - 2000
-        bytDst(strPtr) = iYear
-        strPtr += 1
+        bytDst(dstPos) = iYear
+        dstPos += 1
 
         Dim anCnt As UInt16 = 0
         Dim recLen As UInt16
@@ -322,94 +322,94 @@ Partial Public Class MainForm
                 anCnt += 1
             End If
         Next
-        Array.ConstrainedCopy(BitConverter.GetBytes(anCnt), 0, bytDst, strPtr, 2)
-        strPtr += 2
+        Array.ConstrainedCopy(BitConverter.GetBytes(anCnt), 0, bytDst, dstPos, 2)
+        dstPos += 2
 
         ' Example: two analog inputs and one counter give 26 + 48 + 22 = 96.
         recLen = 26
         For Count_ = 0 To 3
             If chkAiCtrls(Count_).Checked = True Then
-                bytDst(strPtr) = 7
+                bytDst(dstPos) = 7
                 recLen += 24 '20 + 4 (value size)
-                strPtr += 1
+                dstPos += 1
             End If
         Next
         For Count_ = 0 To 1
             If chkDiCtrls(Count_).Checked = True Then
                 If radDiCounters(Count_).Checked = True Then
-                    bytDst(strPtr) = 7
+                    bytDst(dstPos) = 7
                     recLen += 22 '18 + 4 (value size)
                 ElseIf radDiStatuses(Count_).Checked = True Then
-                    bytDst(strPtr) = 0
+                    bytDst(dstPos) = 0
                     recLen += 31 ' 27 + 4 (value size)
                 End If
-                strPtr += 1
+                dstPos += 1
             End If
         Next
-        Array.ConstrainedCopy(BitConverter.GetBytes(recLen), 0, bytDst, strPtr, 2)
-        strPtr += 2
+        Array.ConstrainedCopy(BitConverter.GetBytes(recLen), 0, bytDst, dstPos, 2)
+        dstPos += 2
         strTmp = txtDeviceName.Text
-        System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, bytDst, strPtr)
+        System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, bytDst, dstPos)
 
-        strPtr += 20
-        bytDst(strPtr) = 1 'version number
-        strPtr += 1
-        Array.ConstrainedCopy(BitConverter.GetBytes(0), 0, bytDst, strPtr, 2)
-        strPtr += 2
+        dstPos += 20
+        bytDst(dstPos) = 1 'version number
+        dstPos += 1
+        Array.ConstrainedCopy(BitConverter.GetBytes(0), 0, bytDst, dstPos, 2)
+        dstPos += 2
 
-        Array.ConstrainedCopy(BitConverter.GetBytes(1440), 0, bytDst, strPtr, 2)
-        strPtr += 2
+        Array.ConstrainedCopy(BitConverter.GetBytes(1440), 0, bytDst, dstPos, 2)
+        dstPos += 2
 
-        bytDst(strPtr) = 0
-        strPtr += 1
+        bytDst(dstPos) = 0
+        dstPos += 1
 
         ' Descriptor sizes here (24 bytes analog, 31 status, 22 counter) equal the per-channel
         ' amounts added to recLen above; change both together.
         For Count_ = 0 To 3
             If chkAiCtrls(Count_).Checked = True Then
-                bytDst(strPtr) = 1
-                strPtr += 1
+                bytDst(dstPos) = 1
+                dstPos += 1
                 strTmp = txtAiNames(Count_).Text
-                System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, bytDst, strPtr)
-                strPtr += YHEIGH
+                System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, bytDst, dstPos)
+                dstPos += YHEIGH
                 strTmp = txtAiUnits(Count_).Text
-                System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, bytDst, strPtr)
-                strPtr += 10
+                System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, bytDst, dstPos)
+                dstPos += 10
                 ' Convert.ToByte rounds the decimal value and throws above 255.
-                bytDst(strPtr) = Convert.ToByte(numAiPoints(Count_).Value)
-                strPtr += 1
+                bytDst(dstPos) = Convert.ToByte(numAiPoints(Count_).Value)
+                dstPos += 1
             End If
         Next
 
         For Count_ = 0 To 1
             If chkDiCtrls(Count_).Checked = True Then
                 If radDiStatuses(Count_).Checked = True Then
-                    bytDst(strPtr) = 2
-                    strPtr += 1
+                    bytDst(dstPos) = 2
+                    dstPos += 1
                     strTmp = txtDiNames(Count_).Text
-                    System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, bytDst, strPtr)
-                    strPtr += 10
+                    System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, bytDst, dstPos)
+                    dstPos += 10
                     strTmp = txtDiOns(Count_).Text
-                    System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, bytDst, strPtr)
-                    strPtr += 10
+                    System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, bytDst, dstPos)
+                    dstPos += 10
                     strTmp = txtDiOffs(Count_).Text
-                    System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, bytDst, strPtr)
-                    strPtr += 10
+                    System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, bytDst, dstPos)
+                    dstPos += 10
                 ElseIf radDiCounters(Count_).Checked = True Then
-                    bytDst(strPtr) = 3
-                    strPtr += 1
+                    bytDst(dstPos) = 3
+                    dstPos += 1
                     strTmp = txtDiNames(Count_).Text
-                    System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, bytDst, strPtr)
-                    strPtr += 10
+                    System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, bytDst, dstPos)
+                    dstPos += 10
                     strTmp = txtDiUnits(Count_).Text
-                    System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, bytDst, strPtr)
-                    strPtr += 10
-                    bytDst(strPtr) = Convert.ToByte(numDiPoints(Count_).Value)
-                    strPtr += 1
+                    System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, bytDst, dstPos)
+                    dstPos += 10
+                    bytDst(dstPos) = Convert.ToByte(numDiPoints(Count_).Value)
+                    dstPos += 1
                 End If
             End If
         Next
-        Return strPtr
+        Return dstPos
     End Function
 
     ''' <summary>
@@ -418,10 +418,10 @@ Partial Public Class MainForm
     ''' of one byte. Timestamp and tag values are not copied.
     ''' </summary>
     Private Function RecordToFile(ByVal vByte As Byte(), ByRef bytDst() As Byte) As Integer
-        Dim strPtr As Integer = 0
+        Dim dstPos As Integer = 0
         ' The source offset starts past the 7-byte timestamp and moves 4 bytes per slot, checked
         ' or not.
-        Dim strByte As Integer = 7
+        Dim srcPos As Integer = 7
 
         Dim compt As Integer
         Dim statusBit As Byte
@@ -430,10 +430,10 @@ Partial Public Class MainForm
         'Analog Inputs
         For compt = 0 To 3
             If chkAiCtrls(compt).Checked = True Then
-                Array.ConstrainedCopy(vByte, strByte, bytDst, strPtr, 4)
-                strPtr += 4
+                Array.ConstrainedCopy(vByte, srcPos, bytDst, dstPos, 4)
+                dstPos += 4
             End If
-            strByte += 4
+            srcPos += 4
         Next
 
         'Digital Inputs
@@ -442,30 +442,30 @@ Partial Public Class MainForm
         For compt = 0 To 1
             If chkDiCtrls(compt).Checked = True Then
                 If radDiCounters(compt).Checked = True Then
-                    Array.ConstrainedCopy(vByte, strByte, bytDst, strPtr, 4)
-                    strPtr += 4
+                    Array.ConstrainedCopy(vByte, srcPos, bytDst, dstPos, 4)
+                    dstPos += 4
 
                 ElseIf radDiStatuses(compt).Checked = True Then
 
                     ' A zero value leaves the bit clear and anything else sets it. statusBit counts
                     ' statuses already packed, so the first goes in bit 0. Example: DI0 on and DI1
                     ' off gives 1. Bits are added, so this byte of bytDst must start at 0.
-                    If BitConverter.ToSingle(vByte, strByte) = 0 Then
-                        bytDst(strPtr) += 0 << statusBit
+                    If BitConverter.ToSingle(vByte, srcPos) = 0 Then
+                        bytDst(dstPos) += 0 << statusBit
                     Else
-                        bytDst(strPtr) += 1 << statusBit
+                        bytDst(dstPos) += 1 << statusBit
                     End If
                     statusBit += 1
 
                     ' The status byte is closed only after the second digital input.
-                    If compt = 1 Then strPtr += 1
+                    If compt = 1 Then dstPos += 1
                 End If
 
             End If
-            strByte += 4
+            srcPos += 4
         Next
 
-        RecordToFile = strPtr
+        RecordToFile = dstPos
 
     End Function
 
@@ -474,13 +474,13 @@ Partial Public Class MainForm
     ''' returns 6.
     ''' </summary>
     Private Function CloseHeaderWDA(ByVal numRec As Int32, ByRef bytDst() As Byte) As Integer
-        Dim strPtr As Integer = 0
+        Dim dstPos As Integer = 0
 
-        Array.ConstrainedCopy(BitConverter.GetBytes(numRec), 0, bytDst, strPtr, 4)
-        strPtr += 4
-        Array.ConstrainedCopy(New Byte() {&HAA, &H55}, 0, bytDst, strPtr, 2)
-        strPtr += 2
-        Return strPtr
+        Array.ConstrainedCopy(BitConverter.GetBytes(numRec), 0, bytDst, dstPos, 4)
+        dstPos += 4
+        Array.ConstrainedCopy(New Byte() {&HAA, &H55}, 0, bytDst, dstPos, 2)
+        dstPos += 2
+        Return dstPos
     End Function
 
     ''' <summary>
