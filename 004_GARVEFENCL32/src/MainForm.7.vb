@@ -34,7 +34,7 @@ Partial Public Class MainForm
         Dim DateTimeField(2) As DateTime 'For save header time
         ' Days before the first of each month in a common year, e.g. index 2 (March) is 31 + 28 =
         ' 59.
-        Dim CmpIn As Integer() = {0, 31, 59, 90, 120, 151, 181, 212, 243, 273, 304, 334}
+        Dim daysBeforeMonth As Integer() = {0, 31, 59, 90, 120, 151, 181, 212, 243, 273, 304, 334}
         ' Slot 0 is the previous record and slot 1 the current one. A -1 in slot 0 means no record
         ' has been seen yet.
         Dim DayTotalField As Integer() = {-1, 0}
@@ -76,25 +76,25 @@ Partial Public Class MainForm
             __RecSize = gMax_Rec_Size - &H4 + 7
             Dim totalBytesReading As Integer = total * __RecSize
             Dim byteReadingCount As Integer = 0
-            Dim totalDateReading As Integer = total
-            Dim numDataRequesteded = 0
+            Dim recordsLeft As Integer = total
+            Dim recordsRequested = 0
 
-            ' Each pass of the outer loop fetches one batch. totalDateReading counts the records
+            ' Each pass of the outer loop fetches one batch. recordsLeft counts the records
             ' still to fetch.
             Do
-                numDataRequesteded = 0
+                recordsRequested = 0
                 'SBT only allows to read 32768 records at a time
-                If totalDateReading > 37268 Then
-                    numDataRequesteded = 32768
+                If recordsLeft > 37268 Then
+                    recordsRequested = 32768
                 Else
-                    numDataRequesteded = totalDateReading
+                    recordsRequested = recordsLeft
                 End If
                 ' The count goes out as four uppercase hex digits, e.g. 1000 becomes "03E8".
-                strCmds = numDataRequesteded.ToString("X4")
+                strCmds = recordsRequested.ToString("X4")
 
                 cmds = System.Text.Encoding.ASCII.GetBytes("#FFRRE2" + strCmds + vbCr)
                 mHwConfig.CurrentChannel.ReceiveTimeout = 1000
-                Dim bytesToRead As Integer = numDataRequesteded * __RecSize
+                Dim bytesToRead As Integer = recordsRequested * __RecSize
                 Dim tryAgain = True
                 Dim readCount As Integer = 0
                 Dim byteRead As Integer = 0
@@ -103,7 +103,7 @@ Partial Public Class MainForm
                 If DirectCast(mHwConfig.CurrentChannel, bcChannelUSB).COMPort.BytesToRead > 0 Then
                     DirectCast(mHwConfig.CurrentChannel, bcChannelUSB).COMPort.ReadExisting()
                 End If
-                ' The reply is raw binary of numDataRequesteded * __RecSize bytes, so it is written and
+                ' The reply is raw binary of recordsRequested * __RecSize bytes, so it is written and
                 ' read directly on the serial port.
                 DirectCast(mHwConfig.CurrentChannel, bcChannelUSB).COMPort.Write(cmds, 0, cmds.Length)
                 ReDim cmds(bytesToRead)
@@ -131,7 +131,7 @@ Partial Public Class MainForm
 
                 ' Walks the batch one record at a time. iCount is the byte offset of the next
                 ' record in cmds.
-                While numDataRequesteded > 0
+                While recordsRequested > 0
                     Dim year As UShort = 0
                     Dim mon, day, hour, min, sec As Byte
                     Dim leap As Byte
@@ -165,7 +165,7 @@ Partial Public Class MainForm
                         End If
                     Next
 
-                    DayTotalField(1) += CmpIn(mon - 1)
+                    DayTotalField(1) += daysBeforeMonth(mon - 1)
 
 
                     If (mon >= 3) Then
@@ -554,8 +554,8 @@ Partial Public Class MainForm
                     DateTimeField(1) = DateTimeField(2)
                     Array.Copy(DataReading(1), 0, DataReading(0), 0, 31)
                     Array.Copy(DataReading(2), 0, DataReading(1), 0, 31)
-                    totalDateReading -= 1
-                    numDataRequesteded = numDataRequesteded - 1
+                    recordsLeft -= 1
+                    recordsRequested = recordsRequested - 1
                     current += 1
 
                     ' Leaves both loops once all total records are handled, even partway through a
