@@ -15,7 +15,6 @@ Partial Public Class MainForm
             ' Network Info
             CType(BscNetworkInfo.DataSource, bcNetworkInfo).Remote_Host = txtHostName.Text
             CType(BscNetworkInfo.DataSource, bcNetworkInfo).Remote_Port = Convert.ToUInt16(numPort.Value)
-            tmpStr = ""
             ' "/" becomes a Char here, and all leading and trailing slashes are removed, for
             ' example "/log/data/" becomes "log/data". A path of only slashes becomes empty.
             tmpStr = txtPath.Text.TrimStart("/")
@@ -95,8 +94,6 @@ Partial Public Class MainForm
         CType(BscUploadCtrl.DataSource, bcUploadCtrl).Upload_Mode = UploadMode.SelectedIndex
 
         Dim tmpVal As UInt16, bitIdx As UInt16
-        bitIdx = 0
-        tmpVal = 0
 
         'recording week day
         bitIdx = 0
@@ -231,9 +228,7 @@ Partial Public Class MainForm
     ''' default overflow checking.
     ''' </summary>
     Private Function DateTimeToSamp(ByVal Hour As Byte, ByVal Minute As Byte, ByVal Second As Byte) As UInt16
-        Dim ret As UInt16
-        ret = CType(Hour * 60 * 60 + Minute * 60 + Second, UInt16)
-        Return ret
+        Return CType(Hour * 60 * 60 + Minute * 60 + Second, UInt16)
     End Function
     ''' <summary>
     ''' Only exact, case-sensitive matches are recognised. Empty or unknown text gives 60, the same
