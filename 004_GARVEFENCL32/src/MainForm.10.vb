@@ -306,15 +306,6 @@ Partial Public Class MainForm
         Dim lByteArr As Byte()
         Dim lStrByte As String
 
-        lByteArr = BitConverter.GetBytes(CByte(CByte(numChannel.Value) - 1))
-        Array.Resize(lByteArr, 1)
-
-        lStrByte = ConvByteToAscii(lByteArr)
-
-        lByteArr = BitConverter.GetBytes(cbxGain.SelectedIndex)
-        Array.Resize(lByteArr, 1)
-        lStrByte += ConvByteToAscii(lByteArr)
-
         lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFCBAR03" + Chr(13))
 
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000

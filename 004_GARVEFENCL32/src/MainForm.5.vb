@@ -30,7 +30,6 @@ Partial Public Class MainForm
         End If
 
         'Declare variable
-        Dim xSendData(1) As Byte
         Dim xCmd As String = ""
         Dim xRes As String = ""
         Dim xQuest As String = ""
@@ -56,26 +55,20 @@ Partial Public Class MainForm
             If radNewTab.Checked = True Then
                 If chkBackup.Checked = True Then
                     xCmd = "#FFCRBK" & vbCr
-                    xSendData = Encoding.ASCII.GetBytes(xCmd)
                 Else
                     xCmd = "#FFCRCL" & vbCr
-                    xSendData = Encoding.ASCII.GetBytes(xCmd)
                 End If
             Else
                 xCmd = "#FFCRNT" & vbCr
-                xSendData = Encoding.ASCII.GetBytes(xCmd)
             End If
         ElseIf cbxCommand.Text.Contains("Edit device") Then
             If chkRemain.Checked = True Then
                 xCmd = "#FFEDUR" & vbCr
-                xSendData = Encoding.ASCII.GetBytes(xCmd)
             Else
                 xCmd = "#FFEDRM" & vbCr
-                xSendData = Encoding.ASCII.GetBytes(xCmd)
             End If
         ElseIf cbxCommand.Text.Contains("Upload data") Then
             xCmd = "#FFUPDT" & vbCr
-            xSendData = Encoding.ASCII.GetBytes(xCmd)
         End If
 
         'Send command
