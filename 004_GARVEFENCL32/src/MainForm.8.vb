@@ -13,7 +13,6 @@ Partial Public Class MainForm
         ' reading side relies on these offsets, so a width changed here must be changed there too.
         Me.Cursor = Cursors.WaitCursor
         Dim fileExport As FileStream = Nothing
-        Dim totallySave As UInt32 = 0
         Try
             svRec.Filter = "Config Files ( *.cfg )|*.cfg"
             If (svRec.ShowDialog = Windows.Forms.DialogResult.OK) Then
@@ -22,7 +21,7 @@ Partial Public Class MainForm
                 ' cleared before every record, so field bytes not filled by a value stay zero and
                 ' act as padding and string terminators.
                 Dim byteWrite() As Byte = New Byte(63) {}
-                Dim byteWrite2() As Byte = New Byte(63) {}
+                Dim byteWrite2() As Byte
 
                 ' FileMode.Create truncates an existing file of the same name. If a later step
                 ' fails, the partly written file stays on disk.
@@ -93,7 +92,6 @@ Partial Public Class MainForm
                 index += 22
 
                 'write byte to file:
-                totallySave += index
                 fileExport.Write(byteWrite, 0, index)
 
                 'write to byte
@@ -116,7 +114,6 @@ Partial Public Class MainForm
                 index += 16
 
                 'write byte to file:
-                totallySave += index
                 fileExport.Write(byteWrite, 0, index)
                 'reset
                 Array.Clear(byteWrite, 0, byteWrite.Length)
@@ -144,7 +141,6 @@ Partial Public Class MainForm
                 index += 8
 
                 'write byte to file:
-                totallySave += index
                 fileExport.Write(byteWrite, 0, index)
                 'reset
                 Array.Clear(byteWrite, 0, byteWrite.Length)
@@ -163,7 +159,6 @@ Partial Public Class MainForm
 
 
                 'write byte to file:
-                totallySave += index
                 fileExport.Write(byteWrite, 0, index)
                 'reset
                 Array.Clear(byteWrite, 0, byteWrite.Length)
@@ -179,7 +174,6 @@ Partial Public Class MainForm
                 System.Text.Encoding.ASCII.GetBytes(groupkey, 0, groupkey.Length, byteWrite, index)
                 index += 32
 
-                totallySave += index
                 fileExport.Write(byteWrite, 0, index)
                 'reset
                 Array.Clear(byteWrite, 0, byteWrite.Length)
@@ -195,7 +189,6 @@ Partial Public Class MainForm
                 System.Text.Encoding.ASCII.GetBytes(device, 0, device.Length, byteWrite, index)
                 index += 32
 
-                totallySave += index
                 fileExport.Write(byteWrite, 0, index)
                 'reset
                 Array.Clear(byteWrite, 0, byteWrite.Length)
@@ -250,7 +243,6 @@ Partial Public Class MainForm
                     index += 16
 
                     'write byte to file:
-                    totallySave += index
                     fileExport.Write(byteWrite, 0, index)
                     'reset
                     Array.Clear(byteWrite, 0, byteWrite.Length)
@@ -329,10 +321,9 @@ Partial Public Class MainForm
                     index += 4
 
                     'write byte to file:
-                    totallySave += index
                     ' Unlike the other records, this writes the full 64-byte buffer rather than
                     ' index bytes. Each analog record is therefore 64 bytes on disk: its 60 bytes
-                    ' of fields and 4 zero bytes. totallySave still adds only 60.
+                    ' of fields and 4 zero bytes.
                     fileExport.Write(byteWrite, 0, byteWrite.Length)
                     'reset
                     Array.Clear(byteWrite, 0, byteWrite.Length)
@@ -383,7 +374,6 @@ Partial Public Class MainForm
 
 
                     'write byte to file:
-                    totallySave += index
                     fileExport.Write(byteWrite, 0, index)
                     'reset
                     Array.Clear(byteWrite, 0, byteWrite.Length)
@@ -435,7 +425,6 @@ Partial Public Class MainForm
                 index += 4 + 8
 
                 'write byte to file:
-                totallySave += index
                 fileExport.Write(byteWrite, 0, index)
                 'reset
                 Array.Clear(byteWrite, 0, byteWrite.Length)
@@ -477,7 +466,6 @@ Partial Public Class MainForm
                 index += 4 + 8
 
                 'write byte to file:
-                totallySave += index
                 fileExport.Write(byteWrite, 0, index)
                 'reset
                 Array.Clear(byteWrite, 0, byteWrite.Length)
@@ -525,7 +513,6 @@ Partial Public Class MainForm
                 index += 32
 
                 'write byte to file:
-                totallySave += index
                 fileExport.Write(byteWrite, 0, index)
                 'reset
                 Array.Clear(byteWrite, 0, byteWrite.Length)
@@ -539,7 +526,6 @@ Partial Public Class MainForm
                 index += 32
 
                 'write byte to file:
-                totallySave += index
                 fileExport.Write(byteWrite, 0, index)
                 'reset
                 Array.Clear(byteWrite, 0, byteWrite.Length)
@@ -576,7 +562,6 @@ Partial Public Class MainForm
                     index += 10
 
                     'write to file:
-                    totallySave += index
                     fileExport.Write(byteWrite, 0, index)
                     'reset
                     Array.Clear(byteWrite, 0, byteWrite.Length)
