@@ -174,7 +174,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub btnCalZeSp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCalZeSp.Click
-        Dim lByteArr(0) As Byte
+        Dim lByteArr As Byte()
         Dim lStrByte As String
 
         lByteArr = BitConverter.GetBytes(CByte(CByte(numChannel.Value) - 1))

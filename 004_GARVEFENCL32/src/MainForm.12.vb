@@ -431,7 +431,7 @@ Partial Public Class MainForm
 
         Try
 
-            Dim dataSend() As Byte = New Byte(0) {}
+            Dim dataSend() As Byte
             Dim dataRcv() As Byte
             Dim rtcFmt As String
             Dim hNumber As Byte = 0  'bit 7
@@ -503,11 +503,10 @@ Partial Public Class MainForm
         Try
             ' Turns the frequency typed in txtFreq into a direction and an index 0..63, then sends
             ' them as TCAL; the device must answer TCAL>OK.
-            Dim incheck As Single = 0
             Dim inputvalue As Single = 0
             Dim outputvalue As Single = 0
             Dim tmpIndex As Byte = 0
-            Dim dataSend() As Byte = New Byte(0) {}
+            Dim dataSend() As Byte
             Dim dataRcv() As Byte
             Dim strSnd As String = ""
             Dim rtcFmt As String
@@ -531,7 +530,6 @@ Partial Public Class MainForm
             outputvalue = outputvalue * (1000000)   ' Change to ppm
 
             dataSend = New Byte(0) {}
-            dataRcv = New Byte(0) {}
             ' Slow
             If outputvalue >= 0 Then
 

@@ -436,7 +436,7 @@ Partial Public Class MainForm
         'Check record data in reader
         Try
 
-            Dim cmdBuf2 As Byte() = New Byte(1) {}
+            Dim cmdBuf2 As Byte()
             ' Commands are sent as ASCII text ended by a carriage return (Chr(13)). Each one
             ' follows the same sequence: clear the receive buffer, set the timeout, send, then
             ' read the reply.

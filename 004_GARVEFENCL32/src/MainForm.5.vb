@@ -357,7 +357,6 @@ Partial Public Class MainForm
             Me.Cursor = Cursors.WaitCursor
             svRec.Filter = "Text Files ( *.txt )|*.txt"
             If svRec.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Dim xData(64) As Byte
                 Dim xStream As StreamWriter
 
                 ' False overwrites an existing file. What is saved is the text box content, not
@@ -458,7 +457,7 @@ EndCmd:
             End If
         End If
 
-        Dim xSendData(1) As Byte
+        Dim xSendData() As Byte
         Me.Cursor = Cursors.WaitCursor
 
         'Get config vari

@@ -18,7 +18,7 @@ Partial Public Class MainForm
             Dim strAscii As String
             Dim bytSD() As Byte
 
-            Dim data(3) As Byte
+            Dim data() As Byte
             data = BitConverter.GetBytes(0)
             strAscii = ConvByteToAscii(data)
 
@@ -271,7 +271,6 @@ Partial Public Class MainForm
     ''' version 15, device name 20, analog name 12, other texts 10 bytes.
     ''' </summary>
     Private Function CreateHeaderWDA(ByVal samp As Integer, ByVal startTime As Date, ByRef bytDst() As Byte) As Integer
-        Dim bytTmp(255) As Byte
         Dim dstPos As Integer = 0
 
         System.Text.Encoding.ASCII.GetBytes("WISCO", 0, 5, bytDst, dstPos)

@@ -15,11 +15,10 @@ Partial Public Class MainForm
         Dim SaveFile As FileStream = Nothing
 
         Dim dataBuf(511) As Byte
-        Dim resps(255) As Byte
         Dim strCmds As String
         Dim cmds() As Byte
 
-        Dim tmpHex(3) As Byte
+        Dim tmpHex() As Byte
 
         Dim TotalByte As Integer = 0
 
@@ -804,7 +803,6 @@ RESTORE_TIME:
                 Me.Cursor = Cursors.WaitCursor
                 svRec.Filter = "Text Files ( *.txt )|*.txt"
                 If (svRec.ShowDialog() = Windows.Forms.DialogResult.OK) Then
-                    Dim filebuf(64) As Byte
                     Dim sw As StreamWriter
                     ' False overwrites an existing file instead of appending.
                     sw = My.Computer.FileSystem.OpenTextFileWriter(svRec.FileName, False)
