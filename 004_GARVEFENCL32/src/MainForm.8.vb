@@ -72,7 +72,7 @@ Partial Public Class MainForm
                 index += 6
 
                 'Compile version  NOTE: must modify this number according to key layout
-                Dim data2() As Byte = BitConverter.GetBytes(CInt(1511))
+                Dim data2() As Byte = BitConverter.GetBytes(1511)
                 ' BitConverter gives the 4-byte little-endian form of the Int32, and only the low
                 ' 2 bytes are kept. For example, 1511 = &H05E7 is stored as E7 05.
                 Array.ConstrainedCopy(data2, 0, byteWrite, index, 2)
