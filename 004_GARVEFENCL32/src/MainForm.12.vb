@@ -367,7 +367,7 @@ Partial Public Class MainForm
 
             Dim dataSend() As Byte = New Byte(0) {}
             Dim dataRcv() As Byte
-            Dim rtcFmt As String
+            Dim reply As String
 
             ' The button text is the only state: "Run" sends #FFTGEN01 and "Stop" sends #FFTGEN00.
             If btnGenClk.Text.Contains("Run") = True Then
@@ -384,9 +384,9 @@ Partial Public Class MainForm
 
             dataRcv = mHwConfig.CurrentChannel.GetByteData
 
-            rtcFmt = Encoding.ASCII.GetString(dataRcv)
+            reply = Encoding.ASCII.GetString(dataRcv)
 
-            If rtcFmt.Contains("TGEN>OK") = True Then
+            If reply.Contains("TGEN>OK") = True Then
 
                 ' The text and the calibration controls change only on TGEN>OK, so they follow the
                 ' last acknowledged state. txtFreq, Calibrate and Save are enabled only while the
@@ -433,8 +433,8 @@ Partial Public Class MainForm
 
             Dim dataSend() As Byte
             Dim dataRcv() As Byte
-            Dim rtcFmt As String
-            Dim hNumber As Byte = 0  'bit 7
+            Dim reply As String
+            Dim signByte As Byte = 0  'bit 7
             Dim calRtcVal As Byte = 0
             Dim calRtc As SByte = 0
 
@@ -453,22 +453,22 @@ Partial Public Class MainForm
 
             dataRcv = mHwConfig.CurrentChannel.GetByteData
 
-            rtcFmt = Encoding.ASCII.GetString(dataRcv)
+            reply = Encoding.ASCII.GetString(dataRcv)
             'Check TREA>0XXX
-            If rtcFmt.Contains("TREA>0") = True Then
+            If reply.Contains("TREA>0") = True Then
 
                 ' Offsets 5 and 7 hold only when the reply starts with "TREA>". Characters 5-6 are
                 ' a hex sign byte and 7-8 a hex magnitude: "TREA>0105" reads as -5 and "TREA>003F"
                 ' as 63.
-                hNumber = Convert.ToByte(rtcFmt.Substring(5, 2), 16)
-                calRtcVal = Convert.ToByte(rtcFmt.Substring(7, 2), 16)
+                signByte = Convert.ToByte(reply.Substring(5, 2), 16)
+                calRtcVal = Convert.ToByte(reply.Substring(7, 2), 16)
                 ' The mask keeps the magnitude within 0..63, the same range the Calibrate button
                 ' sends.
                 calRtcVal = calRtcVal And &H3F
                 ' A sign byte other than 0 or 1 leaves calRtc at 0.
-                If hNumber = 0 Then
+                If signByte = 0 Then
                     calRtc = calRtcVal     ' plus value
-                ElseIf hNumber = 1 Then
+                ElseIf signByte = 1 Then
                     calRtc = calRtcVal * -1 ' negative value
                 End If
 
@@ -509,7 +509,7 @@ Partial Public Class MainForm
             Dim dataSend() As Byte
             Dim dataRcv() As Byte
             Dim strSnd As String = ""
-            Dim rtcFmt As String
+            Dim reply As String
 
             ' Non-numeric text is rejected here, before the Single conversion below.
             If Not IsNumeric(txtFreq.Text) Then
@@ -575,9 +575,9 @@ Partial Public Class MainForm
 
             dataRcv = mHwConfig.CurrentChannel.GetByteData
 
-            rtcFmt = Encoding.ASCII.GetString(dataRcv)
+            reply = Encoding.ASCII.GetString(dataRcv)
 
-            If rtcFmt.Contains("TCAL>OK") = False Then
+            If reply.Contains("TCAL>OK") = False Then
                 Throw New Exception("Send command fail")
             End If
 
