@@ -696,7 +696,7 @@ Partial Public Class MainForm
         ' and recStopTime must hold at least numTotalRec entries.
         Dim fnt As New Font("Microsoft Sans Sarif", 8, FontStyle.Regular)
         Dim brs As Brush() = New Brush() {Brushes.LightGray, Brushes.Tan, Brushes.Wheat, Brushes.Gold, Brushes.LimeGreen, Brushes.DodgerBlue}
-        Dim bThisisLast As Boolean = False
+        Dim shiftToNextDay As Boolean = False
         ' These values are replaced inside the loop for every interval. They matter only when
         ' recStartTime is Nothing, and then nothing is painted.
         Dim stHr As Integer = tmRecStart1.Value.Hour + 1
@@ -720,14 +720,14 @@ Partial Public Class MainForm
                 stSec = (stHr * 3600) + (stMin * 60)
                 endSec = (endHr * 3600) + (endMin * 60)
 
-                ' Once bThisisLast is True it stays True for the rest of the loop, so every later
+                ' Once shiftToNextDay is True it stays True for the rest of the loop, so every later
                 ' interval is drawn in the next day's column.
-                If bThisisLast = False Then
+                If shiftToNextDay = False Then
                     If k > 0 Then
                         ' A start earlier than the previous stop puts this interval on the
                         ' following day, e.g. a previous stop of 23:00 and a start of 01:00.
                         If ((recStopTime(k - 1).Value.Hour * 3600) + (recStopTime(k - 1).Value.Minute * 60)) > stSec Then
-                            bThisisLast = True
+                            shiftToNextDay = True
                         End If
                     End If
                 End If
@@ -774,7 +774,7 @@ Partial Public Class MainForm
                         If chkRecWeeks(x - 1).Checked = True Then
                             ' Shifted intervals go one column to the right, and column 7 wraps to
                             ' column 1 at pixel 41.
-                            If bThisisLast = True Then 'last interval
+                            If shiftToNextDay = True Then 'last interval
                                 If x = 7 Then
                                     g.FillRectangle(brs(k), New Rectangle(41, y, 39, TotalHourYAxis))
                                     If TotalHourYAxis > 0 Then
@@ -822,7 +822,7 @@ Partial Public Class MainForm
                 ' This is set after drawing, so the interval that crosses midnight stays on its
                 ' own day and only the ones after it move.
                 If stSec > endSec Then
-                    bThisisLast = True
+                    shiftToNextDay = True
                 End If
             Next
         End If
