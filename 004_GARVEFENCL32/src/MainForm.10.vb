@@ -586,7 +586,7 @@ Partial Public Class MainForm
             Return
         End If
 
-        Dim lbModemSetup As Boolean = False
+        Dim modemSetupDone As Boolean = False
 
         ' Step 0 keeps i at 0, so the loop runs until a read fails or a message contains "END OF".
         ' Both exits re-enable the controls disabled above.
@@ -599,7 +599,7 @@ Partial Public Class MainForm
                 ' The flag stays True once any message reports completion, even if later messages
                 ' report errors.
                 If lStrResp.Contains("SET UP MODEM COMPLETELY") Then
-                    lbModemSetup = True
+                    modemSetupDone = True
 
                 End If
 
@@ -623,7 +623,7 @@ Partial Public Class MainForm
 
         lstrMessage = ""
 
-        If lbModemSetup Then
+        If modemSetupDone Then
             lstrMessage = "Set up modem completely. "
         Else
             lstrMessage = "Set up modem fail. "
