@@ -659,33 +659,33 @@ Partial Public Class MainForm
             If numTotalRec.Value >= 2 Then
 
 
-                Dim lIntTemp1 As Integer = 0
-                Dim lIntTemp2 As Integer = 0
-                Dim lIntTemp3 As Integer = 0
+                Dim start1Sec As Integer = 0
+                Dim prevStopOffset As Integer = 0
+                Dim startOffset As Integer = 0
                 ' Times become seconds since midnight, with seconds ignored. Stop1 and start2 are
                 ' then measured as offsets forward from start1, wrapping past midnight. Example:
                 ' start1 22:00 = 79200, stop1 02:00 = 7200, giving (86400 - 79200) + 7200 = 14400.
                 ' Start2 01:00 gives 10800 < 14400, so it is rejected. Start2 02:00 gives 14400
                 ' and is accepted.
-                lIntTemp1 = ((tmRecStart1.Value.Hour * 3600) + (tmRecStart1.Value.Minute * 60))
-                lIntTemp2 = ((tmRecStop1.Value.Hour * 3600) + (tmRecStop1.Value.Minute * 60))
+                start1Sec = ((tmRecStart1.Value.Hour * 3600) + (tmRecStart1.Value.Minute * 60))
+                prevStopOffset = ((tmRecStop1.Value.Hour * 3600) + (tmRecStop1.Value.Minute * 60))
                 ' Strict > means a time equal to start1 counts as a full day (86400) later, not as
                 ' offset 0.
-                If lIntTemp2 > lIntTemp1 Then
-                    lIntTemp2 = lIntTemp2 - lIntTemp1
+                If prevStopOffset > start1Sec Then
+                    prevStopOffset = prevStopOffset - start1Sec
                 Else
-                    lIntTemp2 = ((24 * 3600) - lIntTemp1) + lIntTemp2
+                    prevStopOffset = ((24 * 3600) - start1Sec) + prevStopOffset
                 End If
 
-                lIntTemp3 = ((tmRecStart2.Value.Hour * 3600) + (tmRecStart2.Value.Minute * 60))
-                If lIntTemp3 > lIntTemp1 Then
-                    lIntTemp3 = lIntTemp3 - lIntTemp1
+                startOffset = ((tmRecStart2.Value.Hour * 3600) + (tmRecStart2.Value.Minute * 60))
+                If startOffset > start1Sec Then
+                    startOffset = startOffset - start1Sec
                 Else
-                    lIntTemp3 = ((24 * 3600) - lIntTemp1) + lIntTemp3
+                    startOffset = ((24 * 3600) - start1Sec) + startOffset
                 End If
                 ' Start2 may equal stop1; only a start that falls before stop1 within the day
                 ' anchored at start1 is rejected.
-                If lIntTemp3 < lIntTemp2 Then
+                If startOffset < prevStopOffset Then
                     MessageBox.Show("Please arrange time respectively on one day", "Utility")
 
                     ' The rejected start is snapped to stop1's hour and minute on today's date,
@@ -715,24 +715,24 @@ Partial Public Class MainForm
             If numTotalRec.Value >= 3 Then
 
 
-                Dim lIntTemp1 As Integer = 0
-                Dim lIntTemp2 As Integer = 0
-                Dim lIntTemp3 As Integer = 0
-                lIntTemp1 = ((tmRecStart1.Value.Hour * 3600) + (tmRecStart1.Value.Minute * 60))
-                lIntTemp2 = ((tmRecStop2.Value.Hour * 3600) + (tmRecStop2.Value.Minute * 60))
-                If lIntTemp2 > lIntTemp1 Then
-                    lIntTemp2 = lIntTemp2 - lIntTemp1
+                Dim start1Sec As Integer = 0
+                Dim prevStopOffset As Integer = 0
+                Dim startOffset As Integer = 0
+                start1Sec = ((tmRecStart1.Value.Hour * 3600) + (tmRecStart1.Value.Minute * 60))
+                prevStopOffset = ((tmRecStop2.Value.Hour * 3600) + (tmRecStop2.Value.Minute * 60))
+                If prevStopOffset > start1Sec Then
+                    prevStopOffset = prevStopOffset - start1Sec
                 Else
-                    lIntTemp2 = ((24 * 3600) - lIntTemp1) + lIntTemp2
+                    prevStopOffset = ((24 * 3600) - start1Sec) + prevStopOffset
                 End If
 
-                lIntTemp3 = ((tmRecStart3.Value.Hour * 3600) + (tmRecStart3.Value.Minute * 60))
-                If lIntTemp3 > lIntTemp1 Then
-                    lIntTemp3 = lIntTemp3 - lIntTemp1
+                startOffset = ((tmRecStart3.Value.Hour * 3600) + (tmRecStart3.Value.Minute * 60))
+                If startOffset > start1Sec Then
+                    startOffset = startOffset - start1Sec
                 Else
-                    lIntTemp3 = ((24 * 3600) - lIntTemp1) + lIntTemp3
+                    startOffset = ((24 * 3600) - start1Sec) + startOffset
                 End If
-                If lIntTemp3 < lIntTemp2 Then
+                If startOffset < prevStopOffset Then
                     MessageBox.Show("Please arrange time respectively on one day", "Utility")
 
                     tmRecStart3.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStop2.Value.Hour, tmRecStop2.Value.Minute, 0)
@@ -756,24 +756,24 @@ Partial Public Class MainForm
             If numTotalRec.Value >= 4 Then
 
 
-                Dim lIntTemp1 As Integer = 0
-                Dim lIntTemp2 As Integer = 0
-                Dim lIntTemp3 As Integer = 0
-                lIntTemp1 = ((tmRecStart1.Value.Hour * 3600) + (tmRecStart1.Value.Minute * 60))
-                lIntTemp2 = ((tmRecStop3.Value.Hour * 3600) + (tmRecStop3.Value.Minute * 60))
-                If lIntTemp2 > lIntTemp1 Then
-                    lIntTemp2 = lIntTemp2 - lIntTemp1
+                Dim start1Sec As Integer = 0
+                Dim prevStopOffset As Integer = 0
+                Dim startOffset As Integer = 0
+                start1Sec = ((tmRecStart1.Value.Hour * 3600) + (tmRecStart1.Value.Minute * 60))
+                prevStopOffset = ((tmRecStop3.Value.Hour * 3600) + (tmRecStop3.Value.Minute * 60))
+                If prevStopOffset > start1Sec Then
+                    prevStopOffset = prevStopOffset - start1Sec
                 Else
-                    lIntTemp2 = ((24 * 3600) - lIntTemp1) + lIntTemp2
+                    prevStopOffset = ((24 * 3600) - start1Sec) + prevStopOffset
                 End If
 
-                lIntTemp3 = ((tmRecStart4.Value.Hour * 3600) + (tmRecStart4.Value.Minute * 60))
-                If lIntTemp3 > lIntTemp1 Then
-                    lIntTemp3 = lIntTemp3 - lIntTemp1
+                startOffset = ((tmRecStart4.Value.Hour * 3600) + (tmRecStart4.Value.Minute * 60))
+                If startOffset > start1Sec Then
+                    startOffset = startOffset - start1Sec
                 Else
-                    lIntTemp3 = ((24 * 3600) - lIntTemp1) + lIntTemp3
+                    startOffset = ((24 * 3600) - start1Sec) + startOffset
                 End If
-                If lIntTemp3 < lIntTemp2 Then
+                If startOffset < prevStopOffset Then
                     MessageBox.Show("Please arrange time respectively on one day", "Utility")
 
                     tmRecStart4.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmRecStop3.Value.Hour, tmRecStop3.Value.Minute, 0)
