@@ -117,8 +117,8 @@ Partial Public Class MainForm
         Dim set_type As Byte = 0
         Dim ch As Byte = 0
         Dim val As UInt16 = 0
-        Dim gain As Single = 0.0F
-        Dim offset As Single = 0.0F
+        Dim maxValue As Single = 0.0F
+        Dim minValue As Single = 0.0F
         Dim strAiUnit As String = ""
         ch = Convert.ToByte(numChannel.Value - 1)
 
@@ -177,31 +177,30 @@ Partial Public Class MainForm
 
         'write max and min
         val = CType(&H8200 + ch * 64 + 32, UInt16)
-        ' The ranges are fixed per type: current 4 to 20, voltage 0 to 5, pressure 0 to 10. Gain
-        ' carries the maximum and offset the minimum.
+        ' The ranges are fixed per type: current 4 to 20, voltage 0 to 5, pressure 0 to 10.
         If cbxAiType.SelectedIndex = 0 Then
-            offset = 4.0
-            gain = 20.0
+            minValue = 4.0
+            maxValue = 20.0
         ElseIf cbxAiType.SelectedIndex = 1 Then
-            offset = 0
-            gain = 5.0
+            minValue = 0
+            maxValue = 5.0
         ElseIf cbxAiType.SelectedIndex = 2 Then
-            offset = 0
-            gain = 10
+            minValue = 0
+            maxValue = 10
         End If
         ' The payload is four 4-byte Singles in the order max input, min input, max output, min
         ' output. Input and output ranges are therefore always written equal, matching the four
         ' properties set below.
-        cmdData = BitConverter.GetBytes(gain)
+        cmdData = BitConverter.GetBytes(maxValue)
         TxData = ConvByteToAscii(cmdData)
 
-        cmdData = BitConverter.GetBytes(offset)
+        cmdData = BitConverter.GetBytes(minValue)
         TxData = TxData + ConvByteToAscii(cmdData)
 
-        cmdData = BitConverter.GetBytes(gain)
+        cmdData = BitConverter.GetBytes(maxValue)
         TxData = TxData + ConvByteToAscii(cmdData)
 
-        cmdData = BitConverter.GetBytes(offset)
+        cmdData = BitConverter.GetBytes(minValue)
         TxData = TxData + ConvByteToAscii(cmdData)
 
         cmdData = mProtocol.EncodeWREG(255, val, TxData)
@@ -213,10 +212,10 @@ Partial Public Class MainForm
         cmdData = mHwConfig.CurrentChannel.GetByteData
         TxData = System.Text.Encoding.ASCII.GetString(cmdData)
         If TxData.Contains("REG>OK") Then
-            DirectCast(bdAnalogs(ch).DataSource, bcAnalogInfo).Maximum_Input = gain
-            DirectCast(bdAnalogs(ch).DataSource, bcAnalogInfo).Minimum_Input = offset
-            DirectCast(bdAnalogs(ch).DataSource, bcAnalogInfo).Maximum_Output = gain
-            DirectCast(bdAnalogs(ch).DataSource, bcAnalogInfo).Minimum_Output = offset
+            DirectCast(bdAnalogs(ch).DataSource, bcAnalogInfo).Maximum_Input = maxValue
+            DirectCast(bdAnalogs(ch).DataSource, bcAnalogInfo).Minimum_Input = minValue
+            DirectCast(bdAnalogs(ch).DataSource, bcAnalogInfo).Maximum_Output = maxValue
+            DirectCast(bdAnalogs(ch).DataSource, bcAnalogInfo).Minimum_Output = minValue
             tlsLabel.Text = "Write AI Max-Min completely"
             tmrShowSt.Enabled = True
         End If
