@@ -181,19 +181,19 @@ Public Class RTCForm
             Array.ConstrainedCopy(bTemp, 0, bBytes, index, 1)
             index += 1
 
-            Dim strVer As String = ConvByteToAscii(bBytes)
+            Dim rtcText As String = ConvByteToAscii(bBytes)
 
-            buf = System.Text.Encoding.ASCII.GetBytes("#FFWRTC" & strVer & vbCr)
+            buf = System.Text.Encoding.ASCII.GetBytes("#FFWRTC" & rtcText & vbCr)
 
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If mHwConfig.CurrentChannel.SendMessage(buf) = False Then
                 Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
             End If
             buf = mHwConfig.CurrentChannel.GetByteData()
-            strVer = System.Text.Encoding.ASCII.GetString(buf)
+            rtcText = System.Text.Encoding.ASCII.GetString(buf)
             ' Only a reply containing "WRTC>ERROR" counts as failure; any other reply, even an
             ' empty one, is reported as success.
-            If strVer.Contains("WRTC>ERROR") Then
+            If rtcText.Contains("WRTC>ERROR") Then
                 Throw New Exception("Write current time to module fail")
             Else
                 tlsLabel.Text = "Write RTC completely"
@@ -262,17 +262,17 @@ Public Class RTCForm
             Array.ConstrainedCopy(bTemp, 0, bBytes, index, 1)
             index += 1
 
-            Dim strVer As String = ConvByteToAscii(bBytes)
+            Dim rtcText As String = ConvByteToAscii(bBytes)
 
-            buf = System.Text.Encoding.ASCII.GetBytes("#FFWRTC" & strVer & vbCr)
+            buf = System.Text.Encoding.ASCII.GetBytes("#FFWRTC" & rtcText & vbCr)
 
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If mHwConfig.CurrentChannel.SendMessage(buf) = False Then
                 Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
             End If
             buf = mHwConfig.CurrentChannel.GetByteData()
-            strVer = System.Text.Encoding.ASCII.GetString(buf)
-            If strVer.Contains("WRTC>ERROR") Then
+            rtcText = System.Text.Encoding.ASCII.GetString(buf)
+            If rtcText.Contains("WRTC>ERROR") Then
                 Throw New Exception("Write current time to module fail")
             Else
                 tlsLabel.Text = "Write RTC completely"
