@@ -74,7 +74,7 @@ Partial Public Class MainForm
         Dim val As UInt16 = 1
         Dim dataType As Byte = 0
 
-        For ch = 0 To 3
+        For ch = 0 To __AI_NUM - 1
             ' Each channel owns a 64-register block starting at 512, and offset 29 holds its type.
             ' For example, ch 2 gives 512 + 128 + 29 = 669, so the four reads hit 541, 605, 669
             ' and 733.

@@ -273,7 +273,7 @@ Partial Public Class MainForm
     txtDeviceName.Text = CType(BscNetworkInfo.DataSource, bcNetworkInfo).Device_Name
 
     ' Two digital channels; the bound arrays set in InitData must hold at least two entries.
-    For i As Integer = 0 To 1
+    For i As Integer = 0 To __DI_NUM - 1
       txtDiNames(i).Text = CType(bdDiInfos(i).DataSource, bcDigitalInfo).Name
       txtDiUnits(i).Text = CType(bdDiInfos(i).DataSource, bcDigitalInfo).Unit
       numDiPoints(i).Value = CType(bdDiInfos(i).DataSource, bcDigitalInfo).Point
@@ -297,7 +297,7 @@ Partial Public Class MainForm
     Next
 
     ' Four analog channels, matching the four Analog_Info rows loaded in the setter.
-    For i As Integer = 0 To 3
+    For i As Integer = 0 To __AI_NUM - 1
       chkAiCtrls(i).Checked = CType(bdAnalogs(i).DataSource, bcAnalogInfo).Control
       txtAiNames(i).Text = CType(bdAnalogs(i).DataSource, bcAnalogInfo).Name
       txtAiUnits(i).Text = CType(bdAnalogs(i).DataSource, bcAnalogInfo).Unit

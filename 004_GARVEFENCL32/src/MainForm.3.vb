@@ -29,7 +29,7 @@ Partial Public Class MainForm
         End If
 
         ' bind table 'Di-Info'
-        For i As Integer = 0 To 1
+        For i As Integer = 0 To __DI_NUM - 1
             CType(bdDiInfos(i).DataSource, bcDigitalInfo).Name = txtDiNames(i).Text
             CType(bdDiInfos(i).DataSource, bcDigitalInfo).Unit = txtDiUnits(i).Text
             CType(bdDiInfos(i).DataSource, bcDigitalInfo).Point = Convert.ToInt16(numDiPoints(i).Value)
@@ -53,7 +53,7 @@ Partial Public Class MainForm
 
 
         ' bind table 'Ai-Info'
-        For i As Integer = 0 To 3
+        For i As Integer = 0 To __AI_NUM - 1
             CType(bdAnalogs(i).DataSource, bcAnalogInfo).Control = 0
             If chkAiCtrls(i).Checked Then
                 CType(bdAnalogs(i).DataSource, bcAnalogInfo).Control = 1

@@ -522,7 +522,7 @@ EndCmd:
             xPos = xPos + 4
             ' Indexes 0 and 1 must exist in bdTagInfo, TotalValTxt and DiPoint. data_type 0 reads
             ' a UInt32, 1 a Single, and any other value a Double.
-            For i = 0 To 1 Step 1
+            For i = 0 To __TOTAL_NUM - 1 Step 1
                 If CType(bdTagInfo(i).DataSource, bcTagInfo).data_type = 0 Then
                     Dim xDI As UInt32 = 0
                     xDI = BitConverter.ToUInt32(xByteData, xPos)

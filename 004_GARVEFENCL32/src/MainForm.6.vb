@@ -46,12 +46,12 @@ Partial Public Class MainForm
             Dim strHead As String = "DATE,TIME"
             Dim count As Integer
 
-            For count = 0 To 3
+            For count = 0 To __AI_NUM - 1
                 If chkAiCtrls(count).Checked = True Then
                     strHead += "," + txtAiNames(count).Text
                 End If
             Next
-            For count = 0 To 1
+            For count = 0 To __DI_NUM - 1
                 If chkDiCtrls(count).Checked = True Then
                     strHead += "," + txtDiNames(count).Text
                 End If
@@ -159,7 +159,7 @@ Partial Public Class MainForm
                     ' Every record holds all four analog and both digital values, 4 bytes each,
                     ' whether checked or not. The offset moves for each slot so later fields stay
                     ' aligned: analog at 7 to 22, digital at 23 to 30, tags from 31.
-                    For count = 0 To 3
+                    For count = 0 To __AI_NUM - 1
                         If chkAiCtrls(count).Checked = True Then
                             sVal = BitConverter.ToSingle(bytSD, tptr)
                             ' Format_Point is indexed by the points value, so it needs an entry
@@ -169,7 +169,7 @@ Partial Public Class MainForm
                         tptr += 4
                     Next
 
-                    For count = 0 To 1
+                    For count = 0 To __DI_NUM - 1
                         If chkDiCtrls(count).Checked = True Then
                             sVal = BitConverter.ToSingle(bytSD, tptr)
                             CSV += "," + sVal.ToString(Format_Point(numDiPoints(count).Value))
@@ -189,7 +189,7 @@ Partial Public Class MainForm
                             ' Tags 0 and 1 have a width set by data_type: 0 is a UInt32, 1 a
                             ' Single, 2 an 8-byte Double. Any other type adds no column and moves
                             ' no offset. Tags 2 and 3 are always 4-byte Singles.
-                            If count >= 0 And count < 2 Then
+                            If count >= 0 And count < __TOTAL_NUM Then
                                 iPoint = numDiPoints(count).Value
                                 Select Case CType(bdTagInfo(count).DataSource, bcTagInfo).data_type
                                     Case 0
@@ -221,7 +221,7 @@ Partial Public Class MainForm
                         Else
                             ' A disabled tag still occupies its bytes in the record, so skip it by
                             ' the same widths as above.
-                            If count >= 0 And count < 2 Then
+                            If count >= 0 And count < __TOTAL_NUM Then
                                 Select Case CType(bdTagInfo(count).DataSource, bcTagInfo).data_type
                                     Case 0
                                         tptr += 4
@@ -311,12 +311,12 @@ Partial Public Class MainForm
         Dim Count_ As Integer
 
         ' The channel count covers checked analog and digital inputs; tags are not counted.
-        For Count_ = 0 To 3
+        For Count_ = 0 To __AI_NUM - 1
             If chkAiCtrls(Count_).Checked = True Then
                 anCnt += 1
             End If
         Next
-        For Count_ = 0 To 1
+        For Count_ = 0 To __DI_NUM - 1
             If chkDiCtrls(Count_).Checked = True Then
                 anCnt += 1
             End If
@@ -326,14 +326,14 @@ Partial Public Class MainForm
 
         ' Example: two analog inputs and one counter give 26 + 48 + 22 = 96.
         recLen = 26
-        For Count_ = 0 To 3
+        For Count_ = 0 To __AI_NUM - 1
             If chkAiCtrls(Count_).Checked = True Then
                 bytDst(dstPos) = 7
                 recLen += 24 '20 + 4 (value size)
                 dstPos += 1
             End If
         Next
-        For Count_ = 0 To 1
+        For Count_ = 0 To __DI_NUM - 1
             If chkDiCtrls(Count_).Checked = True Then
                 If radDiCounters(Count_).Checked = True Then
                     bytDst(dstPos) = 7
@@ -364,7 +364,7 @@ Partial Public Class MainForm
 
         ' Descriptor sizes here (24 bytes analog, 31 status, 22 counter) equal the per-channel
         ' amounts added to recLen above; change both together.
-        For Count_ = 0 To 3
+        For Count_ = 0 To __AI_NUM - 1
             If chkAiCtrls(Count_).Checked = True Then
                 bytDst(dstPos) = 1
                 dstPos += 1
@@ -380,7 +380,7 @@ Partial Public Class MainForm
             End If
         Next
 
-        For Count_ = 0 To 1
+        For Count_ = 0 To __DI_NUM - 1
             If chkDiCtrls(Count_).Checked = True Then
                 If radDiStatuses(Count_).Checked = True Then
                     bytDst(dstPos) = 2
@@ -427,7 +427,7 @@ Partial Public Class MainForm
 
         'pass the Timestamp
         'Analog Inputs
-        For compt = 0 To 3
+        For compt = 0 To __AI_NUM - 1
             If chkAiCtrls(compt).Checked = True Then
                 Array.ConstrainedCopy(vByte, srcPos, bytDst, dstPos, 4)
                 dstPos += 4
@@ -438,7 +438,7 @@ Partial Public Class MainForm
         'Digital Inputs
         statusBit = 0
 
-        For compt = 0 To 1
+        For compt = 0 To __DI_NUM - 1
             If chkDiCtrls(compt).Checked = True Then
                 If radDiCounters(compt).Checked = True Then
                     Array.ConstrainedCopy(vByte, srcPos, bytDst, dstPos, 4)

@@ -195,7 +195,7 @@ Partial Public Class MainForm
 
                 index = 0
                 'write digital
-                For i = 0 To 1
+                For i = 0 To __DI_NUM - 1
 
                     'write
                     Dim dname As String = CType(bdDiInfos(i).DataSource, bcDigitalInfo).Name
@@ -252,7 +252,7 @@ Partial Public Class MainForm
 
                 index = 0
                 'write analog
-                For i = 0 To 3
+                For i = 0 To __AI_NUM - 1
 
                     'write
                     Dim aname As String = CType(bdAnalogs(i).DataSource, bcAnalogInfo).Name
@@ -338,7 +338,7 @@ Partial Public Class MainForm
 
 
                 'AI 20 mA common values
-                For i = 0 To 3
+                For i = 0 To __AI_NUM - 1
                     Dim ai0_100mV() As Byte = BitConverter.GetBytes(CType(bdAiCals(i).DataSource, bcCalibrateInfo).Zero_0_100_mV)
                     Array.ConstrainedCopy(ai0_100mV, 0, byteWrite, index, 4)
                     index += 4
