@@ -657,7 +657,7 @@ Partial Public Class MainForm
                     If x = 0 Then
                         g.DrawRectangle(Pens.Black, x * XWIDTH, y * YHEIGH, XWIDTH, YHEIGH)
                         If y > 0 Then
-                            If y > YHEIGH Then
+                            If y > 12 Then
                                 g.FillRectangle(Brushes.LightCoral, fillRec)
                             Else
                                 g.FillRectangle(Brushes.SpringGreen, fillRec)

@@ -157,7 +157,7 @@ Partial Public Class MainForm
         End If
         ' The unit field is a fixed 12 bytes padded with NUL. For example, "mA" goes out as 2
         ' letters plus 10 zero bytes.
-        TxData = strAiUnit.PadRight(YHEIGH, Chr(0))
+        TxData = strAiUnit.PadRight(12, Chr(0))
         cmdData = System.Text.Encoding.ASCII.GetBytes(TxData)
 
         TxData = ConvByteToAscii(cmdData)

@@ -370,7 +370,7 @@ Partial Public Class MainForm
                 dstPos += 1
                 strTmp = txtAiNames(Count_).Text
                 System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, bytDst, dstPos)
-                dstPos += YHEIGH
+                dstPos += 12
                 strTmp = txtAiUnits(Count_).Text
                 System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, bytDst, dstPos)
                 dstPos += 10

@@ -39,9 +39,9 @@ Partial Public Class MainForm
                 xIndex = 0
                 ' Fixed-width fields are decoded whole, padding bytes included; the round trip
                 ' through the registers at the end trims them as a read from the module does.
-                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, YHEIGH)
+                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 12)
                 ivs.Model_Name = xStr
-                xIndex += YHEIGH
+                xIndex += 12
                 'FW version
                 xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 8)
                 ivs.FW_Version = xStr
@@ -57,7 +57,7 @@ Partial Public Class MainForm
                 ' decoded, so the module name starts at offset 42 (12 + 8 + 6 + 16).
                 xIndex += 16
                 'Module Name
-                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, YHEIGH)
+                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 12)
                 ivs.Module_Name = xStr
                 ' The 12-byte module name is followed by 10 bytes of padding, which brings the
                 ' block to 64 (42 + 22).
@@ -140,9 +140,9 @@ Partial Public Class MainForm
                     idinf.Name = xStr
                     xIndex += 16
                     'Unit
-                    xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, YHEIGH)
+                    xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 12)
                     idinf.Unit = xStr
-                    xIndex += YHEIGH
+                    xIndex += 12
                     'Point
                     idinf.Point = xBuffer(28)
                     idinf.Type = xBuffer(29)
@@ -154,11 +154,11 @@ Partial Public Class MainForm
                     idinf.Multiply = BitConverter.ToSingle(xBuffer, xIndex)
                     'Message_ON
                     xIndex += 4
-                    xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, YHEIGH)
+                    xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 12)
                     idinf.Message_On = xStr
-                    xIndex += YHEIGH
+                    xIndex += 12
                     'Message_OFF
-                    xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, YHEIGH)
+                    xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 12)
                     idinf.Message_Off = xStr
                     ' This advances past 12 bytes of message and 4 of padding, landing at 64.
                     xIndex += 16
@@ -174,9 +174,9 @@ Partial Public Class MainForm
                     iaif.Name = xStr
                     xIndex += 16
                     'Unit
-                    xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, YHEIGH)
+                    xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 12)
                     iaif.Unit = xStr
-                    xIndex += YHEIGH
+                    xIndex += 12
                     iaif.Point = xBuffer(28)
                     iaif.Type = xBuffer(29)
                     iaif.Control = xBuffer(30)
@@ -252,7 +252,7 @@ Partial Public Class MainForm
                 xIndex += 4
                 irr.Record_Hour_Day = BitConverter.ToUInt32(xBuffer, xIndex)
 
-                xIndex += YHEIGH
+                xIndex += 12
                 spConfig.Read(xBuffer, 0, 64)
                 xIndex = 0
                 'upload
@@ -274,7 +274,7 @@ Partial Public Class MainForm
                 xIndex += 4
                 iup.Upload_Hour_Day = BitConverter.ToUInt32(xBuffer, xIndex)
 
-                xIndex += YHEIGH
+                xIndex += 12
                 spConfig.Read(xBuffer, 0, 64)
                 xIndex = 0
                 ' The first 32 bytes are four zero floats then four span floats, one per analog
