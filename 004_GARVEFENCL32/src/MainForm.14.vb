@@ -63,7 +63,7 @@ Partial Public Class MainForm
         '
         'txtTotalName2
         '
-        Me.txtTotalName2.Location = New System.Drawing.Point(74, YHEIGH)
+        Me.txtTotalName2.Location = New System.Drawing.Point(74, 12)
         Me.txtTotalName2.Name = "txtTotalName2"
         Me.txtTotalName2.Size = New System.Drawing.Size(135, 20)
         Me.txtTotalName2.TabIndex = 273
@@ -142,7 +142,7 @@ Partial Public Class MainForm
         Me.txtDi2Multiply.DataBindings.Add(New System.Windows.Forms.Binding("Text", Me.BscDigitalInfo2, "Multiply", True))
         Me.txtDi2Multiply.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(222, Byte))
         Me.txtDi2Multiply.Location = New System.Drawing.Point(93, 113)
-        Me.txtDi2Multiply.MaxLength = YHEIGH
+        Me.txtDi2Multiply.MaxLength = 12
         Me.txtDi2Multiply.Name = "txtDi2Multiply"
         Me.txtDi2Multiply.Size = New System.Drawing.Size(41, 20)
         Me.txtDi2Multiply.TabIndex = 255
@@ -267,7 +267,7 @@ Partial Public Class MainForm
         Me.chkAi2.Location = New System.Drawing.Point(33, 19)
         Me.chkAi2.Name = "chkAi2"
         Me.chkAi2.Size = New System.Drawing.Size(59, 17)
-        Me.chkAi2.TabIndex = YHEIGH
+        Me.chkAi2.TabIndex = 12
         Me.chkAi2.Text = "Enable"
         Me.chkAi2.UseVisualStyleBackColor = True
         '
@@ -386,7 +386,7 @@ Partial Public Class MainForm
         Me.gpbAi1Input.Location = New System.Drawing.Point(8, 7)
         Me.gpbAi1Input.Name = "gpbAi1Input"
         Me.gpbAi1Input.Size = New System.Drawing.Size(247, 140)
-        Me.gpbAi1Input.TabIndex = YHEIGH
+        Me.gpbAi1Input.TabIndex = 12
         Me.gpbAi1Input.TabStop = False
         Me.gpbAi1Input.Text = "AI1"
         '
@@ -474,7 +474,7 @@ Partial Public Class MainForm
         Me.txtAi1MaxScal.Location = New System.Drawing.Point(94, 88)
         Me.txtAi1MaxScal.MaxLength = 5
         Me.txtAi1MaxScal.Name = "txtAi1MaxScal"
-        Me.txtAi1MaxScal.Size = New System.Drawing.Size(XWIDTH, 20)
+        Me.txtAi1MaxScal.Size = New System.Drawing.Size(40, 20)
         Me.txtAi1MaxScal.TabIndex = 2
         '
         'Label58
@@ -1081,7 +1081,7 @@ Partial Public Class MainForm
         Me.chkRec12.Location = New System.Drawing.Point(232, 16)
         Me.chkRec12.Name = "chkRec12"
         Me.chkRec12.Size = New System.Drawing.Size(53, 17)
-        Me.chkRec12.TabIndex = YHEIGH
+        Me.chkRec12.TabIndex = 12
         Me.chkRec12.Text = "12:00"
         Me.chkRec12.UseVisualStyleBackColor = True
         '
@@ -1148,7 +1148,7 @@ Partial Public Class MainForm
         'chkRec07
         '
         Me.chkRec07.AutoSize = True
-        Me.chkRec07.Location = New System.Drawing.Point(124, XWIDTH)
+        Me.chkRec07.Location = New System.Drawing.Point(124, 40)
         Me.chkRec07.Name = "chkRec07"
         Me.chkRec07.Size = New System.Drawing.Size(53, 17)
         Me.chkRec07.TabIndex = 7

@@ -177,7 +177,7 @@ Partial Class MainForm
         Me.chkUpl12.Location = New System.Drawing.Point(232, 16)
         Me.chkUpl12.Name = "chkUpl12"
         Me.chkUpl12.Size = New System.Drawing.Size(53, 17)
-        Me.chkUpl12.TabIndex = YHEIGH
+        Me.chkUpl12.TabIndex = 12
         Me.chkUpl12.Text = "12:00"
         Me.chkUpl12.UseVisualStyleBackColor = True
         '
@@ -244,7 +244,7 @@ Partial Class MainForm
         'chkUpl07
         '
         Me.chkUpl07.AutoSize = True
-        Me.chkUpl07.Location = New System.Drawing.Point(124, XWIDTH)
+        Me.chkUpl07.Location = New System.Drawing.Point(124, 40)
         Me.chkUpl07.Name = "chkUpl07"
         Me.chkUpl07.Size = New System.Drawing.Size(53, 17)
         Me.chkUpl07.TabIndex = 7
@@ -1015,7 +1015,7 @@ Partial Class MainForm
         Me.txtDeviceName.MaxLength = 31
         Me.txtDeviceName.Name = "txtDeviceName"
         Me.txtDeviceName.Size = New System.Drawing.Size(188, 20)
-        Me.txtDeviceName.TabIndex = YHEIGH
+        Me.txtDeviceName.TabIndex = 12
         '
         'Label34
         '

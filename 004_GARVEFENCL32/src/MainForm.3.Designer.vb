@@ -321,10 +321,10 @@ Partial Class MainForm
         'Label76
         '
         Me.Label76.AutoSize = True
-        Me.Label76.Location = New System.Drawing.Point(255, XWIDTH)
+        Me.Label76.Location = New System.Drawing.Point(255, 40)
         Me.Label76.Name = "Label76"
         Me.Label76.Size = New System.Drawing.Size(48, 13)
-        Me.Label76.TabIndex = XWIDTH
+        Me.Label76.TabIndex = 40
         Me.Label76.Text = "Pressure"
         '
         'Label74
@@ -373,7 +373,7 @@ Partial Class MainForm
         'Label69
         '
         Me.Label69.AutoSize = True
-        Me.Label69.Location = New System.Drawing.Point(6, XWIDTH)
+        Me.Label69.Location = New System.Drawing.Point(6, 40)
         Me.Label69.Name = "Label69"
         Me.Label69.Size = New System.Drawing.Size(45, 13)
         Me.Label69.TabIndex = 29
@@ -461,7 +461,7 @@ Partial Class MainForm
         Me.grpCurrVolt.Controls.Add(Me.Label16)
         Me.grpCurrVolt.Controls.Add(Me.Label17)
         Me.grpCurrVolt.Controls.Add(Me.txtZero500mV)
-        Me.grpCurrVolt.Location = New System.Drawing.Point(9, XWIDTH)
+        Me.grpCurrVolt.Location = New System.Drawing.Point(9, 40)
         Me.grpCurrVolt.Name = "grpCurrVolt"
         Me.grpCurrVolt.Size = New System.Drawing.Size(493, 182)
         Me.grpCurrVolt.TabIndex = 27
@@ -595,7 +595,7 @@ Partial Class MainForm
         Me.txtSpan1V.Name = "txtSpan1V"
         Me.txtSpan1V.ReadOnly = True
         Me.txtSpan1V.Size = New System.Drawing.Size(86, 20)
-        Me.txtSpan1V.TabIndex = YHEIGH
+        Me.txtSpan1V.TabIndex = 12
         '
         'cbxGain
         '
@@ -975,7 +975,7 @@ Partial Class MainForm
         'HelpToolStripMenuItem
         '
         Me.HelpToolStripMenuItem.Name = "HelpToolStripMenuItem"
-        Me.HelpToolStripMenuItem.Size = New System.Drawing.Size(XWIDTH, 20)
+        Me.HelpToolStripMenuItem.Size = New System.Drawing.Size(40, 20)
         Me.HelpToolStripMenuItem.Text = "Help"
         '
         'HelpToolStripMenuItem1
@@ -1034,7 +1034,7 @@ Partial Class MainForm
         'HelpToolStripMenuItem2
         '
         Me.HelpToolStripMenuItem2.Name = "HelpToolStripMenuItem2"
-        Me.HelpToolStripMenuItem2.Size = New System.Drawing.Size(XWIDTH, 20)
+        Me.HelpToolStripMenuItem2.Size = New System.Drawing.Size(40, 20)
         Me.HelpToolStripMenuItem2.Text = "Help"
         '
         'ViewHelpToolStripMenuItem
@@ -1093,7 +1093,7 @@ Partial Class MainForm
         'HelpToolStripMenuItem3
         '
         Me.HelpToolStripMenuItem3.Name = "HelpToolStripMenuItem3"
-        Me.HelpToolStripMenuItem3.Size = New System.Drawing.Size(XWIDTH, 20)
+        Me.HelpToolStripMenuItem3.Size = New System.Drawing.Size(40, 20)
         Me.HelpToolStripMenuItem3.Text = "Help"
         '
         'ViewHelpToolStripMenuItem1

@@ -652,7 +652,7 @@ Partial Class MainForm
         'chkSignalEn
         '
         Me.chkSignalEn.AutoSize = True
-        Me.chkSignalEn.Location = New System.Drawing.Point(YHEIGH, 17)
+        Me.chkSignalEn.Location = New System.Drawing.Point(12, 17)
         Me.chkSignalEn.Name = "chkSignalEn"
         Me.chkSignalEn.Size = New System.Drawing.Size(59, 17)
         Me.chkSignalEn.TabIndex = 1
@@ -681,7 +681,7 @@ Partial Class MainForm
         'chkBattEn
         '
         Me.chkBattEn.AutoSize = True
-        Me.chkBattEn.Location = New System.Drawing.Point(YHEIGH, 17)
+        Me.chkBattEn.Location = New System.Drawing.Point(12, 17)
         Me.chkBattEn.Name = "chkBattEn"
         Me.chkBattEn.Size = New System.Drawing.Size(59, 17)
         Me.chkBattEn.TabIndex = 0
@@ -751,7 +751,7 @@ Partial Class MainForm
         '
         'txtTotalName1
         '
-        Me.txtTotalName1.Location = New System.Drawing.Point(74, YHEIGH)
+        Me.txtTotalName1.Location = New System.Drawing.Point(74, 12)
         Me.txtTotalName1.Name = "txtTotalName1"
         Me.txtTotalName1.Size = New System.Drawing.Size(135, 20)
         Me.txtTotalName1.TabIndex = 273
@@ -830,7 +830,7 @@ Partial Class MainForm
         Me.txtDi1Multiply.DataBindings.Add(New System.Windows.Forms.Binding("Text", Me.BscDigitalInfo1, "Multiply", True))
         Me.txtDi1Multiply.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(222, Byte))
         Me.txtDi1Multiply.Location = New System.Drawing.Point(92, 113)
-        Me.txtDi1Multiply.MaxLength = YHEIGH
+        Me.txtDi1Multiply.MaxLength = 12
         Me.txtDi1Multiply.Name = "txtDi1Multiply"
         Me.txtDi1Multiply.Size = New System.Drawing.Size(41, 20)
         Me.txtDi1Multiply.TabIndex = 252
