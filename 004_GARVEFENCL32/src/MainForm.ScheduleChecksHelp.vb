@@ -6,7 +6,7 @@ Imports System.IO
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-#If False Then ' Repeats of the field and the CL32 property in MainForm.2.vb, which are built.
+#If False Then ' Repeats of the field and the CL32 property in MainForm.Binding.vb, which are built.
     Private Property mHwConfig As CL32
     Public Property CL32 As CL32
 #End If

@@ -8,7 +8,7 @@ Partial Public Class MainForm
 
 #Region " Define variable/constant"
 
-#If False Then ' A repeat of the field in MainForm.2.vb, which is built.
+#If False Then ' A repeat of the field in MainForm.Binding.vb, which is built.
     Private Property mHwConfig As CL32
 #End If
 
