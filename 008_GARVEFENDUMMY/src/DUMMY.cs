@@ -10,14 +10,14 @@ namespace GARVEFEN.DUMMY
 
         public DUMMY() : base()
         {
-            OnLoaded += new OnLoadedEventHandler(CL29V2_OnLoaded);
+            OnLoaded += new OnLoadedEventHandler(DUMMY_OnLoaded);
         }
 
-        private void CL29V2_OnLoaded()
+        private void DUMMY_OnLoaded()
         {
             mDisplay = new MainForm();
             mDisplay.InitData(GarveFen, MyModelConfig);
-            mDisplay.RC53 = this;
+            mDisplay.DUMMY = this;
 
             MyConfigForm = mDisplay;
         }

@@ -393,7 +393,7 @@ namespace GARVEFEN.DUMMY
 
 
 
-        public DUMMY RC53
+        public DUMMY DUMMY
         {
             set
             {
