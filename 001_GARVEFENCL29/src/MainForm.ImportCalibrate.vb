@@ -134,7 +134,7 @@ Partial Public Class MainForm
                 inw.Device_Name = xStr
                 xIndex += 32
 
-                For i = 0 To 1
+                For i = 0 To __DI_NUM - 1
                     'read 384_512 bytes of network data
                     spConfig.Read(xBuffer, 0, 64)
                     xIndex = 0
@@ -167,7 +167,7 @@ Partial Public Class MainForm
                     xIndex += 16
                 Next
 
-                For i = 0 To 3
+                For i = 0 To __AI_NUM - 1
                     'read 512_640 bytes of AINFO data
                     spConfig.Read(xBuffer, 0, 64)
                     xIndex = 0
@@ -204,7 +204,7 @@ Partial Public Class MainForm
                     xIndex += 4
                 Next
 
-                For i = 0 To 3
+                For i = 0 To __AI_NUM - 1
                     'read 512_640 bytes of AILINE data
                     spConfig.Read(xBuffer, 0, 32)
                     xIndex = 0

@@ -166,7 +166,7 @@ Partial Public Class MainForm
         Dim regAddr As UInt16 = 0, ai As Byte = 0, regData As UInt16 = 1, type As Byte = 0
         Dim result, str As String
         Dim byData() As Byte
-        For ai = 0 To 3
+        For ai = 0 To __AI_NUM - 1
             ' Each analog input has a 64-register block starting at 512, and offset 29 in it holds
             ' the input type. For example, ai = 2 gives 512 + 128 + 29 = 669.
             regAddr = 512 + ai * 64 + 29

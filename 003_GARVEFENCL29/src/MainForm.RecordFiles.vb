@@ -59,12 +59,12 @@ Partial Public Class MainForm
         sOffset += 1
         'number of inputs
         vNumInput = 0
-        For i As Integer = 0 To 3
+        For i As Integer = 0 To __AI_NUM - 1
             If (chkAiCtrls(i).Checked = True) Then
                 vNumInput = CType(vNumInput + 1, UInt16)
             End If
         Next
-        For i As Integer = 0 To 1
+        For i As Integer = 0 To __DI_NUM - 1
             If (chkDiCtrls(i).Checked = True) Then
                 vNumInput = CType(vNumInput + 1, UInt16)
             End If
@@ -74,14 +74,14 @@ Partial Public Class MainForm
         sOffset += 2
         'size of samples
         vSizeSamp = CType((1 + 8 + 8 + 9), UInt16)
-        For i As Integer = 0 To 3
+        For i As Integer = 0 To __AI_NUM - 1
             If (chkAiCtrls(i).Checked = True) Then
                 bytDst(sOffset) = CType(7, Byte)
                 vSizeSamp = CType(vSizeSamp + (3 + 11 + 10), UInt16)
                 sOffset += 1
             End If
         Next
-        For i As Integer = 0 To 1
+        For i As Integer = 0 To __DI_NUM - 1
             If (chkDiCtrls(i).Checked = True) Then
                 If (radDiCounters(i).Checked = True) Then
                     bytDst(sOffset) = CType(7, Byte)
@@ -118,7 +118,7 @@ Partial Public Class MainForm
         bytDst(sOffset) = CType(0, Byte)
         sOffset += 1
         'For Analog
-        For i As Integer = 0 To 3
+        For i As Integer = 0 To __AI_NUM - 1
             If (chkAiCtrls(i).Checked = True) Then
                 bytDst(sOffset) = CType(1, Byte)
                 sOffset += 1
@@ -136,7 +136,7 @@ Partial Public Class MainForm
             End If
         Next
         'Discrete
-        For i As Integer = 0 To 1
+        For i As Integer = 0 To __DI_NUM - 1
             If (chkDiCtrls(i).Checked = True) Then
                 If (radDiStatuses(i).Checked = True) Then
                     bytDst(sOffset) = CType(2, Byte)
@@ -187,7 +187,7 @@ Partial Public Class MainForm
         Dim fValue As Single = 0
 
         'Analog
-        For i As Integer = 0 To 3
+        For i As Integer = 0 To __AI_NUM - 1
             If (chkAiCtrls(i).Checked = True) Then
                 Array.ConstrainedCopy(vByte, sSrc, bytDst, sDst, 4)
                 sDst += 4
@@ -196,7 +196,7 @@ Partial Public Class MainForm
         Next
         'Discrete
         sShift = 0
-        For i As Integer = 0 To 1
+        For i As Integer = 0 To __DI_NUM - 1
             If (chkDiCtrls(i).Checked = True) Then
                 If (radDiCounters(i).Checked = True) Then
                     Array.ConstrainedCopy(vByte, sSrc, bytDst, sDst, 4)

@@ -435,7 +435,7 @@ Partial Public Class MainForm
                 ptr += 4
 
                 'TOTALIZER_INPUT
-                For idx As Integer = 0 To 1 Step 1
+                For idx As Integer = 0 To __TOTAL_NUM - 1 Step 1
                     If ((CType(bdTagInfo(idx).DataSource, bcTagInfo)).data_type = 0) Then
                         uint_val = BitConverter.ToUInt32(byteVals, ptr)
                         TotalValTxt(idx).Text = uint_val.ToString(Format_Point(CInt(DiPoint(idx).Value)))
@@ -599,12 +599,12 @@ Partial Public Class MainForm
             ' The header columns must use the same checkbox tests and order as the record fields
             ' below, or values land under the wrong names.
             strLine = "DATE,TIME"
-            For idx As Integer = 0 To 3 Step 1
+            For idx As Integer = 0 To __AI_NUM - 1 Step 1
                 If (chkAiCtrls(idx).Checked = True) Then
                     strLine &= "," + txtAiNames(idx).Text
                 End If
             Next
-            For idx As Integer = 0 To 1 Step 1
+            For idx As Integer = 0 To __DI_NUM - 1 Step 1
                 If (chkDiCtrls(idx).Checked = True) Then
                     strLine &= "," + txtDiNames(idx).Text
                 End If
@@ -724,7 +724,7 @@ Partial Public Class MainForm
                     strLine += ss.ToString("00")
 
                     'AIN
-                    For idx As Integer = 0 To 3 Step 1
+                    For idx As Integer = 0 To __AI_NUM - 1 Step 1
                         If (chkAiCtrls(idx).Checked = True) Then
                             sampleValue = BitConverter.ToSingle(Record_buf, ptr)
                             strLine += "," + sampleValue.ToString(Format_Point(numAiPoints(idx).Value))
@@ -734,7 +734,7 @@ Partial Public Class MainForm
                         ptr += 4
                     Next
                     'DIN
-                    For idx As Integer = 0 To 1 Step 1
+                    For idx As Integer = 0 To __DI_NUM - 1 Step 1
                         If (chkDiCtrls(idx).Checked = True) Then
                             sampleValue = BitConverter.ToSingle(Record_buf, ptr)
                             strLine += "," + sampleValue.ToString(Format_Point(numDiPoints(idx).Value))
@@ -750,7 +750,7 @@ Partial Public Class MainForm
                             Dim temp_p As Integer = 0
                             Dim temp_float_val As Single = 0.0
 
-                            If ((idx >= 0) And (idx < 2)) Then
+                            If ((idx >= 0) And (idx < __TOTAL_NUM)) Then
                                 temp_p = numDiPoints(idx).Value
                                 ' The width follows data_type: 0 is UInt32 and 1 is Single, both 4
                                 ' bytes, and 2 is an 8-byte Double. Any other value writes nothing

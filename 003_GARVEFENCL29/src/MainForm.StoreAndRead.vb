@@ -29,7 +29,7 @@ Partial Class MainForm
 
         ''''''''''''''Input
         Dim DioCount As Integer
-        For DioCount = 0 To 1
+        For DioCount = 0 To __DI_NUM - 1
             With CType((bdDiInfos(DioCount).DataSource), bcDigitalInfo)
                 .Name = txtDiNames(DioCount).Text
                 .Unit = txtDiUnits(DioCount).Text
@@ -54,7 +54,7 @@ Partial Class MainForm
             End With
         Next
 
-        For AioCount As Integer = 0 To 3
+        For AioCount As Integer = 0 To __AI_NUM - 1
             With CType((bdAnalogs(AioCount).DataSource), bcAnalogInfo)
                 .Control = 0
                 If chkAiCtrls(AioCount).Checked = True Then

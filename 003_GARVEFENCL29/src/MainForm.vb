@@ -276,7 +276,7 @@ Partial Public Class MainForm
     Dim i As Integer
 
 
-    For i = 0 To 1
+    For i = 0 To __DI_NUM - 1
       txtDiNames(i).Text = CType(bdDiInfos(i).DataSource, bcDigitalInfo).Name
       txtDiUnits(i).Text = CType(bdDiInfos(i).DataSource, bcDigitalInfo).Unit
       numDiPoints(i).Value = CType(bdDiInfos(i).DataSource, bcDigitalInfo).Point
@@ -302,7 +302,7 @@ Partial Public Class MainForm
 
     Next
 
-    For i = 0 To 3
+    For i = 0 To __AI_NUM - 1
       chkAiCtrls(i).Checked = CType(bdAnalogs(i).DataSource, bcAnalogInfo).Control
       txtAiNames(i).Text = CType(bdAnalogs(i).DataSource, bcAnalogInfo).Name
       txtAiUnits(i).Text = CType(bdAnalogs(i).DataSource, bcAnalogInfo).Unit

@@ -299,7 +299,7 @@ Partial Public Class MainForm
                 Dim c As Integer = 0
                 ' Each digital channel: Name 16, Unit 12, Point 1, Type 1, Control 1 plus one pad
                 ' byte, Multiply 4, Message_On 12, Message_Off 16. That totals 64.
-                For c = 0 To 1
+                For c = 0 To __DI_NUM - 1
                     'Write DI_Info
                     strTmp = DirectCast(bdDiInfos(c).DataSource, bcDigitalInfo).Name
                     System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, data, idx)
@@ -333,7 +333,7 @@ Partial Public Class MainForm
 
                 ' Each analog channel: 32 bytes of header in the digital layout, then eight 4-byte
                 ' values. That totals 64.
-                For c = 0 To 3
+                For c = 0 To __AI_NUM - 1
                     'Write AI_Info
                     strTmp = DirectCast(bdAnalogs(c).DataSource, bcAnalogInfo).Name
                     System.Text.Encoding.ASCII.GetBytes(strTmp, 0, strTmp.Length, data, idx)
@@ -381,7 +381,7 @@ Partial Public Class MainForm
                 Next
 
                 ' Eight 4-byte values give 32 bytes per channel, written without padding to 64.
-                For c = 0 To 3
+                For c = 0 To __AI_NUM - 1
                     'Write Calibrate_Info
                     temp = BitConverter.GetBytes(DirectCast(bdAiCals(c).DataSource, bcCalibrateInfo).Zero_0_100_mV)
                     Array.ConstrainedCopy(temp, 0, data, idx, 4)
