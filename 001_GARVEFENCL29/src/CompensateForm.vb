@@ -300,10 +300,11 @@ Public Class CompensateForm
     End Function
 
     ''' <summary>
-    ''' Same read as the end of brnWrCmp_Click, but without the connection checks or a Try block.
+    ''' Same read as the end of brnWrCmp_Click, but without the connection checks.
     ''' </summary>
     Private Sub btnReadAi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReadAi.Click
         tlsLabel.Text = ""
+        Try
         Dim directAI As Byte() = System.Text.Encoding.ASCII.GetBytes("#FFRINP" + vbCr)
         mHwConfig.CurrentChannel.ReceiveTimeout = 5000
         If mHwConfig.CurrentChannel.SendMessage(directAI) = False Then
@@ -335,6 +336,9 @@ Public Class CompensateForm
             End If
 
         End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Utility")
+        End Try
 
     End Sub
 
