@@ -32,6 +32,9 @@ Partial Public Class MainForm
             Bytes = BitConverter.GetBytes(cbxGain.SelectedIndex)
         ElseIf cbxGain.SelectedIndex = 4 Then
             Bytes = BitConverter.GetBytes(3)
+        Else
+            MessageBox.Show("Please select gain before value", "Utility")
+            Exit Sub
         End If
         Array.Resize(Bytes, 1)
         StrTmp += ConvByteToAscii(Bytes)
@@ -77,6 +80,9 @@ Partial Public Class MainForm
             Bytes = BitConverter.GetBytes(cbxGain.SelectedIndex)
         ElseIf cbxGain.SelectedIndex = 4 Then
             Bytes = BitConverter.GetBytes(3)
+        Else
+            MessageBox.Show("Please select gain before value", "Utility")
+            Exit Sub
         End If
         Array.Resize(Bytes, 1)
         StrTmp += ConvByteToAscii(Bytes)
@@ -252,7 +258,8 @@ Partial Public Class MainForm
             MessageBox.Show("USB Port is disconnected", "Utility")
             Exit Sub
         End If
-        ' Any Throw after MCTL01 jumps to Catch and skips the closing MCTL00 request.
+        ' Any Throw after MCTL01 jumps to Catch, which sends the closing MCTL00 request.
+        Dim bModemOn As Boolean = False
         Try
             ' Command phases step by 8, each modem status line by 2, and MODEM READY by 4. Full
             ' success sets the bar straight to Maximum.
@@ -262,6 +269,7 @@ Partial Public Class MainForm
             btnRdSignal.Enabled = False
             progressBar.PerformStep()
             Dim Bytes() As Byte = Encoding.ASCII.GetBytes("#FFMCTL01" & vbCr)
+            bModemOn = True
 
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If Not mHwConfig.CurrentChannel.SendMessage(Bytes) Then
@@ -275,7 +283,7 @@ Partial Public Class MainForm
                 progressBar.PerformStep()
                 progressBar.Step = 2
                 ' Step 0 never advances i, so the loop ends only on Exit For or a Throw. Each read
-                ' waits up to 20000. A read returning False just loops again, and lines matching
+                ' waits up to 20000. A read returning False throws, and lines matching
                 ' none of the texts are ignored.
                 For i = 0 To 1 Step 0
                     mHwConfig.CurrentChannel.ReceiveTimeout = 20000
@@ -296,6 +304,8 @@ Partial Public Class MainForm
                         ElseIf StrTmp.Contains("DISABLE ECHO TIME-OUT") Then
                             Throw New Exception("Unable to communicate modem")
                         End If
+                    Else
+                        Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
                     End If
                 Next
             End If
@@ -343,6 +353,7 @@ Partial Public Class MainForm
 
             progressBar.PerformStep()
             Bytes = Encoding.ASCII.GetBytes("#FFMCTL00" & vbCr)
+            bModemOn = False
 
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If Not mHwConfig.CurrentChannel.SendMessage(Bytes) Then
@@ -357,6 +368,10 @@ Partial Public Class MainForm
                 MessageBox.Show("Read modem completely", "Utility")
             End If
         Catch ex As Exception
+            If bModemOn Then
+                mHwConfig.CurrentChannel.ReceiveTimeout = 1000
+                mHwConfig.CurrentChannel.SendMessage(Encoding.ASCII.GetBytes("#FFMCTL00" & vbCr))
+            End If
             MessageBox.Show(ex.Message, "Utility")
         Finally
             progressBar.Visible = False
