@@ -224,6 +224,7 @@ Partial Public Class MainForm
                 End If
             Catch ex As Exception
                 mClientCnt = 0
+                MessageBox.Show(ex.Message, "Utility")
                 Return
             End Try
             If ClientOne Is Nothing Then Return
@@ -542,7 +543,9 @@ Partial Public Class MainForm
                                               Brushes.Violet}
         Dim strWDay() As String = New String() {"Sun", "Mon", "Tue", "Wed", "Thu", "Fri", "Sat"}
 
+        Dim oldImage As Image = picBoxRec.Image
         picBoxRec.Image = bmp
+        If oldImage IsNot Nothing AndAlso oldImage IsNot bmp Then oldImage.Dispose()
         Using drawTable = Graphics.FromImage(picBoxRec.Image)
             ' Paint all picBox with white
             Dim rec As New Rectangle(0, 0, 321, 301)
@@ -586,6 +589,7 @@ Partial Public Class MainForm
                     End If
                 Next
             Next
+            fontW7.Dispose()
         End Using
 
         picBoxRec.Invalidate()
