@@ -189,12 +189,13 @@ Partial Public Class MainForm
             ' An empty reply skips only this input, and the status below is still set.
             If Not result = "" Then
                 ' Characters 4 and 5 of the reply are read as one hex byte. A reply shorter than 6
-                ' characters or holding non-hex digits throws here.
-                type = Convert.ToByte(result.Substring(4, 2), 16)
-                bdAnalogs(ai).DataSource.Type = type
-                ' This runs once per input, so the combo ends up showing the last input that
-                ' answered. An unknown type code leaves the combo unchanged.
-                setComboAiType(bdAnalogs(ai).DataSource.Type)
+                ' characters or holding non-hex digits skips this input.
+                If result.Length >= 6 AndAlso Byte.TryParse(result.Substring(4, 2), System.Globalization.NumberStyles.AllowHexSpecifier, Nothing, type) Then
+                    bdAnalogs(ai).DataSource.Type = type
+                    ' This runs once per input, so the combo ends up showing the last input that
+                    ' answered. An unknown type code leaves the combo unchanged.
+                    setComboAiType(bdAnalogs(ai).DataSource.Type)
+                End If
             End If
             tlsLabel.Text = "Read AI Type completely"
             tmrShowSt.Enabled = True
