@@ -412,7 +412,7 @@ Partial Public Class MainForm
 
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         If mHwConfig.CurrentChannel.SendMessage(pBytSnd) = False Then
-            MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
+            MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility") : Exit Sub
         End If
         pBytRcv = mHwConfig.CurrentChannel.GetByteData()
         pStrTmp = System.Text.ASCIIEncoding.ASCII.GetString(pBytRcv)
