@@ -53,16 +53,20 @@ Public Class RTCForm
                 Dim year As UInt16
                 Dim month, day, hour, minutes, second As Byte
 
-                'Convert from hexadecimal text
-                year = Convert.ToUInt16(sData.Substring(5, 4), 16)
-                month = Convert.ToByte(sData.Substring(9, 2), 16)
-                day = Convert.ToByte(sData.Substring(11, 2), 16)
+                Try
+                    'Convert from hexadecimal text
+                    year = Convert.ToUInt16(sData.Substring(5, 4), 16)
+                    month = Convert.ToByte(sData.Substring(9, 2), 16)
+                    day = Convert.ToByte(sData.Substring(11, 2), 16)
 
-                hour = Convert.ToByte(sData.Substring(15, 2), 16)
-                minutes = Convert.ToByte(sData.Substring(17, 2), 16)
-                second = Convert.ToByte(sData.Substring(19, 2), 16)
+                    hour = Convert.ToByte(sData.Substring(15, 2), 16)
+                    minutes = Convert.ToByte(sData.Substring(17, 2), 16)
+                    second = Convert.ToByte(sData.Substring(19, 2), 16)
 
-                dtModule.Value = New DateTime(year, month, day, hour, minutes, second)
+                    dtModule.Value = New DateTime(year, month, day, hour, minutes, second)
+                Catch ex As Exception
+                    ' A short or malformed reply is skipped; the next tick polls again.
+                End Try
             End If
         End If
     End Sub
