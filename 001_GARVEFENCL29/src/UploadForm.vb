@@ -59,11 +59,12 @@ Public Class UploadForm
 
                     ' The caller's socket is replaced through ByRef, so the caller ends up holding
                     ' the socket that finally connected.
+                    client.Close()
                     client = Nothing
                     client = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
-                    client.BeginConnect(server, port, New AsyncCallback(AddressOf ConnectCallback), client)
                     'Client re_try to connect server
                     connectDone.Reset()
+                    client.BeginConnect(server, port, New AsyncCallback(AddressOf ConnectCallback), client)
                 Else
                     ShowMessage("Connect server completely")
                     Return True
@@ -143,9 +144,9 @@ Public Class UploadForm
             Dim state As New StateObject
             state.workSocket = client
 
-            ' ReceiveCallback keeps re-arming the read and signals only when a read returns 0
-            ' bytes. The response is therefore complete only once the server closes the
-            ' connection, or the wait times out after 20 × 3 seconds.
+            ' ReceiveCallback keeps re-arming the read and signals when the acknowledgement text
+            ' has arrived or a read returns 0 bytes. Otherwise the wait times out after
+            ' 20 × 3 seconds.
             client.BeginReceive(state.buffer, 0, state.BufferSize, 0, New AsyncCallback(AddressOf ReceiveCallback), state)
 
             Dim count As Integer = 0
@@ -188,8 +189,12 @@ Public Class UploadForm
             If bytesRead > 0 Then
                 state.sb.Append(Encoding.ASCII.GetString(state.buffer, 0, bytesRead))
 
-                ' Get the rest of the data.
-                client.BeginReceive(state.buffer, 0, state.BufferSize, 0, New AsyncCallback(AddressOf ReceiveCallback), state)
+                If state.sb.ToString().Contains("Ok:UDTTG") Then
+                    receiveDone.Set()
+                Else
+                    ' Get the rest of the data.
+                    client.BeginReceive(state.buffer, 0, state.BufferSize, 0, New AsyncCallback(AddressOf ReceiveCallback), state)
+                End If
             Else
                 ' All the data has arrived.
                 ' Signal that all bytes have been received.
@@ -542,6 +547,9 @@ Public Class UploadForm
             ' here because the normal path closes it only after the last batch.
             If IsNothing(uploadFile) = False Then
                 uploadFile.Close()
+            End If
+            If IsNothing(client) = False Then
+                client.Close()
             End If
             Return ex.Message
         End Try
