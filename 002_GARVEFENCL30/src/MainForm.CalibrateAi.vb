@@ -209,6 +209,10 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub btnCalZeSp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCalZeSp.Click
+        If (Me.cbxGain.SelectedIndex < 0) Then
+            MsgBox("Please select gain before value")
+            Exit Sub
+        End If
         Dim byteData() As Byte = BitConverter.GetBytes(CShort(CByte(CByte(numChannel.Value) - 1)))
         Array.Resize(byteData, 1)
         Dim asciiCh As String = ConvByteToAscii(byteData)
