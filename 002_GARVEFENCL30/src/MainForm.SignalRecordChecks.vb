@@ -70,8 +70,7 @@ Partial Public Class MainForm
                 ' ready. PerformStep stops at Maximum and does not go past it.
                 progressBar.Step = 2
                 ' Step 0 never advances ii, so this loop runs until MODEM READY or one of the
-                ' error strings arrives. A failed or timed-out ReadMessage does not leave it; it
-                ' just reads again.
+                ' error strings arrives. A failed or timed-out ReadMessage throws and leaves it.
                 For ii As Integer = 0 To 1 Step 0
                     ' Status lines during modem start-up get 20 s each, while single command
                     ' replies use 1 s.
@@ -93,6 +92,8 @@ Partial Public Class MainForm
                         ElseIf recString.Contains("DISABLE ECHO TIME-OUT") Then
                             Throw New Exception("Unable to communicate modem")
                         End If
+                    Else
+                        Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
                     End If
                 Next
             End If
@@ -226,7 +227,7 @@ Partial Public Class MainForm
 
         If Not mHwConfig.CurrentChannel.SendMessage(cmdSAPN) Then
             MsgBox(mHwConfig.CurrentChannel.ErrMessage)
-
+            Exit Sub
         End If
         Dim byteTmp() As Byte
         Dim recString As String
@@ -293,8 +294,11 @@ Partial Public Class MainForm
                     Dim objWriter As IO.StreamWriter
                     ' Append is False, so an existing file of that name is overwritten.
                     objWriter = My.Computer.FileSystem.OpenTextFileWriter(svRec.FileName, False)
-                    objWriter.Write(txtCmdResp.Text)
-                    objWriter.Close()
+                    Try
+                        objWriter.Write(txtCmdResp.Text)
+                    Finally
+                        objWriter.Close()
+                    End Try
 
                     MsgBox("Save file completely")
                 End If
