@@ -777,16 +777,20 @@ Partial Public Class MainForm
             Exit Sub
         End If
 
-        Dim cmdSVCR() As Byte = System.Text.Encoding.ASCII.GetBytes("#FFSVCR" & vbCr)
-        mHwConfig.CurrentChannel.ReceiveTimeout = 1000
-        If Not mHwConfig.CurrentChannel.SendMessage(cmdSVCR) Then
-            MsgBox(mHwConfig.CurrentChannel.ErrMessage)
-            Exit Sub
-        End If
-        Dim rcvData() As Byte = mHwConfig.CurrentChannel.GetByteData()
-        If System.Text.Encoding.ASCII.GetString(rcvData).Contains("SVCR>OK") Then
-            MsgBox("Save Config OK")
-        End If
+        Try
+            Dim cmdSVCR() As Byte = System.Text.Encoding.ASCII.GetBytes("#FFSVCR" & vbCr)
+            mHwConfig.CurrentChannel.ReceiveTimeout = 1000
+            If Not mHwConfig.CurrentChannel.SendMessage(cmdSVCR) Then
+                MsgBox(mHwConfig.CurrentChannel.ErrMessage)
+                Exit Sub
+            End If
+            Dim rcvData() As Byte = mHwConfig.CurrentChannel.GetByteData()
+            If System.Text.Encoding.ASCII.GetString(rcvData).Contains("SVCR>OK") Then
+                MsgBox("Save Config OK")
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
     End Sub
 
 #End Region
