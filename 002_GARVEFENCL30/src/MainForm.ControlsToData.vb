@@ -8,6 +8,16 @@ Partial Public Class MainForm
     ''' sources. Network, digital, analog, record and upload settings are written in that order.
     ''' </summary>
     Private Sub SetToNonBindingData()
+        ' Convert every numeric text box before anything is written, so a bad value throws
+        ' while the data objects are still untouched.
+        For i = 0 To 1
+            Convert.ToSingle(txtDiMultiplys(i).Text)
+        Next
+        For i = 0 To 3
+            Convert.ToSingle(txtAiMaxScls(i).Text)
+            Convert.ToSingle(txtAiMinScls(i).Text)
+        Next
+
         BscNetworkInfo.DataSource.Remote_Host = txtHostName.Text
         BscNetworkInfo.DataSource.Remote_Port = numPort.Value
         Dim str As String = ""
@@ -31,8 +41,8 @@ Partial Public Class MainForm
             bdDiInfos(i).DataSource.Message_Off = txtDiOffs(i).Text
             bdDiInfos(i).DataSource.Message_On = txtDiOns(i).Text
             ' Convert.ToSingle throws FormatException on empty or non-numeric text and parses
-            ' with the current culture. An exception here leaves earlier fields already
-            ' written.
+            ' with the current culture. Such text is caught by the conversions at the start,
+            ' before any field is written.
             bdDiInfos(i).DataSource.Multiply = Convert.ToSingle(txtDiMultiplys(i).Text)
             ' Reset first so that an unchecked box always gives 0 rather than an old value.
             bdDiInfos(i).DataSource.Control = 0
