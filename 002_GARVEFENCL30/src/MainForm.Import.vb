@@ -28,6 +28,9 @@ Partial Public Class MainForm
             If opnRec.ShowDialog() = DialogResult.OK Then
                 ReDim dtb(64 - 1)
                 fs = File.Open(opnRec.FileName, FileMode.Open, FileAccess.Read)
+                If fs.Length < 1088 Then
+                    Throw New EndOfStreamException("Config file is shorter than expected")
+                End If
 
                 'Read System Information
                 fs.Read(dtb, 0, 64)
