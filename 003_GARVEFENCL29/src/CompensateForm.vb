@@ -159,6 +159,7 @@ Public Class CompensateForm
                 'statusStrip
                 tlsLabel.Text = "Write compensate value completely"
                 tmrShowSt.Enabled = True
+                Me.Refresh()
             End If
 
             ' Reads the values back after the write, so the boxes show what the device now holds,
