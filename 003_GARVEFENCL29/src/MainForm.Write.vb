@@ -499,7 +499,7 @@ Partial Public Class MainForm
             bData = System.Text.Encoding.ASCII.GetBytes("#FFSVCR" & vbCr)
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If Not mHwConfig.CurrentChannel.SendMessage(bData) Then
-                Throw New Exception(mHwConfig.ErrMessage)
+                Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
             End If
             progressBar.PerformStep()
 
