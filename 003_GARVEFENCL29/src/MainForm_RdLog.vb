@@ -65,8 +65,8 @@ Partial Public Class MainForm
                     MessageBox.Show("Index of logger state is error", "Utility")
                 Else
                     Dim i As Integer
-                    ' Sends RLOG at most twice per click.
-                    For i = 0 To 1
+                    ' Sends RLOG once for each entry the logger reported.
+                    For i = 0 To CLng(Index) - 1
                         Msg = System.Text.Encoding.ASCII.GetBytes("#FFRLOG" + vbCr)
                         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
                         If mHwConfig.CurrentChannel.SendMessage(Msg) = False Then
@@ -101,8 +101,11 @@ Partial Public Class MainForm
                                 Dim sfileStream As StreamWriter
                                 ' Append is False, so an existing file is overwritten.
                                 sfileStream = My.Computer.FileSystem.OpenTextFileWriter(svRec.FileName, False)
-                                sfileStream.Write(txtLogger.Text)
-                                sfileStream.Close()
+                                Try
+                                    sfileStream.Write(txtLogger.Text)
+                                Finally
+                                    sfileStream.Close()
+                                End Try
                                 MessageBox.Show("Save file completely", "Utility")
                             End If
                         Catch ex As Exception

@@ -409,12 +409,16 @@ Public Class CL29Tests
     End Sub
 
     <Fact>
-    Public Sub ReadLog_ShowsAndSavesTheFirstEntries()
+    Public Sub ReadLog_ShowsAndSavesEveryEntry()
         Dim lForm As MainForm = OpenLan().MainDisp
         Dim lFile As String = TempName(".txt")
+        ' A saved config adds a third entry at least.
+        Assert.StartsWith("SVCR>OK", Frame("#FFSVCR"))
         Assert.Equal({"Read logger state complete. Do you want to save it?", "Save file completely"}, Answering(lForm, "btnRdLog_Click", lFile))
         Dim lLines() As String = File.ReadAllText(lFile).Split({vbCr(0), vbLf(0)}, StringSplitOptions.RemoveEmptyEntries)
-        Assert.Equal({"POWER ON", "RECORD START"}, lLines.Select(Function(l) l.Substring(20)))
+        ' Every entry that the module counts, not only the first two.
+        Assert.Equal(Convert.ToInt32(Frame("#FFLGNM").Substring(5, 2), 16), lLines.Length)
+        Assert.Equal({"POWER ON", "RECORD START"}, lLines.Take(2).Select(Function(l) l.Substring(20)))
         File.Delete(lFile)
     End Sub
 
