@@ -52,15 +52,19 @@ Public Class RTCForm
         Dim xCurrPoint As Integer = 0
         Dim m_RTC As String = ""
         '
-        xYear = ToUInt16(recString.Substring(5, 4), 16)
-        xMonth = ToByte(recString.Substring(9, 2), 16)
-        xDay = ToByte(recString.Substring(11, 2), 16)
-        '
-        xHour = ToByte(recString.Substring(15, 2), 16)
-        xMinute = ToByte(recString.Substring(17, 2), 16)
-        xSecond = ToByte(recString.Substring(19, 2), 16)
-        '
-        dtModule.Value = New Date(xYear, xMonth, xDay, xHour, xMinute, xSecond)
+        Try
+            xYear = ToUInt16(recString.Substring(5, 4), 16)
+            xMonth = ToByte(recString.Substring(9, 2), 16)
+            xDay = ToByte(recString.Substring(11, 2), 16)
+            '
+            xHour = ToByte(recString.Substring(15, 2), 16)
+            xMinute = ToByte(recString.Substring(17, 2), 16)
+            xSecond = ToByte(recString.Substring(19, 2), 16)
+            '
+            dtModule.Value = New Date(xYear, xMonth, xDay, xHour, xMinute, xSecond)
+        Catch ex As Exception
+            Return
+        End Try
     End Sub
 
     ''' <summary>
@@ -193,7 +197,7 @@ Public Class RTCForm
             Dim Receive_buff As Byte() = mHwConfig.CurrentChannel.GetByteData
             '
             Dim recString = System.Text.Encoding.ASCII.GetString(Receive_buff)
-            If recString.Contains("WRTC>ERROR") Then
+            If recString.Contains("WRTC>ERROR") OrElse recString.Contains("WRTC>") = False Then
                 Throw New Exception("Write current time to module fail")
             End If
             tlsLabel.Text = "Write RTC completely"
@@ -276,7 +280,7 @@ Public Class RTCForm
             Dim Receive_buff As Byte() = mHwConfig.CurrentChannel.GetByteData
             '
             Dim recString = System.Text.Encoding.ASCII.GetString(Receive_buff)
-            If recString.Contains("WRTC>ERROR") Then
+            If recString.Contains("WRTC>ERROR") OrElse recString.Contains("WRTC>") = False Then
                 Throw New Exception("Write current time to module fail")
             End If
             tlsLabel.Text = "Write RTC completely"
