@@ -47,10 +47,11 @@ Public Class UploadForm
                         ShowMessage("Connect server fail")
                         Return False
                     End If
+                    client.Close()
                     client = Nothing
                     client = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
-                    client.BeginConnect(server, port, New AsyncCallback(AddressOf ConnectCallback), client)
                     connectDone.Reset()
+                    client.BeginConnect(server, port, New AsyncCallback(AddressOf ConnectCallback), client)
                 Else
                     ShowMessage("Connect server completely")
                     Return True
@@ -178,13 +179,17 @@ Public Class UploadForm
             ' Read data from the remote device.  
             Dim bytesRead As Integer = client.EndReceive(ar)
 
-            ' Reads keep chaining until zero bytes arrive, and the text is accumulated in
-            ' state.sb.
+            ' Reads keep chaining until zero bytes arrive or the text accumulated in state.sb holds
+            ' Ok:UDTTG.
             If bytesRead > 0 Then
                 ' There might be more data, so store the data received so far.  
                 state.sb.Append(Encoding.ASCII.GetString(state.buffer, 0, bytesRead))
-                ' Get the rest of the data.  
-                client.BeginReceive(state.buffer, 0, state.BufferSize, 0, New AsyncCallback(AddressOf ReceiveCallback), state)
+                If state.sb.ToString().Contains("Ok:UDTTG") Then
+                    receiveDone.Set()
+                Else
+                    ' Get the rest of the data.  
+                    client.BeginReceive(state.buffer, 0, state.BufferSize, 0, New AsyncCallback(AddressOf ReceiveCallback), state)
+                End If
             Else
                 ' All the data has arrived; put it in response.  
                 receiveDone.Set()
@@ -433,7 +438,7 @@ Public Class UploadForm
                             ' Values are taken in the order the channels are checked, analog first
                             ' and then digital. This must match the order used by trackFromStatus,
                             ' trackFromNtag and trackGetSize.
-                            lSgl = CSng(sValues(n))
+                            lSgl = Single.Parse(sValues(n), Globalization.CultureInfo.InvariantCulture)
                             n = n + 1
                             ' The bytes are written 3 down to 0, so on a little-endian host the
                             ' hex is big-endian. For example, 1.0 is sent as 3F800000.
@@ -446,7 +451,7 @@ Public Class UploadForm
                     Next
                     For Each chk As CheckBox In chkDiCtrls
                         If chk.Checked Then
-                            lSgl = CSng(sValues(n))
+                            lSgl = Single.Parse(sValues(n), Globalization.CultureInfo.InvariantCulture)
                             n = n + 1
                             byteData1 = BitConverter.GetBytes(lSgl)
                             sTemp = sTemp & byteData1(3).ToString("X2")
@@ -485,8 +490,9 @@ Public Class UploadForm
                 End If
             Loop
         Catch ex As Exception
-            ' The reader is closed on failure so the file is not left open.
+            ' The reader and socket are closed on failure so neither is left open.
             If Not IsNothing(xReader) Then xReader.Close()
+            If Not IsNothing(mSocket) Then mSocket.Close()
             Return ex.Message
         End Try
         Return ""
