@@ -160,7 +160,7 @@ Public Class CompensateForm
             mHwConfig.UpdateObjectData()
             RefreshAllBindingSource()
             GetFromNonBindingData()
-            tlsLabel.Text = ""
+            tlsLabel.Text = "Write compensate value completely"
 
             Dim xCommand() As Byte = System.Text.Encoding.ASCII.GetBytes("#FFRINP" & Chr(13))
             ' The input read gets 5000 ms, while the flash save below allows only 1000 ms.
@@ -255,6 +255,7 @@ Public Class CompensateForm
 
     Private Sub btnReadAi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReadAi.Click
         tlsLabel.Text = ""
+        Try
         Dim xCommand() As Byte = System.Text.Encoding.ASCII.GetBytes("#FFRINP" & Chr(13))
         mHwConfig.CurrentChannel.ReceiveTimeout = 5000
         If Not mHwConfig.CurrentChannel.SendMessage(xCommand) Then
@@ -265,8 +266,8 @@ Public Class CompensateForm
         Dim xStr As String = System.Text.Encoding.ASCII.GetString(xResp)
 
         If xStr.Contains("RINP>") Then
-            ' Unlike the Refresh handler, this code is not inside a Try, so a short reply or bad
-            ' hex throws out of the click handler.
+            ' As in the Refresh handler, this code is inside a Try, so a short reply or bad hex
+            ' is reported in a message box.
             Dim TempByte() As Byte = ConvValueAsciiToByte(xStr.Substring(5, 56), 56)
             Dim TempCurrAi1 As Single = BitConverter.ToSingle(TempByte, 0)
             Dim TempCurrAi2 As Single = BitConverter.ToSingle(TempByte, 4)
@@ -284,6 +285,9 @@ Public Class CompensateForm
                 txtAiValue.Text = TempCurrAi4.ToString(Format_Point(mHwConfig.MainDisp.numAi4Point.Value))
             End If
         End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Utility")
+        End Try
     End Sub
 
     Private Sub numChCmp_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles numChCmp.ValueChanged
