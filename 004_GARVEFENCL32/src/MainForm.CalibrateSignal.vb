@@ -378,8 +378,8 @@ Partial Public Class MainForm
                 progressBar.Step = 2
 
                 ' Step 0 keeps i at 0, so this loop ends only by Exit For on "MODEM READY" or by
-                ' one of the thrown failure messages. A ReadMessage that returns False just waits
-                ' another 20 seconds.
+                ' one of the thrown failure messages. A ReadMessage that returns False after its
+                ' 20-second wait also throws.
                 For i As Integer = 0 To 5 Step 0
 
                     Application.DoEvents()
@@ -416,6 +416,10 @@ Partial Public Class MainForm
 
                             Throw New Exception("Unable to communicate modem")
                         End If
+                    Else
+                        setDefaultCursor()
+
+                        Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
                     End If
                 Next
             End If
@@ -567,6 +571,7 @@ Partial Public Class MainForm
         If Not mHwConfig.CurrentChannel.SendMessage(lByteArr) Then
 
             MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
+            Return
         End If
 
         lByteResp = mHwConfig.CurrentChannel.GetByteData()
@@ -637,10 +642,11 @@ Partial Public Class MainForm
             svRec.Filter = "Text Files ( *.txt )|*.txt"
             If svRec.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 ' Append is False, so an existing file is overwritten.
-                Dim w As System.IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(svRec.FileName, False)
+                Using w As System.IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(svRec.FileName, False)
 
-                w.Write(txtCmdResp.Text)
-                w.Close()
+                    w.Write(txtCmdResp.Text)
+                    w.Close()
+                End Using
                 MessageBox.Show("Save file completely", "Utility")
             End If
         Catch ex As Exception
