@@ -583,7 +583,7 @@ Partial Public Class MainForm
     ''''''''''''''''''''''''''''''''''' Misc Code '''''''''''''''''''''''''''''''''
     Private Sub mnHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnHelp.Click
         Try
-            Dim pi As New Process
+            Using pi As New Process
             ' If the model name is neither CL29 nor CL32, FileName stays empty and Start throws.
             ' The Catch then matches neither name, so no message appears.
             If (CType(Me.BscSystemInfo.DataSource, bcSystemInfo).Model_Name = "CL29") Then
@@ -598,6 +598,7 @@ Partial Public Class MainForm
             ' In .NET Framework, UseShellExecute defaults to True, so the PDF opens in whatever
             ' program is associated with the file type.
             pi.Start()
+            End Using
         Catch ex As Exception
             ' The Catch reads the model name again, so it shows the message under the matching
             ' model title.
