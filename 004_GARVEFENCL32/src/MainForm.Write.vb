@@ -549,7 +549,7 @@ Partial Public Class MainForm
             cmdBuf2 = System.Text.Encoding.ASCII.GetBytes("#FFSVCR" & Chr(13))
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             mHwConfig.CurrentChannel.ClearRevBuffer()
-            If mHwConfig.CurrentChannel.SendMessage(cmdBuf2) = False Then Throw New Exception(mHwConfig.ErrMessage)
+            If mHwConfig.CurrentChannel.SendMessage(cmdBuf2) = False Then Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
 
             ' This reuses the last Step value of 16 and advances before the save reply is read.
             progressBar.PerformStep()
