@@ -93,8 +93,10 @@ Partial Public Class MainForm
             tlsControl.Enabled = False
             Dim xPos As Integer = 0
             xPos = xRes.IndexOf(">OK" & vbCr)
-            xPos = xPos + 4
-            xRes = xRes.Remove(0, xPos)
+            If xPos >= 0 Then
+                xPos = xPos + 4
+                xRes = xRes.Remove(0, xPos)
+            End If
         ElseIf xRes.Contains("BUSY") Then
             MessageBox.Show("Modem is busy, please start later", "Utility")
             GoTo EndCmd
@@ -122,14 +124,17 @@ Partial Public Class MainForm
         Try
             Do
                 mHwConfig.CurrentChannel.ReceiveTimeout = xTimeout
-                If mHwConfig.CurrentChannel.ReadString(vbCrLf) = True Then
-                    xRecData = mHwConfig.CurrentChannel.GetString
-                    xTotalData = xTotalData & xRecData
-                    xCheckData = xCheckData & xRecData
+                Dim xPending As Boolean = xCheckData.Contains(vbCrLf & vbCrLf)
+                If xPending OrElse mHwConfig.CurrentChannel.ReadString(vbCrLf) = True Then
+                    If Not xPending Then
+                        xRecData = mHwConfig.CurrentChannel.GetString
+                        xTotalData = xTotalData & xRecData
+                        xCheckData = xCheckData & xRecData
+                    End If
                     If xCheckData.Contains(vbCrLf & vbCrLf) Then
                         ' Only the first complete block per read is cut out, delimiter included.
-                        ' Any further block stays in xCheckData and is matched only after the next
-                        ' successful read.
+                        ' Any further block stays in xCheckData and is matched on the next pass,
+                        ' before another read.
                         Dim xPos As Integer = xCheckData.IndexOf(vbCrLf & vbCrLf) + 4
                         xRes = xCheckData.Substring(0, xPos)
                         xCheckData = xCheckData.Remove(0, xPos)
@@ -309,7 +314,7 @@ Partial Public Class MainForm
                 End If
 
                 'Judge end log
-                If xCheckData.Contains("END OF") Then
+                If xCheckData.Contains("END OF") AndAlso Not xCheckData.Remove(xCheckData.IndexOf("END OF")).Contains(vbCrLf & vbCrLf) Then
                     btnStartCmd.Enabled = True
                     tlsControl.Enabled = True
 
