@@ -27,6 +27,9 @@ Partial Public Class MainForm
                 ' only its first half.
                 ReDim xBuffer(64 - 1)
                 spConfig = File.Open(opnRec.FileName, FileMode.Open, FileAccess.Read)
+                If spConfig.Length < 1248 Then
+                    Throw New EndOfStreamException("Config file is incomplete")
+                End If
 
                 'buffer data
                 'read all module info in system data
