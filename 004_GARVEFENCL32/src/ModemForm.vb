@@ -140,6 +140,7 @@ Public Class ModemForm
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         If Not mHwConfig.CurrentChannel.SendMessage(bRec) Then
             MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
+            Exit Sub
         End If
 
         bRec = mHwConfig.CurrentChannel.GetByteData
