@@ -71,12 +71,13 @@ Public Class UploadForm
                         Return False
                     Else
                         ' Resend connect request
+                        client.Close()
                         client = Nothing
                         client = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
-                        ' Connect to a remote device.
-                        client.BeginConnect(server, port, New AsyncCallback(AddressOf ConnectCallback), client)
                         ' Reset the event, wait for the event singal
                         connectDone.Reset()
+                        ' Connect to a remote device.
+                        client.BeginConnect(server, port, New AsyncCallback(AddressOf ConnectCallback), client)
                     End If
                 Else
                     ShowMessage("Connect server completely")
@@ -143,14 +144,14 @@ Public Class UploadForm
             'Retrieve the socket from the state object
             Dim client As Socket = CType(ar.AsyncState, Socket)
 
-            ' Signal that all bytes have been sent
-            sendDone.Set()
-
             ' Complete sending the data to the remote device.
             client.EndSend(ar)
         Catch e As Exception
             Console.WriteLine(e.ToString())
         End Try
+
+        ' Signal that the send has completed
+        sendDone.Set()
     End Sub
     Private Function SocketReceive(ByVal client As Socket) As String
         Dim li_Delay As Integer
@@ -221,6 +222,7 @@ Public Class UploadForm
 
         Catch e As Exception
             Console.WriteLine(e.ToString())
+            receiveDone.Set()
         End Try
     End Sub
     ''' <summary>
@@ -547,6 +549,9 @@ Public Class UploadForm
         Catch ex As Exception
             If IsNothing(mSrReader) = False Then
                 mSrReader.Close()
+            End If
+            If IsNothing(Wissock) = False Then
+                Wissock.Close()
             End If
             Return ex.Message
         End Try
