@@ -31,6 +31,7 @@ Public Class frmCOMOpen
         mdtCOM = mGarveFen.CreateCOMPortList()
         If mdtCOM Is Nothing Then
             mErrMessage = mGarveFen.ErrMessage
+            Return False
         End If
         Dim xComNameFull As String
 
@@ -72,10 +73,10 @@ Public Class frmCOMOpen
         mChannel = mGarveFen.CreateChannelCOM(cboCOM.Text, CInt(cboBaudRate.Text))
         If txtTimeOut.Text <> "" Then
             mChannel.ReceiveTimeout = CInt(txtTimeOut.Text)
-            If Not mChannel.Connect Then
-                MsgBox(mChannel.ErrMessage)
-                Exit Sub
-            End If
+        End If
+        If Not mChannel.Connect Then
+            MsgBox(mChannel.ErrMessage)
+            Exit Sub
         End If
         mFlagStop = False
         pn1.Enabled = False
@@ -136,6 +137,10 @@ Public Class frmCOMOpen
             btnStop.Enabled = False
             btnOk.Enabled = True
             btnCancel.Enabled = True
+            If Not mChannel Is Nothing Then
+                If mChannel.Connected Then mChannel.Disconnect()
+                mChannel = Nothing
+            End If
         End Try
 
     End Sub

@@ -537,7 +537,10 @@ Public Class frmExplorer
     ''' </summary>
     Private Sub smuSerialOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles smuSerialOpen.Click, btnSerial.Click
         Dim frm As New frmCOMOpen
-        frm.InitData(mGarveFen)
+        If Not frm.InitData(mGarveFen) Then
+            MsgBox(frm.ErrMessage)
+            Return
+        End If
         frm.ShowDialog()
         RefreshTree()
 
