@@ -121,6 +121,8 @@ Public Class frmCOMScanHw
                 btnStop.Enabled = False
                 btnOk.Enabled = True
                 btnCancel.Enabled = True
+                mErrMessage = ex.Message
+                MsgBox(String.Format("StationNo:{0}  Scan Error: {1}", mScaningIndex, ex.Message))
             End Try
 
         End If
