@@ -227,6 +227,7 @@ Public Class frmExplorer
     ''' </summary>
     Private Sub tvw_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles tvw.NodeMouseClick
         If e.Button = Windows.Forms.MouseButtons.Right Then
+            tvw.SelectedNode = e.Node
 
             If Not e.Node.Parent Is Nothing Then
 
@@ -714,10 +715,11 @@ Public Class frmExplorer
                 Loop
             End If
 
-            ' A version with fewer than two parts jumps to ScanFinished. That skips the remaining
-            ' rows, the tree refresh and the clearing of mConfig and tsStatus.
+            ' A version with fewer than two parts cannot form the key, so its port is closed and
+            ' the row is skipped.
             If FWVersion.Count < 2 Then
-                GoTo ScanFinished
+                usb.Disconnect()
+                Continue For
             End If
 
             strFwVersion = String.Empty
@@ -747,6 +749,7 @@ Public Class frmExplorer
 
             If Not mConfig.ReadConfig("") Then
                 MsgBox(String.Format("{0} {1}-{2}  Read Error: {3}", usb.Name, scanHwUsb.Model_Name, scanHwUsb.Serial_no, hwconfiguration.ErrMessage))
+                usb.Disconnect()
             Else
                 ' Only modules whose read succeeded are added to the list.
                 mGarveFen.AddHwConfigToList(hwconfiguration)
@@ -776,8 +779,9 @@ ScanFinished:
             mFlagStop = True
             Return
         End If
+        Dim usb As bcChannelUSB = Nothing
         Try
-            Dim usb As bcChannelUSB = mGarveFen.CreateChannelUSB(mScanComs(mScaningIndex))
+            usb = mGarveFen.CreateChannelUSB(mScanComs(mScaningIndex))
 
 
             If Not usb.Connect Then
@@ -808,8 +812,10 @@ ScanFinished:
             tmUSB.Enabled = True
 
         Catch ex As Exception
-            ' Any exception ends the whole scan. Ports after this one are not probed.
-            mFlagStop = True
+            ' A port whose probe throws is closed and skipped, and the scan goes on.
+            tmUSB.Interval = 100
+            tmUSB.Enabled = True
+            If Not usb Is Nothing Then usb.Disconnect()
         End Try
 
     End Sub
@@ -941,7 +947,7 @@ ScanFinished:
 
 
             ' With no answers the broadcast channel is closed here. On the other path, mLanPort
-            ' stays as it is.
+            ' is closed after the modules are read.
             If mdtScan.Rows.Count = 0 Then
                 RefreshTree()
                 MsgBox("No new detected hardware")
@@ -984,12 +990,15 @@ ScanFinished:
                 ' LAN reads pass the module's MAC address. USB reads pass an empty string.
                 If Not mConfig.ReadConfig(readRow("Mac_Address")) Then
                     MsgBox(String.Format("{0} {1}-{2} Read Error: {3}", channel.Name, scanHwLan.Model_Name, scanHwLan.Serial_no, hwconfiguration.ErrMessage))
+                    channel.Disconnect()
 
                 Else
                     mGarveFen.AddHwConfigToList(hwconfiguration)
                 End If
 
             Next
+
+            mLanPort.Disconnect()
 
             RefreshTree()
             mConfig = Nothing
