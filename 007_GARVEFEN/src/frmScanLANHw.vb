@@ -78,6 +78,7 @@ Public Class frmScanLANHw
             If mProtocol.Decode(buffer) = True AndAlso (mProtocol.ProtocolFunction = MELVANEX.enZaldedorProtocolFunction.BrowseHw And
                 mProtocol.ResponseResult = "OK") AndAlso
                 mProtocol.MessageData IsNot Nothing AndAlso mProtocol.MessageData.Length >= 54 Then
+                Me.Invoke(New MethodInvoker(Sub()
                 Dim dr As DataRow
                 dr = mdtScan.Rows.Add(RemoteIpEndPoint.Address.ToString, RemoteIpEndPoint.Address.ToString)
                 Dim bsh As bcScaningHw = New bcScaningHw(dr)
@@ -88,6 +89,7 @@ Public Class frmScanLANHw
                 bsh.FW_Version = MELVANEX.RegDataUtil.AscDataToValue(MELVANEX.esRegDataType.CHAR_TYPE, 8, mProtocol.MessageData.Substring(12, 8))
                 bsh.Serial_no = MELVANEX.RegDataUtil.AscDataToValue(MELVANEX.esRegDataType.CHAR_TYPE, 8, mProtocol.MessageData.Substring(26, 8))
                 bsh.Module_Name = MELVANEX.RegDataUtil.AscDataToValue(MELVANEX.esRegDataType.CHAR_TYPE, 12, mProtocol.MessageData.Substring(42, 12))
+                                            End Sub))
             End If
         End If
 
@@ -99,8 +101,8 @@ Public Class frmScanLANHw
 
     Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
         If mListener IsNot Nothing AndAlso
-            mListener.Client IsNot Nothing AndAlso
-            mListener.Client.Connected = True Then
+            mListener.Client IsNot Nothing Then
+            mFlagStop = True
             mListener.Close()
         End If
         Me.Close()
