@@ -105,6 +105,7 @@ Public Class frmUSBScan
                 ' A failed connect skips this port and scanning goes on.
                 MsgBox(bs.ErrMessage)
             Else
+                Try
                 '--------------------------------------------------------
                 mSendBytes = mProtocol.EncodeRREG(255, 0, 64)
                 If bs.SendMessage(mSendBytes) Then
@@ -126,7 +127,9 @@ Public Class frmUSBScan
 
                 End If
 
-                bs.Disconnect()
+                Finally
+                    bs.Disconnect()
+                End Try
             End If
 
             '----------------------------------------------------------------------
@@ -165,6 +168,7 @@ Public Class frmUSBScan
             nhw = mGarveFen.NewHwConfig(nm.Model_Name & "-" & nm.FW_Version)
             If nhw Is Nothing Then
                 MsgBox(String.Format("{0} {1}-{2}  Error: {3}", bs.Name, nm.Model_Name, nm.FW_Version, mGarveFen.ErrMessage))
+                bs.Disconnect()
                 Continue For
 
             End If
@@ -176,6 +180,7 @@ Public Class frmUSBScan
                 mGarveFen.AddHwConfigToList(nhw)
             Else
                 MsgBox(String.Format("{0} {1}-{2}  Read Error: {3}", bs.Name, nm.Model_Name, nm.Serial_no, nhw.ErrMessage))
+                bs.Disconnect()
 
             End If
 
