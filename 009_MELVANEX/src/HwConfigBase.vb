@@ -27,6 +27,7 @@ Public MustInherit Class HwConfigBase
     Private mdrSystemInfo As DataRow
 
     Protected WithEvents MyConfigForm As Form
+    Private mClosingForm As Boolean
 
     Protected Event OnLoaded()
     Protected Event OnUnload()
@@ -59,6 +60,7 @@ Public MustInherit Class HwConfigBase
     Public Function ShowConfigForm() As Boolean
         MyConfigForm.Show()
         MyConfigForm.Activate()
+        Return True
     End Function
 
 
@@ -1036,14 +1038,16 @@ L_MainExit:
     Public Sub Close()
         If Not mChannel Is Nothing AndAlso mChannel.Connected Then mChannel.Disconnect()
         If MyConfigForm IsNot Nothing Then
+            mClosingForm = True
             MyConfigForm.Close()
+            mClosingForm = False
         End If
     End Sub
 
     Private Sub MyConfigForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyConfigForm.FormClosing
         ' When the user closes the form, it is only hidden, so ShowConfigForm can show the same
         ' instance again.
-        If e.CloseReason = CloseReason.UserClosing Then
+        If e.CloseReason = CloseReason.UserClosing AndAlso Not mClosingForm Then
             e.Cancel = True
             MyConfigForm.Hide()
         End If
