@@ -52,7 +52,7 @@ Public Class ZaldedorProtocol
         ' give 2, and 1 gives 0, which is rejected below.
         ByteLength = CUShort(xData.Length / 2)
         MessageData = xData
-        If ByteLength <= 0 Then
+        If ByteLength <= 0 OrElse xData.Length Mod 2 <> 0 Then
             ' Sets the text without raising OnErrorMessage; callers must check for Nothing.
             mErrMessage = "RegData is not valided."
             Return Nothing
