@@ -164,6 +164,8 @@ Public Class bcChannelUSB
 
                         mRxBuffer = vReceived
                         loopFlag = 1
+                    ElseIf numBytesRead >= 800 Then
+                        Throw New IO.IOException("End of frame not found within 800 bytes.")
                     Else
                         ' end of frame not found
                     End If
@@ -213,6 +215,7 @@ Public Class bcChannelUSB
             ReDim mRxBuffer(mNumCount)
 
             ' Read port until EOF or timeout
+            Dim sw As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
             While loopFlag = 0
 
                 ' wait 50ms
@@ -222,6 +225,11 @@ Public Class bcChannelUSB
                 Dim nNumberOfBytes As Integer = mCOMPort.BytesToRead
                 nNumberOfBytes = mCOMPort.Read(mRxBuffer, numBytesRead, nNumberOfBytes)
                 numBytesRead += nNumberOfBytes
+                If nNumberOfBytes > 0 Then
+                    sw = Diagnostics.Stopwatch.StartNew()
+                ElseIf mCOMPort.ReadTimeout > 0 AndAlso sw.ElapsedMilliseconds > mCOMPort.ReadTimeout Then
+                    Throw New TimeoutException()
+                End If
 
                 ' stop when you reach specified number of chars to read
                 If numBytesRead = mNumCount Then loopFlag = 1
@@ -275,6 +283,8 @@ Public Class bcChannelUSB
 
 						mRxBuffer = vReceived
 						loopFlag = 1
+					ElseIf numBytesRead >= 800 Then
+						Throw New IO.IOException("End of frame not found within 800 bytes.")
 					Else
 						' end of frame not found
 					End If
@@ -311,6 +321,7 @@ Public Class bcChannelUSB
 
             ' Get time out
             Dim nTimeout = mCOMPort.ReadTimeout
+            Dim sw As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
             ' Read port until EOF or timeout
             While loopFlag = 0
                 ' wait for 50ms
@@ -323,6 +334,7 @@ Public Class bcChannelUSB
                 If (rcvData <> "") Then
 
                     mCOMPort.ReadTimeout = nTimeout
+                    sw = Diagnostics.Stopwatch.StartNew()
                     rcvTotal = rcvTotal & rcvData
                     endflag = False
 
@@ -343,6 +355,7 @@ Public Class bcChannelUSB
 
                 Else
                     ' timeout
+                    If nTimeout > 0 AndAlso sw.ElapsedMilliseconds > nTimeout Then Throw New TimeoutException()
                 End If
             End While
 
@@ -358,6 +371,7 @@ Public Class bcChannelUSB
 
         Dim loopFlag As Integer = 0
         Dim nTimeout = mCOMPort.ReadTimeout
+        Dim sw As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
         Dim rcvData As String = ""
         Dim rcvTotal As String = ""
         Dim endflag As Boolean
@@ -371,6 +385,7 @@ Public Class bcChannelUSB
                 ' if Non-null means some data were read; have we reached end of our frame?
                 If (rcvData <> "") Then
                     mCOMPort.ReadTimeout = nTimeout
+                    sw = Diagnostics.Stopwatch.StartNew()
                     rcvTotal = rcvTotal & rcvData
                     endflag = False
                     ' Searches the whole accumulated text, so a terminator split across two reads
@@ -385,6 +400,7 @@ Public Class bcChannelUSB
                     End If
                 Else
                     ' timeout
+                    If nTimeout > 0 AndAlso sw.ElapsedMilliseconds > nTimeout Then Throw New TimeoutException()
                 End If
             End While
 
