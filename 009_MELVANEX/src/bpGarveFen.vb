@@ -228,6 +228,7 @@ Public Class bpGarveFen
 
         ' Raised after the Add so handlers already find the config in the list.
         xHwConfig.RaiseEvent_OnLoaded()
+        Return True
 
     End Function
     Public Function RemoveHwConfigFromList(ByVal xHwConfig As HwConfigBase) As Boolean
@@ -480,6 +481,7 @@ Public Class bpGarveFen
             xChannel.Disconnect()
         End If
         mChannels.Remove(xChannel.Name)
+        Return True
     End Function
     ''' <summary>
     ''' Sets 8 data bits, no parity, one stop bit, no handshake and 500 ms timeouts at the given
