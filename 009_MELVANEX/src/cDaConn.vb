@@ -55,7 +55,7 @@ Public Class cDaConn
             ElseIf InStr(1, ConnectionString, "SQLOLEDB.", vbTextCompare) > 0 Then
                 FileType = DataFileType.MsSql
             Else
-                FileType = DataFileType.MsSql
+                FileType = DataFileType.Access
             End If
         End If
         ' ConnectionString can only be changed on a closed connection. If closing fails, the
@@ -158,10 +158,10 @@ Public Class cDaConn
                 ' count from 1899-12-30, so two days are taken off. Example: 2000-01-01 12:00 has
                 ' OADate 36526.5 and becomes "36524.5" here. The format keeps at least one and up
                 ' to seven decimals.
-                Return (xDate.ToOADate - 2).ToString("0.0######")
+                Return (xDate.ToOADate - 2).ToString("0.0######", System.Globalization.CultureInfo.InvariantCulture)
             Case DataFileType.Access
                 ' Access stores dates as OLE Automation values, so the OADate is used unchanged.
-                Return xDate.ToOADate.ToString("0.0######")
+                Return xDate.ToOADate.ToString("0.0######", System.Globalization.CultureInfo.InvariantCulture)
         End Select
         ' Any other FileType gives an empty string.
         Return ""
@@ -176,8 +176,11 @@ Public Class cDaConn
         cmd.CommandText = xSql
         cmd.CommandTimeout = Timeout
         cmd.CommandType = CommandType.Text
-        cmd.ExecuteNonQuery()
-        If xReOpen = True Then ActiveConnection.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            If xReOpen = True Then ActiveConnection.Close()
+        End Try
     End Sub
     Public Function ExecuteScalar(ByVal xSql As String) As Object
         Dim xRet As Object
@@ -188,8 +191,11 @@ Public Class cDaConn
         cmd.CommandText = xSql
         cmd.CommandTimeout = Timeout
         cmd.CommandType = CommandType.Text
-        xRet = cmd.ExecuteScalar()
-        If xReOpen = True Then ActiveConnection.Close()
+        Try
+            xRet = cmd.ExecuteScalar()
+        Finally
+            If xReOpen = True Then ActiveConnection.Close()
+        End Try
         Return xRet
     End Function
     Public Function ExecuteReader(ByVal xSql As String) As DbDataReader
@@ -231,14 +237,17 @@ Public Class cDaConn
             xReOpen = True
             cmd.Connection.Open()
         End If
-        Dim xdate As Date = CDate(cmd.ExecuteScalar())
-        If IsDBNull(xdate) Then
-            xdate = Now
-        End If
-
-        If xReOpen = True Then
-            cmd.Connection.Close()
-        End If
+        Dim xdate As Date
+        Try
+            xdate = CDate(cmd.ExecuteScalar())
+            If IsDBNull(xdate) Then
+                xdate = Now
+            End If
+        Finally
+            If xReOpen = True Then
+                cmd.Connection.Close()
+            End If
+        End Try
         Return xdate
     End Function
     ''' <summary>
