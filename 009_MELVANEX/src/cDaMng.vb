@@ -99,10 +99,13 @@ Public Class cDaMng
                 xda.UpdateCommand.Transaction = ActiveTransaction
                 xda.InsertCommand.Transaction = ActiveTransaction
                 xda.DeleteCommand.Transaction = ActiveTransaction
-                xda.Update(xDt)
-                xda.UpdateCommand.Transaction = Nothing
-                xda.InsertCommand.Transaction = Nothing
-                xda.DeleteCommand.Transaction = Nothing
+                Try
+                    xda.Update(xDt)
+                Finally
+                    xda.UpdateCommand.Transaction = Nothing
+                    xda.InsertCommand.Transaction = Nothing
+                    xda.DeleteCommand.Transaction = Nothing
+                End Try
             Else
                 xda.Update(xDt)
             End If
