@@ -100,8 +100,8 @@ Public Class cDaUtil
         If xExpression.IndexOf("+") > 0 Then
             xCS = xExpression.IndexOf("+")
             xOperType = "+"
-        ElseIf xExpression.IndexOf("-") > 0 Then
-            xCS = xExpression.IndexOf("-")
+        ElseIf xExpression.Length > 0 AndAlso xExpression.IndexOf("-", 1) > 0 Then
+            xCS = xExpression.IndexOf("-", 1)
             xOperType = "-"
         ElseIf xExpression.IndexOf("*") > 0 Then
             xCS = xExpression.IndexOf("*")
