@@ -113,10 +113,11 @@ Public MustInherit Class cDsAdapter : Inherits cNStepBase
         End If
 
         '---------------------------------------------------------------------------------------
+        Dim xState As ConnectionState = ConnectionState.Open
         Try
             ' The connection is opened only if it is closed, and closed again only in that case,
             ' so a caller's open connection stays open.
-            Dim xState As ConnectionState = DaConn.ActiveConnection.State
+            xState = DaConn.ActiveConnection.State
             If xState = ConnectionState.Closed Then
                 DaConn.ActiveConnection.Open()
             End If
@@ -142,6 +143,9 @@ Public MustInherit Class cDsAdapter : Inherits cNStepBase
         Catch ex As Exception
             ' Errors are reported through SetOnErrMessage and a False result, not rethrown.
             SetOnErrMessage(ex.Message)
+            If xState = ConnectionState.Closed Then
+                DaConn.ActiveConnection.Close()
+            End If
             Return False
         End Try
 
@@ -151,8 +155,9 @@ Public MustInherit Class cDsAdapter : Inherits cNStepBase
     ''' Save table with defined update command
     ''' </summary>
     Public Function SaveData(ByRef xdt As DataTable) As Boolean
+        Dim xState As ConnectionState = ConnectionState.Open
         Try
-            Dim xState As ConnectionState = DaConn.ActiveConnection.State
+            xState = DaConn.ActiveConnection.State
             If xState = ConnectionState.Closed Then
                 DaConn.ActiveConnection.Open()
             End If
@@ -165,6 +170,9 @@ Public MustInherit Class cDsAdapter : Inherits cNStepBase
             SaveData = True
         Catch ex As Exception
             SetOnErrMessage(ex.Message)
+            If xState = ConnectionState.Closed Then
+                DaConn.ActiveConnection.Close()
+            End If
             Return False
         End Try
 
@@ -178,8 +186,9 @@ Public MustInherit Class cDsAdapter : Inherits cNStepBase
         ' table.
         If xdrs.Length <= 0 Then Return False
 
+        Dim xState As ConnectionState = ConnectionState.Open
         Try
-            Dim xState As ConnectionState = DaConn.ActiveConnection.State
+            xState = DaConn.ActiveConnection.State
             If xState = ConnectionState.Closed Then
                 DaConn.ActiveConnection.Open()
             End If
@@ -194,6 +203,9 @@ Public MustInherit Class cDsAdapter : Inherits cNStepBase
             SaveData = True
         Catch ex As Exception
             SetOnErrMessage(ex.Message)
+            If xState = ConnectionState.Closed Then
+                DaConn.ActiveConnection.Close()
+            End If
             Return False
         End Try
 
