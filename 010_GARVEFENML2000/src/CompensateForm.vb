@@ -199,14 +199,16 @@ Public Class CompensateForm
             MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, mSystem.Model_Name)
             Exit Sub
         End If
-        ' This status text appears once SendMessage succeeds, before the reply is checked. The OK
-        ' box appears only if the reply contains "SVCR>OK", and there is no message otherwise.
-        tlsLabel.Text = "Save config to flash completely"
-        tmrShowSt.Enabled = True
+        ' The status text and the OK box appear only if the reply contains "SVCR>OK"; otherwise
+        ' a failure message is shown.
         xReadByte = mHwConfig.CurrentChannel.GetByteData
         xReadAscii = System.Text.ASCIIEncoding.ASCII.GetString(xReadByte)
         If (xReadAscii.Contains("SVCR>OK")) Then
+            tlsLabel.Text = "Save config to flash completely"
+            tmrShowSt.Enabled = True
             MessageBox.Show("Save Config OK", mSystem.Model_Name)
+        Else
+            MessageBox.Show("Save Config failed", mSystem.Model_Name)
         End If
     End Sub
 
@@ -237,6 +239,15 @@ Public Class CompensateForm
         mSystem = New bcSystemInfo(mHwConfig.GetPageDT("SystemInfo").Rows(0))
         tlsLabel.Text = ""
 
+        If (mHwConfig.CurrentChannel Is Nothing) Then
+            MessageBox.Show("USB Port is disconnected", mSystem.Model_Name)
+            Exit Sub
+        End If
+        If (mHwConfig.CurrentChannel.Connected = False) Then
+            MessageBox.Show("USB Port is disconnected", mSystem.Model_Name)
+            Exit Sub
+        End If
+
         xMsg = System.Text.ASCIIEncoding.ASCII.GetBytes("#FFRINP" & vbCr)
         ' This uses a longer timeout than the flash save.
         mHwConfig.CurrentChannel.ReceiveTimeout = 5000
@@ -247,12 +258,12 @@ Public Class CompensateForm
         End If
         xReadByte = mHwConfig.CurrentChannel.GetByteData
         xReadAscii = System.Text.ASCIIEncoding.ASCII.GetString(xReadByte)
-        ' Contains finds "RINP>" anywhere, but the Substring below assumes it starts at position
-        ' 0.
-        If (xReadAscii.Contains("RINP>")) Then
+        ' IndexOf finds "RINP>" anywhere, and the Substring below starts from that position.
+        Dim xPos As Integer = xReadAscii.IndexOf("RINP>")
+        If (xPos >= 0 AndAlso xReadAscii.Length >= xPos + 5 + 4 * 14) Then
             ' The hex text starts after the 5-character "RINP>" prefix. 56 hex characters fill
             ' only the first 28 bytes; the rest of the 56-byte buffer stays zero.
-            xReadByte = ConvValueAsciiToByte(xReadAscii.Substring(5, 4 * 14), 4 * 14)
+            xReadByte = ConvValueAsciiToByte(xReadAscii.Substring(xPos + 5, 4 * 14), 4 * 14)
             ' Each channel value is a 4-byte Single in the machine's byte order: channel n starts
             ' at offset 4*(n-1). For example, bytes 00 00 80 3F read as 1.0 on little-endian
             ' Windows.
@@ -337,10 +348,12 @@ Public Class CompensateForm
         If (mHwConfig Is Nothing) Then
             Exit Sub
         End If
-        ' The compensation values are read from the device on open. A failed read throws with the
+        ' The compensation values are read from the device on open. A failed read shows the
         ' device's error message.
         If (mHwConfig.DoRegProg("ReadAIComp", "") = False) Then
-            Throw New Exception(mHwConfig.ErrMessage)
+            mSystem = New bcSystemInfo(mHwConfig.GetPageDT("SystemInfo").Rows(0))
+            MessageBox.Show(mHwConfig.ErrMessage, mSystem.Model_Name)
+            Exit Sub
         End If
         mHwConfig.UpdateObjectData()
         RefreshAllBindingSource()
