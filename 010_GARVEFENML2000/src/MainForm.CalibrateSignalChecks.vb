@@ -267,6 +267,8 @@ Partial Public Class MainForm
                             ElseIf (mRecCmdStr.Contains("DISABLE ECHO TIME-OUT")) Then
                                 Throw New Exception("Unable to communicate modem")
                             End If
+                        Else
+                            Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
                         End If
                         i = 0 + i
                     Loop
@@ -434,6 +436,7 @@ Partial Public Class MainForm
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         If (mHwConfig.CurrentChannel.SendMessage(mSendCmd) = False) Then
             MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, mSystem.Model_Name)
+            Exit Sub
         End If
 
         '' ----Check Receiver-----
