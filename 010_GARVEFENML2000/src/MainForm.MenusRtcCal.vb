@@ -732,18 +732,27 @@ Partial Public Class MainForm
             Exit Sub
         End If
 
-        Dim sndByte() As Byte = System.Text.Encoding.ASCII.GetBytes("#FFSVCR" & vbCr)
-        Dim rcvByte() As Byte
-        mHwConfig.CurrentChannel.ReceiveTimeout = 1000
-
-        If mHwConfig.CurrentChannel.SendMessage(sndByte) Then
-            rcvByte = mHwConfig.CurrentChannel.GetByteData()
-            If System.Text.Encoding.ASCII.GetString(rcvByte).Contains("SVCR>OK") Then
-                MessageBox.Show("Save Config OK", mSystem.Model_Name)
-            End If
-        Else
-            MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, mSystem.Model_Name)
+        If mHwConfig.CurrentChannel Is Nothing OrElse mHwConfig.CurrentChannel.Connected = False Then
+            MessageBox.Show("USB Port is disconnected", mSystem.Model_Name)
+            Exit Sub
         End If
+
+        Try
+            Dim sndByte() As Byte = System.Text.Encoding.ASCII.GetBytes("#FFSVCR" & vbCr)
+            Dim rcvByte() As Byte
+            mHwConfig.CurrentChannel.ReceiveTimeout = 1000
+
+            If mHwConfig.CurrentChannel.SendMessage(sndByte) Then
+                rcvByte = mHwConfig.CurrentChannel.GetByteData()
+                If System.Text.Encoding.ASCII.GetString(rcvByte).Contains("SVCR>OK") Then
+                    MessageBox.Show("Save Config OK", mSystem.Model_Name)
+                End If
+            Else
+                MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, mSystem.Model_Name)
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, mSystem.Model_Name)
+        End Try
     End Sub
     ''' <summary>
     ''' Draws the empty weekly grid: 25 rows, a header and then hours 00:00 to 23:00, by 8 columns,
@@ -756,7 +765,11 @@ Partial Public Class MainForm
         Dim DOW() As String = {"Sun", "Mon", "Tue", "Wed", "Thu", "Fri", "Sat"}
 
         'Clear
+        Dim oldImage As Image = picBoxRec.Image
         picBoxRec.Image = bmp
+        If oldImage IsNot Nothing AndAlso oldImage IsNot bmp Then
+            oldImage.Dispose()
+        End If
 
         ' The bitmap becomes the image first, so drawing on picBoxRec.Image draws into the new
         ' bitmap. The white fill clears it.
@@ -808,6 +821,7 @@ Partial Public Class MainForm
                 Next
             Next
         End Using
+        font.Dispose()
 
         'Refresh
         picBoxRec.Invalidate()
