@@ -425,10 +425,10 @@ Partial Public Class MainForm
             type = 7
         ElseIf str.Contains("RTD Type CU 10") Then
             type = 20
-        ElseIf str.Contains("RTD Type PT 100") Then
-            type = 21
         ElseIf str.Contains("RTD Type PT 1000") Then
             type = 22
+        ElseIf str.Contains("RTD Type PT 100") Then
+            type = 21
         ElseIf str.Contains("RTD Type JPT 100") Then
             type = 23
         ElseIf str.Contains("Resistor Range 0-600 Ohm") Then
