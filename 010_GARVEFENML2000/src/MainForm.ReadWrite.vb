@@ -768,7 +768,7 @@ Partial Public Class MainForm
             ' SVCR>OK or the write is reported as failed.
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If mHwConfig.CurrentChannel.SendMessage(mCmd) = False Then
-                Throw New Exception(mHwConfig.ErrMessage)
+                Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
             End If
             ' Progress here runs 4, 24, 40, 60, 76, then 92 once SVCR is sent; Step is still 16.
             progressBar.PerformStep()
