@@ -280,9 +280,9 @@ Partial Public Class MainForm
                     End If
                     dIStatusCnt = dIStatusCnt + 1
 
-                    ' The shared status byte is stepped over only when handling channel 1, so both
+                    ' The shared status byte is stepped over after the last status channel, so both
                     ' status bits land in the same byte.
-                    If cnt = 1 Then
+                    If cnt = 1 OrElse Not (chkDiCtrls(1).Checked = True AndAlso radDiStatuses(1).Checked = True) Then
                         dstIndex = dstIndex + 1
                     End If
                 End If
@@ -405,17 +405,17 @@ Partial Public Class MainForm
             objFileStream.Write(bytData, 0, writeLen)
 
             Do
-                ' When recNum is at most 37268, one request asks for all total records. Above
+                ' When recNum is at most 37268, one request asks for all remaining records. Above
                 ' that, a request asks for 32768.
                 If recNum > 37268 Then
                     recSize = 32768
                 Else
-                    recSize = total
+                    recSize = recNum
                 End If
 
                 'Send READ command for Secondary Channel
                 'Format:#FFRRE2 + (index read) + vbCr
-                strRead = recNum.ToString("X4")
+                strRead = recSize.ToString("X4")
                 bytSend = System.Text.Encoding.ASCII.GetBytes("#FFRRE2" + strRead + vbCr)
                 mHwConfig.CurrentChannel.ReceiveTimeout = 1000
                 'Send message to ML2000
@@ -443,12 +443,18 @@ Partial Public Class MainForm
 
                 ReDim bytSend(sizeByte)
 
-                ' This loop ends only when exactly sizeByte bytes have arrived, and it has no
-                ' timeout of its own. It runs on the UI thread, so Me.Refresh keeps the progress
+                ' This loop ends when sizeByte bytes have arrived, and throws when no byte arrives
+                ' within 1000 ms. It runs on the UI thread, so Me.Refresh keeps the progress
                 ' bar and status label painting.
+                Dim lastDataTime As DateTime = DateTime.Now
                 While (continue_loop = True)
-                    bytesRead = USBPort.COMPort.BytesToRead
+                    bytesRead = Math.Min(USBPort.COMPort.BytesToRead, sizeByte - bytesReceived)
                     bytesRead = USBPort.COMPort.Read(bytSend, bytesReceived, bytesRead)
+                    If bytesRead > 0 Then
+                        lastDataTime = DateTime.Now
+                    ElseIf (DateTime.Now - lastDataTime).TotalMilliseconds > 1000 Then
+                        Throw New System.Exception("Download timeout")
+                    End If
                     bytesReceived = bytesReceived + bytesRead
                     accNumBytes = accNumBytes + bytesRead
                     ' Progress is the received share of totalBytes scaled to the bar's Maximum.
@@ -457,7 +463,7 @@ Partial Public Class MainForm
                     strMsg = "Download " + accNumBytes.ToString + " of " + totalBytes.ToString + " Bytes"
                     tlsLabel.Text = strMsg
                     Me.Refresh()
-                    If bytesReceived = sizeByte Then
+                    If bytesReceived >= sizeByte Then
                         continue_loop = False
                     End If
                 End While
@@ -551,12 +557,15 @@ Partial Public Class MainForm
         If strData.Contains("RNUM>") = True Then
             ' The count comes from the 16 characters after the 5-character "RNUM>" prefix, and
             ' BitConverter reads the first 4 converted bytes as a UInt32. If the reply lacks
-            ' "RNUM>", intRec stays 0 and the save still runs with that count.
+            ' "RNUM>", the save is not started.
             intRec = BitConverter.ToUInt32(ConvValueAsciiToByte(strData.Substring(5, 16), 16), 0)
             If intRec = 0 Then
                 MessageBox.Show("Record data is empty", mSystem.Model_Name)
                 Exit Sub
             End If
+        Else
+            MessageBox.Show("Unable to read number of records", mSystem.Model_Name)
+            Exit Sub
         End If
 
         MessageBox.Show(Save_File(CInt(intRec)), mSystem.Model_Name)
