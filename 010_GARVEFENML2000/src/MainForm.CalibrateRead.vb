@@ -148,19 +148,25 @@ Partial Public Class MainForm
 
             mCalInfo(0) = bdAiCals(0).DataSource
             mExtCalInfo(0) = bdExtCals(0).DataSource
+            mHivCal(0) = bdHivCals(0).DataSource
             ' grpCh3 is disabled for every channel, including 4.
             grpCh0to2.Enabled = True : grpCh3.Enabled = False
-            ' The 5V, 10V and 30V boxes are not set here, so they keep whatever btnRdAllCal last
-            ' wrote.
+            ' The 5V, 10V and 30V boxes are filled from mHivCal, as btnRdAllCal does.
             txtZero100mV.Text = mCalInfo(0).Zero_0_100_mV
             txtZero500mV.Text = mCalInfo(0).Zero_0_500_mV
             txtZero1V.Text = mCalInfo(0).Zero_0_1_Volt
             txtZero2V.Text = mCalInfo(0).Zero_0_2_Volt
+            txtZero5V.Text = mHivCal(0).Zero1
+            txtZero10V.Text = mHivCal(0).Zero2
+            txtZero30V.Text = mHivCal(0).Zero3
             txtZeroOther.Text = mExtCalInfo(0).Zero
             txtSpan100mV.Text = mCalInfo(0).Span_0_100_mV
             txtSpan500mV.Text = mCalInfo(0).Span_0_500_mV
             txtSpan1V.Text = mCalInfo(0).Span_0_1_Volt
             txtSpan2V.Text = mCalInfo(0).Span_0_2_Volt
+            txtSpan5V.Text = mHivCal(0).Span1
+            txtSpan10V.Text = mHivCal(0).Span2
+            txtSpan30V.Text = mHivCal(0).Span3
             txtSpanOther.Text = mExtCalInfo(0).Span
             txtCurrExe.Text = mExtCalInfo(0).Current_Execute
             txtResOffset.Text = mExtCalInfo(0).Resistor_Offset
@@ -171,16 +177,23 @@ Partial Public Class MainForm
             End If
             mCalInfo(1) = bdAiCals(1).DataSource
             mExtCalInfo(1) = bdExtCals(1).DataSource
+            mHivCal(1) = bdHivCals(1).DataSource
             grpCh0to2.Enabled = True : grpCh3.Enabled = False
             txtZero100mV.Text = mCalInfo(1).Zero_0_100_mV
             txtZero500mV.Text = mCalInfo(1).Zero_0_500_mV
             txtZero1V.Text = mCalInfo(1).Zero_0_1_Volt
             txtZero2V.Text = mCalInfo(1).Zero_0_2_Volt
+            txtZero5V.Text = mHivCal(1).Zero1
+            txtZero10V.Text = mHivCal(1).Zero2
+            txtZero30V.Text = mHivCal(1).Zero3
             txtZeroOther.Text = mExtCalInfo(1).Zero
             txtSpan100mV.Text = mCalInfo(1).Span_0_100_mV
             txtSpan500mV.Text = mCalInfo(1).Span_0_500_mV
             txtSpan1V.Text = mCalInfo(1).Span_0_1_Volt
             txtSpan2V.Text = mCalInfo(1).Span_0_2_Volt
+            txtSpan5V.Text = mHivCal(1).Span1
+            txtSpan10V.Text = mHivCal(1).Span2
+            txtSpan30V.Text = mHivCal(1).Span3
             txtSpanOther.Text = mExtCalInfo(1).Span
             txtCurrExe.Text = mExtCalInfo(1).Current_Execute
             txtResOffset.Text = mExtCalInfo(1).Resistor_Offset
@@ -191,16 +204,23 @@ Partial Public Class MainForm
             End If
             mCalInfo(2) = bdAiCals(2).DataSource
             mExtCalInfo(2) = bdExtCals(2).DataSource
+            mHivCal(2) = bdHivCals(2).DataSource
             grpCh0to2.Enabled = True : grpCh3.Enabled = False
             txtZero100mV.Text = mCalInfo(2).Zero_0_100_mV
             txtZero500mV.Text = mCalInfo(2).Zero_0_500_mV
             txtZero1V.Text = mCalInfo(2).Zero_0_1_Volt
             txtZero2V.Text = mCalInfo(2).Zero_0_2_Volt
+            txtZero5V.Text = mHivCal(2).Zero1
+            txtZero10V.Text = mHivCal(2).Zero2
+            txtZero30V.Text = mHivCal(2).Zero3
             txtZeroOther.Text = mExtCalInfo(2).Zero
             txtSpan100mV.Text = mCalInfo(2).Span_0_100_mV
             txtSpan500mV.Text = mCalInfo(2).Span_0_500_mV
             txtSpan1V.Text = mCalInfo(2).Span_0_1_Volt
             txtSpan2V.Text = mCalInfo(2).Span_0_2_Volt
+            txtSpan5V.Text = mHivCal(2).Span1
+            txtSpan10V.Text = mHivCal(2).Span2
+            txtSpan30V.Text = mHivCal(2).Span3
             txtSpanOther.Text = mExtCalInfo(2).Span
             txtCurrExe.Text = mExtCalInfo(2).Current_Execute
             txtResOffset.Text = mExtCalInfo(2).Resistor_Offset
@@ -211,16 +231,23 @@ Partial Public Class MainForm
             End If
             mCalInfo(3) = bdAiCals(3).DataSource
             mExtCalInfo(3) = bdExtCals(3).DataSource
+            mHivCal(3) = bdHivCals(3).DataSource
             grpCh0to2.Enabled = True : grpCh3.Enabled = False
             txtZero100mV.Text = mCalInfo(3).Zero_0_100_mV
             txtZero500mV.Text = mCalInfo(3).Zero_0_500_mV
             txtZero1V.Text = mCalInfo(3).Zero_0_1_Volt
             txtZero2V.Text = mCalInfo(3).Zero_0_2_Volt
+            txtZero5V.Text = mHivCal(3).Zero1
+            txtZero10V.Text = mHivCal(3).Zero2
+            txtZero30V.Text = mHivCal(3).Zero3
             txtZeroOther.Text = mExtCalInfo(3).Zero
             txtSpan100mV.Text = mCalInfo(3).Span_0_100_mV
             txtSpan500mV.Text = mCalInfo(3).Span_0_500_mV
             txtSpan1V.Text = mCalInfo(3).Span_0_1_Volt
             txtSpan2V.Text = mCalInfo(3).Span_0_2_Volt
+            txtSpan5V.Text = mHivCal(3).Span1
+            txtSpan10V.Text = mHivCal(3).Span2
+            txtSpan30V.Text = mHivCal(3).Span3
             txtSpanOther.Text = mExtCalInfo(3).Span
             txtCurrExe.Text = mExtCalInfo(3).Current_Execute
             txtResOffset.Text = mExtCalInfo(3).Resistor_Offset
@@ -286,7 +313,7 @@ Partial Public Class MainForm
         txtSpanPresur.Text = BscAiCalInfo.DataSource.Span1_4
         txtZeroPresur.Text = BscAiCalInfo.DataSource.Zero1_4
 
-        ' Unlike numChannel_ValueChanged, this also fills the 5V, 10V and 30V boxes from mHivCal.
+        ' As in numChannel_ValueChanged, the 5V, 10V and 30V boxes are filled from mHivCal.
         If numChannel.Value = 1 Then
 
             txtZero100mV.Text = mCalInfo(0).Zero_0_100_mV
@@ -383,6 +410,10 @@ Partial Public Class MainForm
         Dim lNum As Int16
 
         mSystem = BscSystemInfo.DataSource
+        If mHwConfig.CurrentChannel Is Nothing OrElse Not mHwConfig.CurrentChannel.Connected Then
+            MessageBox.Show("USB Port is disconnected", mSystem.Model_Name)
+            Exit Sub
+        End If
         ' Gain is required because its index goes into the request.
         If cbxGain.Text = "" Then
             MessageBox.Show("Please select gain before value", mSystem.Model_Name)
@@ -432,6 +463,10 @@ Partial Public Class MainForm
         Dim lNum As Int16
 
         mSystem = BscSystemInfo.DataSource
+        If mHwConfig.CurrentChannel Is Nothing OrElse Not mHwConfig.CurrentChannel.Connected Then
+            MessageBox.Show("USB Port is disconnected", mSystem.Model_Name)
+            Exit Sub
+        End If
         If cbxGain.Text = "" Then
             MessageBox.Show("Please select gain before value", mSystem.Model_Name)
             Exit Sub
