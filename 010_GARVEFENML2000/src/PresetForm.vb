@@ -136,7 +136,12 @@ Public Class PresetForm
                 Array.Resize(mData, 1)
                 str = ConvByteToAscii(mData)
 
-                wCnt = CLng(txtCounter.Text)
+                Try
+                    wCnt = CLng(txtCounter.Text)
+                Catch ex As InvalidCastException
+                    MessageBox.Show("This value is not a number, please make sure that the value is a number.", mSystem.Model_Name)
+                    Exit Sub
+                End Try
                 ' These checks keep wCnt within the UInt32 range, so CUInt cannot overflow.
                 If wCnt > 4294967295 Then
                     MessageBox.Show("This value is more than 4294967295, please make sure that the value is in range.", mSystem.Model_Name)
