@@ -572,7 +572,8 @@ Partial Public Class MainForm
             End If
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, mSystem.Model_Name)
+            Exit Sub
         End Try
 
         ' Reached when some log text came back.
