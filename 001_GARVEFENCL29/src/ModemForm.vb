@@ -158,6 +158,7 @@ Public Class ModemForm
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         If Not mHwConfig.CurrentChannel.SendMessage(sendBuf) Then
             MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
+            Exit Sub
         End If
         recBuf = mHwConfig.CurrentChannel.GetByteData()
         status = System.Text.Encoding.ASCII.GetString(recBuf)

@@ -79,6 +79,7 @@ Partial Public Class MainForm
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         If mHwConfig.CurrentChannel.SendMessage(sendBytes) = False Then
             MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
+            Exit Sub
         End If
 
         Dim respBytes As Byte() = mHwConfig.CurrentChannel.GetByteData()

@@ -93,6 +93,7 @@ Partial Public Class MainForm
 
         If mHwConfig.CurrentChannel.SendMessage(sndByte) = False Then
             MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, mSystem.Model_Name)
+            Exit Sub
         End If
 
         RespByte = mHwConfig.CurrentChannel.GetByteData
