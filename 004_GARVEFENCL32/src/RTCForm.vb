@@ -54,16 +54,19 @@ Public Class RTCForm
             ' each of month and day. Characters 13-14 are skipped; in the frame the buttons write,
             ' that slot holds the day of week. Then come hour, minute and second. For example,
             ' "RRTC>07DD0101020C1E2D" gives 2013-01-01 12:30:45.
-            Dim yy As UInt16 = Convert.ToUInt16(strMessage.Substring(5, 4), 16)
-            Dim mo As Byte = Convert.ToByte(strMessage.Substring(9, 2), 16)
-            Dim dd As Byte = Convert.ToByte(strMessage.Substring(11, 2), 16)
-            Dim hh As Byte = Convert.ToByte(strMessage.Substring(15, 2), 16)
-            Dim mi As Byte = Convert.ToByte(strMessage.Substring(17, 2), 16)
-            Dim ss As Byte = Convert.ToByte(strMessage.Substring(19, 2), 16)
+            Try
+                Dim yy As UInt16 = Convert.ToUInt16(strMessage.Substring(5, 4), 16)
+                Dim mo As Byte = Convert.ToByte(strMessage.Substring(9, 2), 16)
+                Dim dd As Byte = Convert.ToByte(strMessage.Substring(11, 2), 16)
+                Dim hh As Byte = Convert.ToByte(strMessage.Substring(15, 2), 16)
+                Dim mi As Byte = Convert.ToByte(strMessage.Substring(17, 2), 16)
+                Dim ss As Byte = Convert.ToByte(strMessage.Substring(19, 2), 16)
 
-            ' A short reply, non-hex text or an invalid date throws here, and this method does not
-            ' catch it.
-            dtModule.Value = New Date(yy, mo, dd, hh, mi, ss)
+                dtModule.Value = New Date(yy, mo, dd, hh, mi, ss)
+            Catch ex As Exception
+                ' A short reply, non-hex text or an invalid date is skipped; the next tick polls
+                ' again.
+            End Try
         End If
     End Sub
 
