@@ -169,8 +169,8 @@ Public Class UploadForm
 
             ' Waiting for data
             For li_Delay = 0 To 19
-                ' receiveDone is only set when a read returns 0 bytes. The reply is therefore
-                ' collected until the server closes the connection, or until 20 waits of 3 s pass.
+                ' receiveDone is set when the acknowledgement text has arrived or a read returns
+                ' 0 bytes. Otherwise the reply is collected until 20 waits of 3 s pass.
                 If receiveDone.WaitOne(3000) = True Then
                     If client.Connected = False Then
                         ShowMessage("connection has failed")
@@ -208,13 +208,17 @@ Public Class UploadForm
             bytesRead = client.EndReceive(ar)
 
             ' Zero bytes means the remote side closed the connection. Any other count keeps the
-            ' receive chain going on the same StateObject.
+            ' receive chain going on the same StateObject until the acknowledgement has arrived.
             If bytesRead > 0 Then
                 ' Append the text into result string
                 state.sb.Append(Encoding.ASCII.GetString(state.buffer, 0, bytesRead))
 
-                ' Get the rest of the data.
-                client.BeginReceive(state.buffer, 0, state.BufferSize, SocketFlags.None, New AsyncCallback(AddressOf ReceiveCallback), state)
+                If state.sb.ToString().Contains("Ok:UDTTG") Then
+                    receiveDone.Set()
+                Else
+                    ' Get the rest of the data.
+                    client.BeginReceive(state.buffer, 0, state.BufferSize, SocketFlags.None, New AsyncCallback(AddressOf ReceiveCallback), state)
+                End If
             Else
                 ' Finish the work, signal the completely event
                 receiveDone.Set()
