@@ -125,14 +125,14 @@ Public Class UploadForm
             ' Retrieve the socket from the state object.
             Dim client As Socket = CType(ar.AsyncState, Socket)
 
-            ' Signal that the data has been sent.
-            sendDone.Set()
-
             ' Complete sending the data to the remote device.
             client.EndSend(ar)
         Catch e As Exception
             Console.WriteLine(e.ToString())
         End Try
+
+        ' Signal that the send has completed.
+        sendDone.Set()
     End Sub
 
     Private Function SocketReceive(ByVal client As Socket) As String
@@ -203,6 +203,7 @@ Public Class UploadForm
 
         Catch e As Exception
             Console.WriteLine(e.ToString())
+            receiveDone.Set()
 
         End Try
     End Sub
