@@ -22,7 +22,9 @@ Partial Public Class MainForm
         'array of available brush colors - same as draw functions
         brh = New Brush() {Brushes.Red, Brushes.Yellow, Brushes.Pink, Brushes.Green, Brushes.Orange, Brushes.LightBlue, Brushes.Violet}
         day = New String() {"Sun", "Mon", "Tue", "Wed", "Thu", "Fri", "Sat"}
+        Dim oldImage As Image = picBoxRec.Image
         picBoxRec.Image = bmp
+        If oldImage IsNot Nothing AndAlso oldImage IsNot bmp Then oldImage.Dispose()
         'Draw record table
         Using g As Graphics = Graphics.FromImage(picBoxRec.Image)
             ' 321 by 301 covers 8 columns of 40 and 25 rows of 12, plus the closing border pixel.
@@ -73,6 +75,7 @@ Partial Public Class MainForm
                     End If
                 Next
             Next
+            fnt.Dispose()
         End Using
         picBoxRec.Invalidate()
     End Sub

@@ -630,7 +630,9 @@ Partial Public Class MainForm
         Dim brs As Brush() = New Brush() {Brushes.Red, Brushes.Yellow, Brushes.Pink, Brushes.Green, Brushes.Orange, Brushes.LightBlue, Brushes.Violet}
         Dim week As String() = New String() {weekDay.Sunday.ToString, weekDay.Monday.ToString, weekDay.Tuesday.ToString, _
                                              weekDay.Wednesday.ToString, weekDay.Thursday.ToString, weekDay.Friday.ToString, weekDay.Saturday.ToString}
+        Dim oldImage As Image = picBoxRec.Image
         picBoxRec.Image = bmp
+        If oldImage IsNot Nothing AndAlso oldImage IsNot bmp Then oldImage.Dispose()
         Using g As Graphics = Graphics.FromImage(picBoxRec.Image)
             ' Gives the new bitmap a white background under the grid.
             g.FillRectangle(Brushes.White, New Rectangle(0, 0, 321, 301))
@@ -680,6 +682,7 @@ Partial Public Class MainForm
                     End If
                 Next x
             Next y
+            fnt.Dispose()
         End Using
         ' Drawing into the bitmap does not repaint the control, so Invalidate is needed.
         picBoxRec.Invalidate()
