@@ -43,6 +43,7 @@ Partial Public Class MainForm
             MsgBox("USB Port is disconnected")
             Exit Sub
         End If
+        Dim bModemOn As Boolean = False
         Try
             '-- #FF(SG)MCTL
             progressBar.Value = 0
@@ -52,6 +53,7 @@ Partial Public Class MainForm
             progressBar.PerformStep()
 
             Dim cmdBytes() As Byte = System.Text.Encoding.ASCII.GetBytes("#FFMCTL01" & vbCr)
+            bModemOn = True
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
 
             If Not mHwConfig.CurrentChannel.SendMessage(cmdBytes) Then
@@ -152,8 +154,9 @@ Partial Public Class MainForm
             End If
             progressBar.PerformStep() '--- 15
 
-            ' MCTL00 is sent only if every earlier step succeeded. Any exception above skips it.
+            ' Any exception above jumps to Catch, which sends MCTL00 instead.
             cmdBytes = System.Text.Encoding.ASCII.GetBytes("#FFMCTL00" & vbCr)
+            bModemOn = False
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If Not mHwConfig.CurrentChannel.SendMessage(cmdBytes) Then
                 Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
@@ -167,6 +170,10 @@ Partial Public Class MainForm
                 MsgBox("Read modem completely")
             End If
         Catch ex As Exception
+            If bModemOn Then
+                mHwConfig.CurrentChannel.ReceiveTimeout = 1000
+                mHwConfig.CurrentChannel.SendMessage(System.Text.Encoding.ASCII.GetBytes("#FFMCTL00" & vbCr))
+            End If
             MsgBox(ex.Message)
         Finally
             progressBar.Visible = False

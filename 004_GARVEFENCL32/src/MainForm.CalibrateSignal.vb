@@ -342,6 +342,7 @@ Partial Public Class MainForm
             Return
         End If
         setWaitCursor()
+        Dim bModemOn As Boolean = False
         Try
             Dim lByteArr As Byte()
             Dim lByteResp As Byte()
@@ -356,6 +357,7 @@ Partial Public Class MainForm
             progressBar.PerformStep()
 
             lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFMCTL01" + Chr(13))
+            bModemOn = True
 
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             mHwConfig.CurrentChannel.ClearRevBuffer()
@@ -489,9 +491,10 @@ Partial Public Class MainForm
 
             progressBar.PerformStep()
 
-            ' Sent only after the signal has been read. If any earlier step throws, this frame is
-            ' not sent.
+            ' Sent after the signal has been read. If any earlier step throws, the Catch sends
+            ' this frame instead.
             lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFMCTL00" + Chr(13))
+            bModemOn = False
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If Not mHwConfig.CurrentChannel.SendMessage(lByteArr) Then
                 setDefaultCursor()
@@ -509,6 +512,10 @@ Partial Public Class MainForm
             End If
 
         Catch ex As Exception
+            If bModemOn Then
+                mHwConfig.CurrentChannel.ReceiveTimeout = 1000
+                mHwConfig.CurrentChannel.SendMessage(System.Text.Encoding.ASCII.GetBytes("#FFMCTL00" + Chr(13)))
+            End If
             MessageBox.Show(ex.Message, "Utility")
         Finally
             ' Finally restores the progress bar and button on every path. The cursor is reset

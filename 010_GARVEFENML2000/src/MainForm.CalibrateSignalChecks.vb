@@ -216,6 +216,7 @@ Partial Public Class MainForm
             Exit Sub
         End If
 
+        Dim bModemOn As Boolean = False
         Try
             ''----Progress Bar----
             progressBar.Value = 0
@@ -226,6 +227,7 @@ Partial Public Class MainForm
 
             ''----Start GPRS modem-------
             mSendCmd = Encoding.ASCII.GetBytes("#FFMCTL01" + ControlChars.Cr)
+            bModemOn = True
 
             ' Starts the modem. The signal and registration commands are sent between this and
             ' the MCTL00 stop below.
@@ -337,6 +339,7 @@ Partial Public Class MainForm
             ''----Stop GPRS modem-------
             progressBar.PerformStep()
             mSendCmd = Encoding.ASCII.GetBytes("#FFMCTL00" + ControlChars.Cr)
+            bModemOn = False
 
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If (mHwConfig.CurrentChannel.SendMessage(mSendCmd) = False) Then
@@ -354,6 +357,10 @@ Partial Public Class MainForm
             End If
 
         Catch ex As Exception
+            If bModemOn Then
+                mHwConfig.CurrentChannel.ReceiveTimeout = 1000
+                mHwConfig.CurrentChannel.SendMessage(Encoding.ASCII.GetBytes("#FFMCTL00" + ControlChars.Cr))
+            End If
             MessageBox.Show(ex.Message, mSystem.Model_Name)
             ' Exit Sub here still runs the Finally, so the bar is hidden and the button
             ' enabled again after every failure.
