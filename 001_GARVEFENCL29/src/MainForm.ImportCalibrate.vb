@@ -33,6 +33,9 @@ Partial Public Class MainForm
                 ' only its first half.
                 ReDim xBuffer(64 - 1)
                 spConfig = File.Open(opnRec.FileName, FileMode.Open, FileAccess.Read)
+                If spConfig.Length < 1088 Then
+                    Throw New EndOfStreamException("Config file is shorter than expected")
+                End If
 
                 'buffer data
                 'read all module info in system data

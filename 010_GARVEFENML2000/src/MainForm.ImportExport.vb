@@ -416,8 +416,9 @@ Partial Public Class MainForm
 
                 ReDim Data(63)
                 fs = File.Open(opnRec.FileName, FileMode.Open, FileAccess.Read)
-                ' If the file is shorter than the layout, Read fills fewer bytes and the rest of
-                ' Data keeps the previous block's bytes.
+                If fs.Length < 1088 Then
+                    Throw New EndOfStreamException("Config file is shorter than expected")
+                End If
                 fs.Read(Data, 0, 64)
 
                 Dim offset As Integer = 0

@@ -532,6 +532,9 @@ Partial Public Class MainForm
                 Dim data(63) As Byte
                 ' Opened read-only, so a file that only allows reading can still be imported.
                 dataStream = File.Open(opnRec.FileName, FileMode.Open, IO.FileAccess.Read)
+                If dataStream.Length < 640 Then
+                    Throw New EndOfStreamException("Config file is shorter than expected")
+                End If
 
                 '
                 ' FIRMWARE_INFO.
