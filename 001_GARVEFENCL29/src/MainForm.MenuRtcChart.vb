@@ -165,7 +165,7 @@ Partial Public Class MainForm
             Dim tmpByteData() As Byte = Encoding.ASCII.GetBytes("#FFSVCR" + Chr(13))
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If Not mHwConfig.CurrentChannel.SendMessage(tmpByteData) Then
-                Throw New Exception(mHwConfig.ErrMessage)
+                Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
             End If
             progressBar.PerformStep()
 

@@ -304,7 +304,7 @@ Partial Public Class MainForm
             pBytSnd = System.Text.ASCIIEncoding.ASCII.GetBytes("#FFSVCR" & vbCr)
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If mHwConfig.CurrentChannel.SendMessage(pBytSnd) = False Then
-                Throw New System.Exception(mHwConfig.ErrMessage)
+                Throw New System.Exception(mHwConfig.CurrentChannel.ErrMessage)
             End If
             ' This reuses the last Step of 16, so the steps add up to 92. The bar is then forced
             ' to Maximum once the save is confirmed.

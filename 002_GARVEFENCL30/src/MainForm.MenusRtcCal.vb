@@ -450,7 +450,7 @@ Partial Public Class MainForm
             Dim cmdSVCR() As Byte = System.Text.Encoding.ASCII.GetBytes("#FFSVCR" & vbCr)
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If Not mHwConfig.CurrentChannel.SendMessage(cmdSVCR) Then
-                Throw New Exception(mHwConfig.ErrMessage)
+                Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
             End If
             progressBar.PerformStep()
 

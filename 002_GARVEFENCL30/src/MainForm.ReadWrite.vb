@@ -494,7 +494,7 @@ Partial Public Class MainForm
             Dim save As Byte() = System.Text.Encoding.ASCII.GetBytes("#FFSVCR" + ControlChars.Cr)
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If Not mHwConfig.CurrentChannel.SendMessage(save) Then
-                Throw New Exception(mHwConfig.ErrMessage)
+                Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
             End If
 
             progressBar.PerformStep()

@@ -446,7 +446,7 @@ Partial Public Class MainForm
                             ' The cursor is reset here because the throw skips the
                             ' setDefaultCursor call at the end of this branch.
                             setDefaultCursor()
-                            Throw New Exception(mHwConfig.ErrMessage)
+                            Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
                         End If
                         progressBar.PerformStep()
                         cmdData = mHwConfig.CurrentChannel.GetByteData()

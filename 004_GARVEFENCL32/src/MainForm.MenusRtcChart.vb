@@ -99,7 +99,7 @@ Partial Public Class MainForm
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
 
             If mHwConfig.CurrentChannel.SendMessage(dataSend) = False Then
-                Throw New Exception(mHwConfig.ErrMessage)
+                Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
             End If
 
             progressBar.PerformStep()

@@ -229,7 +229,7 @@ Partial Public Class MainForm
 
             '// send command
             If Not mHwConfig.CurrentChannel.SendMessage(xCmd) Then
-                Throw New Exception(mHwConfig.ErrMessage)
+                Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
             End If
 
             '// receive result

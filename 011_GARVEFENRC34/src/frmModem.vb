@@ -322,7 +322,7 @@ Public Class frmModem
             ReDim Preserve SendBuf(12 + strResp.Length + 1)
             Encoding.ASCII.GetBytes(strResp, 0, strResp.Length, SendBuf, 14)
             If Me.mHwConfig.CurrentChannel.SendMessage(SendBuf) = False Then
-                Throw New Exception(Me.mHwConfig.ErrMessage)
+                Throw New Exception(Me.mHwConfig.CurrentChannel.ErrMessage)
             End If
             RecvBuf = Me.mHwConfig.CurrentChannel.GetByteData()
             strResp = Encoding.ASCII.GetString(RecvBuf)
