@@ -35,14 +35,14 @@ Partial Public Class MainForm
                 ElseIf radDiStatuses(v).Checked = True Then
                     ' Each status input adds one bit to the same byte, bit 0 for input 0 and bit 1
                     ' for input 1, so that byte of bytDst has to start at zero. The byte is
-                    ' counted in the returned size at input 1.
+                    ' counted in the returned size after the last status input.
                     If (BitConverter.ToSingle(vByte, intVByteIdx) = 0.0F) Then
                         bytDst(intDstSz) += 0 << bytDI
                     Else
                         bytDst(intDstSz) += 1 << bytDI
                     End If
                     bytDI += 1
-                    If (v = 1) Then
+                    If (v = 1) OrElse Not (chkDiCtrls(1).Checked = True AndAlso radDiStatuses(1).Checked = True) Then
                         intDstSz += 1
                     End If
                 End If

@@ -210,7 +210,7 @@ Partial Public Class MainForm
                         bytDst(sDst) = CType(bytDst(sDst) + (1 << sShift), Byte)
                     End If
                     sShift = CType(sShift + 1, Byte)
-                    If i = 1 Then
+                    If i = 1 OrElse Not (chkDiCtrls(1).Checked = True AndAlso radDiStatuses(1).Checked = True) Then
                         sDst += 1
                     End If
                 End If

@@ -456,8 +456,8 @@ Partial Public Class MainForm
                     End If
                     statusBit += 1
 
-                    ' The status byte is closed only after the second digital input.
-                    If compt = 1 Then dstPos += 1
+                    ' The status byte is closed after the last status digital input.
+                    If compt = 1 OrElse Not (chkDiCtrls(1).Checked = True AndAlso radDiStatuses(1).Checked = True) Then dstPos += 1
                 End If
 
             End If
