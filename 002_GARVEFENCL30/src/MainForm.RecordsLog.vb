@@ -149,11 +149,11 @@ Partial Public Class MainForm
                 If (num2Read > 37268) Then
                     num2Save = 32768
                 Else
-                    num2Save = total
+                    num2Save = num2Read
                 End If
 
                 ' X4 gives at least four hex digits, so 300 becomes "012C".
-                strResponse = num2Read.ToString("X4")
+                strResponse = num2Save.ToString("X4")
                 bytResp = System.Text.Encoding.ASCII.GetBytes("#FFRRE2" & strResponse & vbCr)
                 mHwConfig.CurrentChannel.ReceiveTimeout = 1000
 
