@@ -174,11 +174,17 @@ Partial Public Class MainForm
                 curCH.COMPort.Write(bytResp, 0, bytResp.Length)
                 ReDim bytResp(numBufByte1)
                 Dim numByteAvailable As Integer
-                ' Loops until exactly numBufByte1 bytes have arrived. The buffer holds one spare
-                ' byte.
+                ' Loops until exactly numBufByte1 bytes have arrived, and throws when no byte
+                ' arrives within 1000 ms. The buffer holds one spare byte.
+                Dim lastDataTime As DateTime = DateTime.Now
                 While (isReadMore = True)
                     numByteAvailable = curCH.COMPort.BytesToRead
                     numByteAvailable = curCH.COMPort.Read(bytResp, numByteRead, numByteAvailable)
+                    If numByteAvailable > 0 Then
+                        lastDataTime = DateTime.Now
+                    ElseIf (DateTime.Now - lastDataTime).TotalMilliseconds > 1000 Then
+                        Throw New Exception("Download timeout")
+                    End If
                     numByteRead += numByteAvailable
                     sent += numByteAvailable
                     ' With Maximum 100 and 1000 records (31000 bytes), 15500 bytes received show

@@ -340,12 +340,18 @@ Partial Public Class MainForm
                 End If
                 USBPort.COMPort.Write(strCmd, 0, strCmd.Length)
                 ' ReDim gives iRead + 1 bytes, and the loop stops when exactly iRead bytes have
-                ' arrived.
+                ' arrived, or throws when no byte arrives within 1000 ms.
                 ReDim strCmd(iRead)
+                Dim lastDataTime As DateTime = DateTime.Now
                 Do While (Flag)
                     ' Read all immediately available bytes
                     nReadFirst = USBPort.COMPort.BytesToRead
                     nBuffFirst = USBPort.COMPort.Read(strCmd, iBuffer, nReadFirst)
+                    If nBuffFirst > 0 Then
+                        lastDataTime = DateTime.Now
+                    ElseIf (DateTime.Now - lastDataTime).TotalMilliseconds > 1000 Then
+                        Throw New Exception("Download timeout")
+                    End If
 
                     iBuffer += nBuffFirst
                     sum += nBuffFirst

@@ -111,12 +111,18 @@ Partial Public Class MainForm
                 If channelUSB.COMPort.BytesToRead > 0 Then channelUSB.COMPort.ReadExisting()
 
                 channelUSB.COMPort.Write(bytSD, 0, bytSD.Length)
-                ' VB array bounds give Total_Buff + 1 bytes. The loop below exits only once
-                ' exactly Total_Buff bytes have been read.
+                ' VB array bounds give Total_Buff + 1 bytes. The loop below exits once exactly
+                ' Total_Buff bytes have been read, and throws when no byte arrives within 1000 ms.
                 bytSD = New Byte(Total_Buff) {}
+                Dim lastDataTime As DateTime = DateTime.Now
                 While read_ret = True
                     rc = channelUSB.COMPort.BytesToRead
                     rc = channelUSB.COMPort.Read(bytSD, Ptr_data, rc)
+                    If rc > 0 Then
+                        lastDataTime = DateTime.Now
+                    ElseIf (DateTime.Now - lastDataTime).TotalMilliseconds > 1000 Then
+                        Throw New Exception("Download timeout")
+                    End If
                     Ptr_data += rc
                     downtotal += rc
                     ' Example: 2150 of 4300 bytes with Maximum 100 gives 50.

@@ -662,10 +662,16 @@ Partial Public Class MainForm
                     Dim nByte As Int32
 
                     ' This keeps reading whatever has arrived until exactly nLength bytes of this
-                    ' block are buffered.
+                    ' block are buffered, and throws when no byte arrives within 1000 ms.
+                    Dim lastDataTime As DateTime = DateTime.Now
                     Do While waitloop = True
                         nByte = .COMPort.BytesToRead
                         nByte = .COMPort.Read(sndByte, iCnt, nByte)
+                        If nByte > 0 Then
+                            lastDataTime = DateTime.Now
+                        ElseIf (DateTime.Now - lastDataTime).TotalMilliseconds > 1000 Then
+                            Throw New System.Exception("Download timeout")
+                        End If
                         iCnt = iCnt + nByte
                         iReadNum = iReadNum + nByte
                         ' nBytes is an Object, so this division is late-bound under Option Strict
