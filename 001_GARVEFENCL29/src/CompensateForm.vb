@@ -199,12 +199,12 @@ Public Class CompensateForm
             Dim returnMessage As Byte() = mHwConfig.CurrentChannel.GetByteData
             Dim myResponseString As String = System.Text.Encoding.ASCII.GetString(returnMessage)
 
-            ' Contains matches anywhere in the reply, but the payload is taken from index 5, right
-            ' after the five-character "RINP>" when it starts the reply. A reply shorter than 61
-            ' characters makes Substring throw.
+            ' Contains matches anywhere in the reply, and the payload is taken right after the
+            ' five-character "RINP>" wherever it starts. Fewer than 56 characters after it make
+            ' Substring throw.
             If myResponseString.Contains("RINP>") Then
                 'get AI
-                Dim inputBytes() As Byte = ConvValueAsciiToByte(myResponseString.Substring(5, 56), 56)
+                Dim inputBytes() As Byte = ConvValueAsciiToByte(myResponseString.Substring(myResponseString.IndexOf("RINP>") + 5, 56), 56)
                 ' The four Singles use bytes 0 to 15 in the machine's byte order. On little-endian
                 ' Windows the first hex pair is the lowest byte of channel 1's value.
                 Dim ai1Value As Single = BitConverter.ToSingle(inputBytes, 0)
@@ -316,7 +316,7 @@ Public Class CompensateForm
 
         If myResponseString.Contains("RINP>") Then
             'get AI
-            Dim inputBytes() As Byte = ConvValueAsciiToByte(myResponseString.Substring(5, 56), 56)
+            Dim inputBytes() As Byte = ConvValueAsciiToByte(myResponseString.Substring(myResponseString.IndexOf("RINP>") + 5, 56), 56)
             Dim ai1Value As Single = BitConverter.ToSingle(inputBytes, 0)
             Dim ai2Value As Single = BitConverter.ToSingle(inputBytes, 4)
             Dim ai3Value As Single = BitConverter.ToSingle(inputBytes, 8)

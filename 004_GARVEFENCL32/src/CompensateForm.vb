@@ -173,10 +173,10 @@ Public Class CompensateForm
             Dim xStr As String = System.Text.Encoding.ASCII.GetString(xResp)
 
             If xStr.Contains("RINP>") Then
-                ' Takes the 56 characters after the 5-character "RINP>" prefix, which assumes the
-                ' reply starts with that prefix. A reply shorter than 61 characters throws here.
+                ' Takes the 56 characters after the 5-character "RINP>" prefix, wherever it starts
+                ' in the reply. Fewer than 56 characters after the prefix throw here.
                 ' Those 56 hex characters fill bytes 0 to 27, and bytes 28 to 55 stay zero.
-                Dim TempByte() As Byte = ConvValueAsciiToByte(xStr.Substring(5, 56), 56)
+                Dim TempByte() As Byte = ConvValueAsciiToByte(xStr.Substring(xStr.IndexOf("RINP>") + 5, 56), 56)
                 ' The four Singles use bytes 0 to 15, which are the first 32 hex characters.
                 ' BitConverter follows machine byte order, so on little-endian Windows "0000803F"
                 ' gives 1.0.
@@ -268,7 +268,7 @@ Public Class CompensateForm
         If xStr.Contains("RINP>") Then
             ' As in the Refresh handler, this code is inside a Try, so a short reply or bad hex
             ' is reported in a message box.
-            Dim TempByte() As Byte = ConvValueAsciiToByte(xStr.Substring(5, 56), 56)
+            Dim TempByte() As Byte = ConvValueAsciiToByte(xStr.Substring(xStr.IndexOf("RINP>") + 5, 56), 56)
             Dim TempCurrAi1 As Single = BitConverter.ToSingle(TempByte, 0)
             Dim TempCurrAi2 As Single = BitConverter.ToSingle(TempByte, 4)
             Dim TempCurrAi3 As Single = BitConverter.ToSingle(TempByte, 8)
