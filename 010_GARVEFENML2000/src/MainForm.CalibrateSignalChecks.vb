@@ -397,9 +397,11 @@ Partial Public Class MainForm
             ''----Check Receiver-----
             mRecCmd = mHwConfig.CurrentChannel.GetByteData()
             mRecCmdStr = Encoding.ASCII.GetString(mRecCmd)
-            ' Any other reply ends silently.
+            ' Any other reply shows a failure message.
             If (mRecCmdStr.Contains("SVCR>OK")) Then
                 MessageBox.Show("Save Config OK", mSystem.Model_Name)
+            Else
+                MessageBox.Show("Save Config failed", mSystem.Model_Name)
             End If
         End If
     End Sub
