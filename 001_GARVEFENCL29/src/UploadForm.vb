@@ -474,7 +474,7 @@ Public Class UploadForm
                     i = 0
                     For Each ctrlAi As CheckBox In chkAiCtrls
                         If ctrlAi.Checked Then
-                            tmpSng = CType(values(i), Single)
+                            tmpSng = Single.Parse(values(i), Globalization.CultureInfo.InvariantCulture)
                             i = i + 1
                             floatByte = BitConverter.GetBytes(tmpSng)
                             ' BitConverter gives the low byte first on little-endian machines, so
@@ -489,7 +489,7 @@ Public Class UploadForm
 
                     For Each ctrlDi As CheckBox In chkDiCtrls
                         If ctrlDi.Checked Then
-                            tmpSng = CType(values(i), Single)
+                            tmpSng = Single.Parse(values(i), Globalization.CultureInfo.InvariantCulture)
                             i = i + 1
                             floatByte = BitConverter.GetBytes(tmpSng)
                             allData = allData + floatByte(3).ToString("X2")

@@ -485,7 +485,7 @@ Public Class UploadForm
                             ' i counts only checked channels, so the line's values must hold the
                             ' checked channels in AI-then-DI order. This is the same order used by
                             ' BuildTagNumberList and GetRecordHexLength.
-                            Dim AiValue As Single = CSng(pData(i))
+                            Dim AiValue As Single = Single.Parse(pData(i), Globalization.CultureInfo.InvariantCulture)
                             i = i + 1
                             buff = BitConverter.GetBytes(AiValue)
                             ' Bytes are written in the reverse of BitConverter order. On a
@@ -499,7 +499,7 @@ Public Class UploadForm
                     Next
                     For Each chk In chkDiCtrls
                         If chk.Checked Then
-                            Dim DiValue As Single = CSng(pData(i))
+                            Dim DiValue As Single = Single.Parse(pData(i), Globalization.CultureInfo.InvariantCulture)
                             i = i + 1
                             buff = BitConverter.GetBytes(DiValue)
                             RequestStr += buff(3).ToString("X2")
