@@ -451,14 +451,21 @@ Partial Public Class MainForm
 
                 tempChannel.COMPort.Write(dByte, 0, dByte.Length)
                 ' ReDim gives bytesCount + 1 elements. The loop below stops at exactly bytesCount
-                ' bytes, so the last element stays unused.
+                ' bytes, so the last element stays unused, and throws when no byte arrives within
+                ' 1000 ms.
                 ReDim dByte(bytesCount)
+                Dim lastDataTime As DateTime = DateTime.Now
 
                 While streamReadFlag
 
                     Dim bytesRcvCount As Integer = tempChannel.COMPort.BytesToRead
 
                     bytesRcvCount = tempChannel.COMPort.Read(dByte, totalBytesRcv, bytesRcvCount)
+                    If bytesRcvCount > 0 Then
+                        lastDataTime = DateTime.Now
+                    ElseIf (DateTime.Now - lastDataTime).TotalMilliseconds > 1000 Then
+                        Throw New Exception("Download timeout")
+                    End If
                     totalBytesRcv += bytesRcvCount
                     actBytesCount += bytesRcvCount
                     ' reporting process

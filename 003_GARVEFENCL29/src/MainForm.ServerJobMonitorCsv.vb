@@ -679,11 +679,17 @@ Partial Public Class MainForm
                 comPort.Write(sendBytes, 0, sendBytes.Length)
                 ' An upper bound of Record_len gives one spare byte beyond the data.
                 ReDim Record_buf(Record_len)
-                ' This polls every 10 ms and ends only when exactly Record_len bytes have arrived.
-                ' There is no timeout in this loop.
+                ' This polls every 10 ms and ends when exactly Record_len bytes have arrived. It
+                ' throws when no byte arrives within 1000 ms.
+                Dim lastDataTime As DateTime = DateTime.Now
                 While (isReading = True)
                     ReadBytes_Temporary = comPort.BytesToRead
                     ReadBytes_Temporary = comPort.Read(Record_buf, readbytes, ReadBytes_Temporary)
+                    If ReadBytes_Temporary > 0 Then
+                        lastDataTime = DateTime.Now
+                    ElseIf (DateTime.Now - lastDataTime).TotalMilliseconds > 1000 Then
+                        Throw New Exception("Download timeout")
+                    End If
                     readbytes += ReadBytes_Temporary
                     downloadedBytes += ReadBytes_Temporary
                     ' downloadedBytes counts bytes over all chunks, so the bar fills once for the

@@ -107,10 +107,17 @@ Partial Public Class MainForm
                 DirectCast(mHwConfig.CurrentChannel, bcChannelUSB).COMPort.Write(cmds, 0, cmds.Length)
                 ReDim cmds(bytesToRead)
 
-                ' The loop ends only when readCount equals bytesToRead.
+                ' The loop ends when readCount equals bytesToRead, and throws when no byte arrives
+                ' within 1000 ms.
+                Dim lastDataTime As DateTime = DateTime.Now
                 While (tryAgain)
                     byteRead = DirectCast(mHwConfig.CurrentChannel, bcChannelUSB).COMPort.BytesToRead
                     byteRead = DirectCast(mHwConfig.CurrentChannel, bcChannelUSB).COMPort.Read(cmds, readCount, byteRead)
+                    If byteRead > 0 Then
+                        lastDataTime = DateTime.Now
+                    ElseIf (DateTime.Now - lastDataTime).TotalMilliseconds > 1000 Then
+                        Throw New Exception("Download timeout")
+                    End If
                     readCount = readCount + byteRead
                     byteReadingCount = byteReadingCount + byteRead
                     ' Example: with Maximum 100 and 31000 bytes expected, 3100 bytes read gives
