@@ -307,6 +307,56 @@ Public Class CL29Tests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A server that keeps the connection open after its answer, as the Keep-Alive that the
+    ''' upload asks for lets it: the upload ends on the answer, not on a closed connection.
+    ''' </summary>
+    <Fact>
+    Public Sub UploadForm_EndsOnTheAnswerOfAKeepAliveServer()
+        NewFile()
+        Dim lListener As New TcpListener(IPAddress.Loopback, 0)
+        lListener.Start()
+        Dim lOpen As New List(Of TcpClient)
+        Dim lServer As New Threading.Thread(Sub()
+                                                 Try
+                                                     Do
+                                                         Dim lClient As TcpClient = lListener.AcceptTcpClient()
+                                                         lOpen.Add(lClient)
+                                                         Dim lStream As NetworkStream = lClient.GetStream()
+                                                         lStream.ReadTimeout = 1000
+                                                         Dim lBuffer(4095) As Byte
+                                                         Try
+                                                             Do While lStream.Read(lBuffer, 0, lBuffer.Length) > 0
+                                                             Loop
+                                                         Catch ex As IOException
+                                                         End Try
+                                                         Dim lReply() As Byte = Text.Encoding.ASCII.GetBytes("HTTP/1.1 200 OK" & vbCrLf & "Content-Length: 10" & vbCrLf & "Connection: keep-alive" & vbCrLf & vbCrLf & "Ok:UDTTG,1")
+                                                         lStream.Write(lReply, 0, lReply.Length)
+                                                     Loop
+                                                 Catch ex As SocketException
+                                                 End Try
+                                             End Sub) With {.IsBackground = True}
+        lServer.Start()
+        With mConfig.MainDisp
+            .txtHostName.Text = "127.0.0.1"
+            .numPort.Value = CType(lListener.LocalEndpoint, IPEndPoint).Port
+            .txtPath.Text = "remote"
+        End With
+        Run(mConfig.MainDisp, "SetToNonBindingData")
+        File.WriteAllText("temp.bin", "00,00,0001,15,12,26,1.5,2.5,3.5,4.5" & vbCrLf)
+        Dim lStart As DateTime = DateTime.Now
+        Try
+            mConfig.UploadDisp.Show()
+            mConfig.UploadDisp.btnUpload.PerformClick()
+            Assert.Equal("Upload data completely", mConfig.UploadDisp.tlsLabel.Text)
+            Assert.True(DateTime.Now - lStart < TimeSpan.FromSeconds(30))
+        Finally
+            File.Delete("temp.bin")
+            lListener.Stop()
+            lOpen.ForEach(Sub(c) c.Close())
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Remote_OpensTheClientOfTheServer()
         Dim lForm As MainForm = NewFile().MainDisp
@@ -338,6 +388,13 @@ Public Class CL29Tests
         lForm.cbxGain.SelectedIndex = 1
         Click(lForm, "btnRdMaxRaw_Click")
         Assert.Equal("3795", lForm.txtMaxRaw.Text)
+        ' A gain typed in, not picked from the list, is asked for again: nothing is read.
+        lForm.numChannel.Value = 2
+        lForm.cbxGain.SelectedIndex = -1
+        lForm.cbxGain.Text = "2 V"
+        lForm.txtMaxRaw.Text = ""
+        Assert.Equal({"Please select gain before value"}, Answering(lForm, "btnRdMaxRaw_Click"))
+        Assert.Equal("", lForm.txtMaxRaw.Text)
         lForm.numChannel.Value = 4
         Assert.Equal("1", lForm.txtSpanPresur.Text)
 

@@ -120,6 +120,12 @@ Public Class CL30Tests
         Assert.Equal("Flow", lForms(1).txtAi3Name.Text.TrimEnd(Chr(0)))
         Assert.Equal("20 minute", lForms(1).cbxStartDelay.Text)
         Assert.False(lForms(1).chkRecTue.Checked)
+
+        ' A file cut short is refused, and the settings stay.
+        File.WriteAllBytes(lFile, File.ReadAllBytes(lFile).Take(1024).ToArray())
+        lForms(0).txtAi3Name.Text = "Level"
+        Assert.Equal({"Open", "Error: Config file is shorter than expected"}, Answering(Sub() Click(lForms(0), "tsBtnImport_Click"), lFile, "OK"))
+        Assert.Equal("Level", lForms(0).txtAi3Name.Text)
         File.Delete(lFile)
     End Sub
 
@@ -251,6 +257,9 @@ Public Class CL30Tests
             Assert.Equal("Release", lForm.btnAccess.Text)
 
             lForm.numChannel.Value = 2
+            ' Without a gain nothing is calibrated.
+            lForm.cbxGain.SelectedIndex = -1
+            Assert.Equal({"Please select gain before value"}, Answering(Sub() Click(lForm, "btnCalZeSp_Click"), "OK"))
             lForm.cbxGain.SelectedIndex = 1
             Assert.Equal({"Write zero-span comepletely"}, Answering(Sub() Click(lForm, "btnCalZeSp_Click"), "OK"))
             Click(lForm, "btnRdAllCal_Click")

@@ -381,11 +381,15 @@ Public Class CL32Tests
         mConfig.GetPageDT("Record_ITV").Rows(0)("Interval") = 300
         mConfig.GetPageDT("Digital_Info").Rows(1)("Name") = "Level"
         Assert.Equal({"Import config file complete"}, Answering(lForm, "mnImport_Click", lFile))
-        File.Delete(lFile)
         For Each lPage As DataTable In mConfig.DS.Tables.Cast(Of DataTable).Where(Function(t) t.TableName <> "SystemInfo")
             Assert.Equal(lExported.Tables(lPage.TableName).Rows.Cast(Of DataRow).SelectMany(Function(r) r.ItemArray), lPage.Rows.Cast(Of DataRow).SelectMany(Function(r) r.ItemArray))
         Next
         Assert.Equal("server.example", lForm.txtHostName.Text)
+
+        ' A file cut short, here without its tags, is refused.
+        File.WriteAllBytes(lFile, File.ReadAllBytes(lFile).Take(1088).ToArray())
+        Assert.Equal({"Error: Config file is incomplete"}, Answering(lForm, "mnImport_Click", lFile))
+        File.Delete(lFile)
     End Sub
 
     ' File > Write and File > Read run the toolbar's Write and Read, tags included.

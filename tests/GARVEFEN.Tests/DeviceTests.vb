@@ -64,6 +64,37 @@ Public Class DeviceTests
         lChannel.Disconnect()
     End Sub
 
+    ''' <summary>
+    ''' Scan new modules from the menu of a port's node that was right-clicked scans that port,
+    ''' whichever node was selected before.
+    ''' </summary>
+    <Fact>
+    Public Sub SerialScan_FromTheMenuOfTheRightClickedPort()
+        Using lExplorer As New frmExplorer
+            lExplorer.Show()
+            Dim lGarveFen As bpGarveFen = GetType(frmExplorer).GetField("mGarveFen", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(lExplorer)
+            Dim lChannel As bcChannelCOM = OpenPort(lGarveFen, "1", "1")
+            Dim lRun = Sub(xName As String, xArgs() As Object) GetType(frmExplorer).GetMethod(xName, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lExplorer, xArgs)
+            lRun("RefreshTree", Nothing)
+            lExplorer.tvw.SelectedNode = lExplorer.tvw.Nodes("LAN")
+            lRun("tvw_NodeMouseClick", {lExplorer.tvw, New TreeNodeMouseClickEventArgs(lExplorer.tvw.Nodes(lChannel.Name), MouseButtons.Right, 1, 0, 0)})
+            Dim lScan As frmCOMScanHw = Nothing
+            Dim lTimer As New Timer With {.Interval = 100}
+            AddHandler lTimer.Tick, Sub()
+                                        lScan = Application.OpenForms.OfType(Of frmCOMScanHw).FirstOrDefault
+                                        If lScan IsNot Nothing Then lScan.btnOk.PerformClick()
+                                    End Sub
+            lTimer.Start()
+            Try
+                lRun("smuSerialNodeScan_Click", {Nothing, EventArgs.Empty})
+            Finally
+                lTimer.Dispose()
+            End Try
+            Assert.Same(lChannel, lScan.mChannel)
+            lChannel.Disconnect()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub UsbSearch_ReadsUnknownModelAsDummy()
         Dim lGarveFen As bpGarveFen = DataStoreTests.StartGarveFen()

@@ -120,6 +120,43 @@ Public Class ML2000Tests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The input type written for each RTD item of an ML2100, whose names share a prefix.
+    ''' </summary>
+    <Fact>
+    Public Sub AiType_RtdItemsKeepTheirOwnCodes()
+        Dim lConfig As ML2000Config = StartGarveFen().NewHwConfig("ML2000-1.00.XX")
+        lConfig.GarveFen.AddHwConfigToList(lConfig)
+        Assert.Equal(CUShort(21), Run(lConfig.MainDisp, "ComboboxToAiType", "RTD Type PT 100"))
+        Assert.Equal(CUShort(22), Run(lConfig.MainDisp, "ComboboxToAiType", "RTD Type PT 1000"))
+    End Sub
+
+    ''' <summary>
+    ''' A WDA record of a status input: its status byte follows the time, also when the second
+    ''' input counts.
+    ''' </summary>
+    <Fact>
+    Public Sub WdaRecord_KeepsTheStatusByteOfTheFirstInput()
+        Dim lConfig As ML2000Config = StartGarveFen().NewHwConfig("ML2000-1.00.XX")
+        lConfig.GarveFen.AddHwConfigToList(lConfig)
+        Dim lForm As MainForm = lConfig.MainDisp
+        lForm.chkAi1.Checked = False
+        lForm.chkAi2.Checked = False
+        lForm.chkDi1.Checked = True
+        lForm.radDi1Status.Checked = True
+        lForm.chkDi2.Checked = False
+        Dim lRecord() As Byte = New Byte() {&HE8, 7, 1, 2, 3, 4, 5}.Concat(BitConverter.GetBytes(1.0F)).Concat(BitConverter.GetBytes(7UI)).ToArray()
+        Dim lFile(511) As Byte
+        Assert.Equal(7, Run(lForm, "RecordToFile", lRecord, lFile))
+        Assert.Equal(1, lFile(6))
+        lForm.chkDi2.Checked = True
+        lForm.radDi2Counter.Checked = True
+        Array.Clear(lFile, 0, lFile.Length)
+        Assert.Equal(11, Run(lForm, "RecordToFile", lRecord, lFile))
+        Assert.Equal(1, lFile(6))
+        Assert.Equal(7UI, BitConverter.ToUInt32(lFile, 7))
+    End Sub
+
     <Fact>
     Public Sub ExportImport_RoundTripsTheSettingsOfNewFiles()
         Dim lGarveFen As bpGarveFen = StartGarveFen()
@@ -248,6 +285,9 @@ Public Class ML2000Tests
             ' A value past the counter's range is refused before anything is sent.
             lPreset.txtCounter.Text = "4294967296"
             Assert.Equal({"This value is more than 4294967295, please make sure that the value is in range."}, Answering(Sub() Click(lPreset, "btnWrite_Click"), "OK"))
+            ' So is text that is no number.
+            lPreset.txtCounter.Text = "abc"
+            Assert.Equal({"This value is not a number, please make sure that the value is a number."}, Answering(Sub() Click(lPreset, "btnWrite_Click"), "OK"))
             Assert.Equal("RCNT>00286BEE", Raw(lConfig, "#FFRCNT01").Trim())
         Finally
             lConfig.CurrentChannel.Disconnect()
