@@ -241,7 +241,7 @@ Public Class UploadForm
         Return xResult
     End Function
 
-    Private Sub trackFromStatus(ByRef str As String)
+    Private Sub BuildTagStatusList(ByRef str As String)
         Dim aiCtrl As CheckBox
         Dim diCtrl As CheckBox
 
@@ -261,7 +261,7 @@ Public Class UploadForm
         str = str.TrimEnd(",")
     End Sub
 
-    Private Sub trackFromNtag(ByRef str As String)
+    Private Sub BuildTagNumberList(ByRef str As String)
         Dim aiCtrl As CheckBox
         Dim diCtrl As CheckBox
         Dim num As Integer
@@ -286,26 +286,26 @@ Public Class UploadForm
         str = str.TrimEnd(",")
     End Sub
 
-    Private Function trackGetSize() As Integer
+    Private Function GetRecordHexLength() As Integer
         Dim aiCtrl As CheckBox
         Dim diCtrl As CheckBox
-        Dim itmp As Integer
+        Dim hexLength As Integer
 
-        itmp = 0
+        hexLength = 0
         For Each aiCtrl In chkAiCtrls
             If aiCtrl.Checked Then
                 ' This adds eight hex characters per checked channel, one per float value.
-                itmp = itmp + Len("FFFFFFFF")
+                hexLength = hexLength + Len("FFFFFFFF")
             End If
         Next
 
         For Each diCtrl In chkDiCtrls
             If diCtrl.Checked Then
-                itmp = itmp + Len("FFFFFFFF")
+                hexLength = hexLength + Len("FFFFFFFF")
             End If
         Next
 
-        trackGetSize = itmp
+        GetRecordHexLength = hexLength
     End Function
 
     Private Function uploadData() As String
@@ -392,11 +392,11 @@ Public Class UploadForm
                 str = str & "&DEVICE=CL29_" & serialNumber & ControlChars.CrLf
                 str = str & "&COMMAND=UDTTG" & ControlChars.CrLf
                 str = str & "&DVINFO=MO:CL29,MN:" & deviceName & ",TB:" & tableName & ControlChars.CrLf
-                'Tracking Status
-                trackFromStatus(allData)
+                'Tag status list
+                BuildTagStatusList(allData)
                 str = str + "&TAGSTS=" & allData & ControlChars.CrLf
-                'Tracking Tag name
-                trackFromNtag(allData)
+                'Tag number list
+                BuildTagNumberList(allData)
                 str = str + "&TAGS=" & allData & ControlChars.CrLf
                 'Record number
                 str = str & "&RECNUM=" & CType(recCount, String) & ControlChars.CrLf
@@ -420,7 +420,7 @@ Public Class UploadForm
                 ' characters, plus 8 hex characters per checked channel. For example, 3 checked
                 ' channels and 1000 records give (18 + 24) * 1000 = 42000, plus the form text in
                 ' str. Everything is ASCII, so characters equal bytes.
-                contentLength = (18 + trackGetSize()) * recCount
+                contentLength = (18 + GetRecordHexLength()) * recCount
 
                 contentLength = contentLength + str.Length
 
