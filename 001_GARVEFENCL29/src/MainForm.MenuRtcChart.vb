@@ -606,25 +606,16 @@ Partial Public Class MainForm
         Dim braList() As Brush = New Brush() {Brushes.LightGray, Brushes.Tan, Brushes.Wheat, _
                                               Brushes.Gold, Brushes.LimeGreen, Brushes.DodgerBlue}
 
-        Dim passMid As Boolean = False
+        Dim crossedMidnight As Boolean = False
         Dim stH, stM, etH, etM, stSec, etSec As Integer
-        stH = tmRecStart1.Value.Hour + 1
-        stM = tmRecStart1.Value.Minute
-        etH = tmRecStop1.Value.Hour + 1
-        etM = tmRecStop1.Value.Minute
 
-        stSec = stH * 3600 + stM * 60
-        etSec = etH * 3600 + stM * 60
-
-        Dim rowHidx_zero As Integer = stH * YHEIGH + stM + 1
-        Dim rowH_One, rowH_Bal As Integer
-        rowH_One = 0
-        rowH_Bal = 0
+        Dim barTop As Integer
+        Dim barHeight, nextDayHeight As Integer
 
         ' With no interval controls the grid stays without bars.
         If IsNothing(recStartTime) = True Then Return
 
-        Dim stTimeRec As Integer
+        Dim prevStopSecs As Integer
         For itv As Integer = 0 To CInt(numTotalRec.Value - 1)
             stH = recStartTime(itv).Value.Hour
             stM = recStartTime(itv).Value.Minute
@@ -638,10 +629,10 @@ Partial Public Class MainForm
             ' Once an interval starts before the previous one stopped, it is taken to belong to
             ' the next day. From then on every later interval is drawn one weekday column to the
             ' right.
-            If passMid = False AndAlso itv > 0 Then
-                stTimeRec = recStopTime(itv - 1).Value.Hour * 3600 + recStopTime(itv - 1).Value.Minute * 60
-                If stTimeRec > stSec Then
-                    passMid = True
+            If crossedMidnight = False AndAlso itv > 0 Then
+                prevStopSecs = recStopTime(itv - 1).Value.Hour * 3600 + recStopTime(itv - 1).Value.Minute * 60
+                If prevStopSecs > stSec Then
+                    crossedMidnight = True
                 End If
             End If
 
@@ -651,65 +642,65 @@ Partial Public Class MainForm
 
             ' Row 0 is the weekday header, hence hour + 1. Example: start 08:25 gives stM = 5 and
             ' top = 9 * YHEIGH + 6.
-            rowHidx_zero = (stH + 1) * YHEIGH + stM + 1
-            rowH_One = 0 : rowH_Bal = 0
+            barTop = (stH + 1) * YHEIGH + stM + 1
+            barHeight = 0 : nextDayHeight = 0
             ' A start inside an hour first fills the rest of that hour, then counts whole hours
             ' from the next one.
-            If stM > 0 Then rowH_One = rowH_One + (YHEIGH - stM) : stH = stH + 1
+            If stM > 0 Then barHeight = barHeight + (YHEIGH - stM) : stH = stH + 1
             ' Equal start and stop means a full 24 hours, but only the first interval draws it.
             ' Later equal intervals get zero height.
             If stSec = etSec Then
                 If itv = 0 Then
-                    rowH_One = rowH_One + (24 - stH) * YHEIGH
-                    rowH_Bal = rowH_Bal + (etH * YHEIGH + etM)
+                    barHeight = barHeight + (24 - stH) * YHEIGH
+                    nextDayHeight = nextDayHeight + (etH * YHEIGH + etM)
                 End If
             ElseIf stSec < etSec Then
-                rowH_One = rowH_One + (etH - stH) * YHEIGH
-                rowH_One = rowH_One + etM
+                barHeight = barHeight + (etH - stH) * YHEIGH
+                barHeight = barHeight + etM
             Else
-                rowH_One = rowH_One + (24 - stH) * YHEIGH
-                rowH_Bal = rowH_Bal + etH * YHEIGH + etM
+                barHeight = barHeight + (24 - stH) * YHEIGH
+                nextDayHeight = nextDayHeight + etH * YHEIGH + etM
             End If
 
             Using paintBrush = Graphics.FromImage(picBoxRec.Image)
                 Dim wno As Integer
                 For wno = 1 To 7
                     If chkRecWeeks(wno - 1).Checked Then
-                        If passMid Then
+                        If crossedMidnight Then
                             ' Saturday (column 7) shifted to the next day wraps to the Sunday
                             ' column at x = 41.
                             If wno = 7 Then
-                                paintBrush.FillRectangle(braList(itv), New Rectangle(41, rowHidx_zero, 39, rowH_One))
-                                If rowH_One > 0 Then
-                                    paintBrush.DrawLine(Pens.Black, XWIDTH, rowHidx_zero - 1, 80, rowHidx_zero - 1)
-                                    paintBrush.DrawLine(Pens.Black, XWIDTH, rowHidx_zero + rowH_One - 1, 80, rowHidx_zero + rowH_One - 1)
+                                paintBrush.FillRectangle(braList(itv), New Rectangle(41, barTop, 39, barHeight))
+                                If barHeight > 0 Then
+                                    paintBrush.DrawLine(Pens.Black, XWIDTH, barTop - 1, 80, barTop - 1)
+                                    paintBrush.DrawLine(Pens.Black, XWIDTH, barTop + barHeight - 1, 80, barTop + barHeight - 1)
                                 End If
                             Else
-                                paintBrush.FillRectangle(braList(itv), New Rectangle((wno + 1) * XWIDTH + 1, rowHidx_zero, 39, rowH_One))
-                                If rowH_One > 0 Then
-                                    paintBrush.DrawLine(Pens.Black, (wno + 1) * XWIDTH, rowHidx_zero - 1, (wno + 2) * XWIDTH, rowHidx_zero - 1)
-                                    paintBrush.DrawLine(Pens.Black, (wno + 1) * XWIDTH, rowHidx_zero + rowH_One - 1, (wno + 2) * XWIDTH, rowHidx_zero + rowH_One - 1)
+                                paintBrush.FillRectangle(braList(itv), New Rectangle((wno + 1) * XWIDTH + 1, barTop, 39, barHeight))
+                                If barHeight > 0 Then
+                                    paintBrush.DrawLine(Pens.Black, (wno + 1) * XWIDTH, barTop - 1, (wno + 2) * XWIDTH, barTop - 1)
+                                    paintBrush.DrawLine(Pens.Black, (wno + 1) * XWIDTH, barTop + barHeight - 1, (wno + 2) * XWIDTH, barTop + barHeight - 1)
                                 End If
                             End If
                         Else
-                            paintBrush.FillRectangle(braList(itv), New Rectangle((wno * XWIDTH) + 1, rowHidx_zero, 39, rowH_One))
-                            If rowH_One > 0 Then
-                                paintBrush.DrawLine(Pens.Black, wno * XWIDTH, rowHidx_zero - 1, (wno + 1) * XWIDTH, rowHidx_zero - 1)
-                                paintBrush.DrawLine(Pens.Black, wno * XWIDTH, rowHidx_zero + rowH_One - 1, (wno + 1) * XWIDTH, rowHidx_zero + rowH_One - 1)
+                            paintBrush.FillRectangle(braList(itv), New Rectangle((wno * XWIDTH) + 1, barTop, 39, barHeight))
+                            If barHeight > 0 Then
+                                paintBrush.DrawLine(Pens.Black, wno * XWIDTH, barTop - 1, (wno + 1) * XWIDTH, barTop - 1)
+                                paintBrush.DrawLine(Pens.Black, wno * XWIDTH, barTop + barHeight - 1, (wno + 1) * XWIDTH, barTop + barHeight - 1)
                             End If
-                            If rowH_Bal > 0 Then
+                            If nextDayHeight > 0 Then
                                 If wno = 7 Then
                                     ' y = 13 is the first hour row, directly under the header.
-                                    paintBrush.FillRectangle(braList(itv), New Rectangle(41, 13, 39, rowH_Bal))
-                                    If rowH_Bal > 0 Then
+                                    paintBrush.FillRectangle(braList(itv), New Rectangle(41, 13, 39, nextDayHeight))
+                                    If nextDayHeight > 0 Then
                                         paintBrush.DrawLine(Pens.Black, XWIDTH, YHEIGH, 80, YHEIGH)
-                                        paintBrush.DrawLine(Pens.Black, XWIDTH, YHEIGH + rowH_Bal, 80, YHEIGH + rowH_Bal)
+                                        paintBrush.DrawLine(Pens.Black, XWIDTH, YHEIGH + nextDayHeight, 80, YHEIGH + nextDayHeight)
                                     End If
                                 Else
-                                    paintBrush.FillRectangle(braList(itv), New Rectangle((wno + 1) * XWIDTH + 1, 13, 39, rowH_Bal))
-                                    If rowH_Bal > 0 Then
+                                    paintBrush.FillRectangle(braList(itv), New Rectangle((wno + 1) * XWIDTH + 1, 13, 39, nextDayHeight))
+                                    If nextDayHeight > 0 Then
                                         paintBrush.DrawLine(Pens.Black, (wno + 1) * XWIDTH, YHEIGH, (wno + 2) * XWIDTH, YHEIGH)
-                                        paintBrush.DrawLine(Pens.Black, (wno + 1) * XWIDTH, YHEIGH + rowH_Bal, (wno + 2) * XWIDTH, YHEIGH + rowH_Bal)
+                                        paintBrush.DrawLine(Pens.Black, (wno + 1) * XWIDTH, YHEIGH + nextDayHeight, (wno + 2) * XWIDTH, YHEIGH + nextDayHeight)
                                     End If
                                 End If
                             End If
@@ -723,7 +714,7 @@ Partial Public Class MainForm
             ' After a midnight-crossing interval, all later intervals are drawn on the following
             ' day.
             If stSec > etSec Then
-                passMid = True
+                crossedMidnight = True
             End If
         Next
 
