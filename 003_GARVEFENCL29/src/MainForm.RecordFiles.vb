@@ -274,19 +274,18 @@ Partial Public Class MainForm
             Dim vByte() As Byte
             Dim sSendSize As Integer = 0
             Dim vTimeSign(2) As DateTime
-            Dim sSamp(1) As Integer
+            Dim sampleGapSecs(1) As Integer
             ' -1 marks that no previous record exists yet.
-            Dim vOffset() As Integer = {-1, 0}
-            Dim vstamp() As Integer = {-1, 0}
+            Dim daysSince2012() As Integer = {-1, 0}
+            Dim secondOfDay() As Integer = {-1, 0}
             Dim fileSuffix As Integer = 0
             Dim strNewFileName As String = FileName
             ' Days before each month in a non-leap year. The leap day is added separately for
             ' March onward.
-            Dim bytMonthDays() As Integer = New Integer() {0, 31, 59, 90, 120, 151, 181, 212, 243, 273, 304, 334}
+            Dim daysBeforeMonth() As Integer = New Integer() {0, 31, 59, 90, 120, 151, 181, 212, 243, 273, 304, 334}
             Dim LeapYear As Byte
             Dim state As StateRec = StateRec.FirstSamp
             Dim index As Integer = 0
-            Dim msg As String = ""
 
             progressBar.Value = 0
             progressBar.Visible = True
@@ -309,8 +308,8 @@ Partial Public Class MainForm
 
             Dim recordsInFile As UInt32 = 0
             mDownloadRecordSize = gMax_Rec_Size - 4 + 7
-            Dim total1 As Integer = total * mDownloadRecordSize
-            Dim sum As Integer = 0
+            Dim totalBytes As Integer = total * mDownloadRecordSize
+            Dim downloadedBytes As Integer = 0
             Dim remain As Integer = total
             Do
                 Dim Start_Count As Integer = 0
@@ -354,21 +353,20 @@ Partial Public Class MainForm
                     End If
 
                     iBuffer += nBuffFirst
-                    sum += nBuffFirst
-                    ' total1 is the whole download in bytes. Example: 1000 records of 31 bytes
+                    downloadedBytes += nBuffFirst
+                    ' totalBytes is the whole download in bytes. Example: 1000 records of 31 bytes
                     ' are 31000 bytes, so after 15500 bytes a bar with Maximum 100 shows 50.
-                    progressBar.Value = CInt(sum * progressBar.Maximum / total1)
-                    msg = "Download " + sum.ToString + " of " + total1.ToString + " Bytes"
-                    tlsLabel.Text = msg
+                    progressBar.Value = CInt(downloadedBytes * progressBar.Maximum / totalBytes)
+                    tlsLabel.Text = "Download " + downloadedBytes.ToString + " of " + totalBytes.ToString + " Bytes"
                     Refresh()
                     If (iBuffer = iRead) Then
                         Flag = False
                     End If
                 Loop
 
-                ' Records pass through a window of three slots. bytSRecord(2) is the current
-                ' record, (1) the previous one and (0) the one before. sSamp(0) is the gap from
-                ' (0) to (1) and sSamp(1) the gap from (1) to (2). The slots, times and gaps all
+                ' Records pass through a window of three slots. bytSRecord(2) is the current record,
+                ' (1) the previous one and (0) the one before. sampleGapSecs(0) is the gap from (0)
+                ' to (1) and sampleGapSecs(1) the gap from (1) to (2). The slots, times and gaps all
                 ' shift at the end of each pass.
                 Dim p As Integer = 0
                 While Start_Count > 0
@@ -393,41 +391,41 @@ Partial Public Class MainForm
                     ' below then ends the whole download and reports the message.
                     vTimeSign(2) = New DateTime(year, month, day, hour, minute, second)
                     ' Seconds since midnight. For example, 01:30:15 gives 5415.
-                    vstamp(1) = hour * 3600 + minute * 60 + second
+                    secondOfDay(1) = hour * 3600 + minute * 60 + second
                     LeapYear = CType(isLeapYear(year), Byte)
-                    vOffset(1) = 0
+                    daysSince2012(1) = 0
 
-                    ' vOffset(1) becomes a day number in which 1 January 2012 is day 1. Example: 5
-                    ' March 2013 gives 366 (for 2012) + 59 + 0 (2013 is not a leap year) + 5 =
-                    ' 430.
+                    ' daysSince2012(1) becomes a day number in which 1 January 2012 is day 1.
+                    ' Example: 5 March 2013 gives 366 (for 2012) + 59 + 0 (2013 is not a leap year) +
+                    ' 5 = 430.
                     For iYear As Integer = 2012 To (year - 1)
                         If (isLeapYear(iYear) = 1) Then
-                            vOffset(1) += 366
+                            daysSince2012(1) += 366
                         Else
-                            vOffset(1) += 365
+                            daysSince2012(1) += 365
                         End If
                     Next
-                    vOffset(1) += bytMonthDays(month - 1)
+                    daysSince2012(1) += daysBeforeMonth(month - 1)
                     If (month >= 3) Then
-                        vOffset(1) += LeapYear
+                        daysSince2012(1) += LeapYear
                     End If
-                    vOffset(1) += day
+                    daysSince2012(1) += day
 
-                    ' sSamp(1) is the gap in seconds from the previous record. On the same day it
-                    ' is the difference of seconds since midnight. On the next day it wraps
+                    ' sampleGapSecs(1) is the gap in seconds from the previous record. On the same
+                    ' day it is the difference of seconds since midnight. On the next day it wraps
                     ' through midnight: 23:50:00 (85800) to 00:10:00 (600) gives 86400 - 85800 +
                     ' 600 = 1200. Two or more days apart counts as 86400. The first record gets 0
-                    ' because vOffset(0) starts at -1.
-                    If (vOffset(0) <> -1) Then
-                        If (vOffset(1) - vOffset(0)) = 0 Then
-                            sSamp(1) = vstamp(1) - vstamp(0)
-                        ElseIf (vOffset(1) - vOffset(0)) = 1 Then
-                            sSamp(1) = 86400 - vstamp(0) + vstamp(1)
+                    ' because daysSince2012(0) starts at -1.
+                    If (daysSince2012(0) <> -1) Then
+                        If (daysSince2012(1) - daysSince2012(0)) = 0 Then
+                            sampleGapSecs(1) = secondOfDay(1) - secondOfDay(0)
+                        ElseIf (daysSince2012(1) - daysSince2012(0)) = 1 Then
+                            sampleGapSecs(1) = 86400 - secondOfDay(0) + secondOfDay(1)
                         Else
-                            sSamp(1) = 86400
+                            sampleGapSecs(1) = 86400
                         End If
                     Else
-                        sSamp(1) = 0
+                        sampleGapSecs(1) = 0
                     End If
 
                     ' A file is written only once two consecutive gaps agree. FirstSamp takes the
@@ -483,12 +481,12 @@ Partial Public Class MainForm
 
 
                         Case StateRec.StartSamp
-                            sSamp(0) = 0
+                            sampleGapSecs(0) = 0
                             ' A gap above 3600 s, below 65535 s and not a whole number of hours
                             ' puts the previous record in a file of its own with rate 0 and a NaN
                             ' padding record. The scan then starts over. All other gaps, including
                             ' 86400, go on to ConfirmSamp.
-                            If sSamp(1) > 3600 AndAlso sSamp(1) < 65535 AndAlso sSamp(1) Mod 3600 <> 0 Then
+                            If sampleGapSecs(1) > 3600 AndAlso sampleGapSecs(1) < 65535 AndAlso sampleGapSecs(1) Mod 3600 <> 0 Then
                                 stream = File.Open(strNewFileName, FileMode.Create)
                                 sSendSize = CreateHeaderWDA(0, vTimeSign(1), bytDst)
                                 stream.Write(bytDst, 0, sSendSize)
@@ -532,7 +530,7 @@ Partial Public Class MainForm
                                 state = StateRec.ConfirmSamp
                                 If (index + 1) = total Then
                                     stream = File.Open(strNewFileName, FileMode.Create)
-                                    sSendSize = CreateHeaderWDA(sSamp(1), vTimeSign(1), bytDst)
+                                    sSendSize = CreateHeaderWDA(sampleGapSecs(1), vTimeSign(1), bytDst)
                                     stream.Write(bytDst, 0, sSendSize)
                                     sSendSize = 0
 
@@ -556,10 +554,10 @@ Partial Public Class MainForm
                             End If
 
                         Case StateRec.ConfirmSamp
-                            If (sSamp(0) <> sSamp(1)) Then
+                            If (sampleGapSecs(0) <> sampleGapSecs(1)) Then
                                 state = StateRec.StartSamp
                                 stream = File.Open(strNewFileName, FileMode.Create)
-                                sSendSize = CreateHeaderWDA(sSamp(0), vTimeSign(0), bytDst)
+                                sSendSize = CreateHeaderWDA(sampleGapSecs(0), vTimeSign(0), bytDst)
                                 stream.Write(bytDst, 0, sSendSize)
                                 sSendSize = 0
 
@@ -581,14 +579,14 @@ Partial Public Class MainForm
                                 stream = Nothing
                                 fileSuffix += 1
                                 strNewFileName = FileName.Insert(FileName.IndexOf(".wda"), "_" & fileSuffix)
-                            ElseIf (sSamp(0) = sSamp(1)) Then
+                            ElseIf (sampleGapSecs(0) = sampleGapSecs(1)) Then
                                 state = StateRec.RepeatSamp
-                                ' After two equal gaps the file gets rate sSamp(0), start time
-                                ' vTimeSign(0) and records 0 and 1. The current record is appended
-                                ' by the block after Select, or right here when it is the last
-                                ' one.
+                                ' After two equal gaps the file gets rate sampleGapSecs(0), start
+                                ' time vTimeSign(0) and records 0 and 1. The current record is
+                                ' appended by the block after Select, or right here when it is the
+                                ' last one.
                                 stream = File.Open(strNewFileName, FileMode.Create)
-                                sSendSize = CreateHeaderWDA(sSamp(0), vTimeSign(0), bytDst)
+                                sSendSize = CreateHeaderWDA(sampleGapSecs(0), vTimeSign(0), bytDst)
                                 stream.Write(bytDst, 0, sSendSize)
                                 sSendSize = 0
 
@@ -618,7 +616,7 @@ Partial Public Class MainForm
                             End If
 
                         Case StateRec.RepeatSamp
-                            If (sSamp(0) <> sSamp(1)) Then
+                            If (sampleGapSecs(0) <> sampleGapSecs(1)) Then
                                 state = StateRec.CheckSamp
                                 ' The gap changed, so the open file is closed with its record
                                 ' count. The next file gets the next numeric suffix.
@@ -667,7 +665,7 @@ Partial Public Class MainForm
                                     stream.Close()
                                     stream = Nothing
                                 End If
-                            ElseIf (sSamp(0) = sSamp(1)) Then
+                            ElseIf (sampleGapSecs(0) = sampleGapSecs(1)) Then
                                 If (index + 1) = total Then
                                     recordsInFile += 1
                                     sSendSize += RecordToFile(bytSRecord(2), bytDst)
@@ -685,11 +683,11 @@ Partial Public Class MainForm
                             End If
 
                         Case StateRec.CheckSamp
-                            If (sSamp(0) <> sSamp(1)) Then
+                            If (sampleGapSecs(0) <> sampleGapSecs(1)) Then
                                 state = StateRec.ConfirmSamp
                                 If (index + 1) = total Then
                                     stream = File.Open(strNewFileName, FileMode.Create)
-                                    sSendSize = CreateHeaderWDA(sSamp(1), vTimeSign(1), bytDst)
+                                    sSendSize = CreateHeaderWDA(sampleGapSecs(1), vTimeSign(1), bytDst)
                                     stream.Write(bytDst, 0, sSendSize)
                                     sSendSize = 0
 
@@ -710,10 +708,10 @@ Partial Public Class MainForm
                                     stream.Close()
                                     stream = Nothing
                                 End If
-                            ElseIf (sSamp(0) = sSamp(1)) Then
+                            ElseIf (sampleGapSecs(0) = sampleGapSecs(1)) Then
                                 state = StateRec.RepeatSamp
                                 stream = File.Open(strNewFileName, FileMode.Create)
-                                sSendSize = CreateHeaderWDA(sSamp(1), vTimeSign(1), bytDst)
+                                sSendSize = CreateHeaderWDA(sampleGapSecs(1), vTimeSign(1), bytDst)
                                 stream.Write(bytDst, 0, sSendSize)
                                 sSendSize = 0
 
@@ -753,9 +751,9 @@ Partial Public Class MainForm
                         Array.Clear(bytDst, 0, bytDst.Length)
                     End If
                     'For next record
-                    vOffset(0) = vOffset(1)
-                    vstamp(0) = vstamp(1)
-                    sSamp(0) = sSamp(1)
+                    daysSince2012(0) = daysSince2012(1)
+                    secondOfDay(0) = secondOfDay(1)
+                    sampleGapSecs(0) = sampleGapSecs(1)
                     vTimeSign(0) = vTimeSign(1)
                     vTimeSign(1) = vTimeSign(2)
                     Array.Copy(bytSRecord(1), 0, bytSRecord(0), 0, 31)
