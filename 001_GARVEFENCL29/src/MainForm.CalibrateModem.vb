@@ -221,24 +221,14 @@ Partial Public Class MainForm
     ''' Only a reply containing CBAR&gt;OK is reported; any other reply gives no message.
     ''' </summary>
     Private Sub btnCalPresur_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCalPresur.Click
-        Dim Chanel As Byte = CByte(numChannel.Value)
-        Chanel -= 1
-        Dim Bytes() As Byte = BitConverter.GetBytes(CShort(Chanel))
-        Array.Resize(Bytes, 1)
-        Dim StrTmp As String = ConvByteToAscii(Bytes)
-
-        Bytes = BitConverter.GetBytes(cbxGain.SelectedIndex)
-        Array.Resize(Bytes, 1)
-        StrTmp += ConvByteToAscii(Bytes)
-
-        Bytes = Encoding.ASCII.GetBytes("#FFCBAR03" & vbCr)
+        Dim Bytes() As Byte = Encoding.ASCII.GetBytes("#FFCBAR03" & vbCr)
 
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         If Not mHwConfig.CurrentChannel.SendMessage(Bytes) Then
             MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
         Else
             Bytes = mHwConfig.CurrentChannel.GetByteData()
-            StrTmp = Encoding.ASCII.GetString(Bytes)
+            Dim StrTmp As String = Encoding.ASCII.GetString(Bytes)
             If StrTmp.Contains("CBAR>OK") Then
                 MessageBox.Show("Write zero-span comepletely", "Utility")
             End If
