@@ -97,7 +97,6 @@ Public Class ModemForm
         Dim recBuf As Byte()
         Dim txt As String
         Dim status As String
-        Dim i As Integer
 
         txtCmdResp.Text = ""
 
@@ -176,7 +175,6 @@ Public Class ModemForm
         jobCompleted = False
         ' Get picture box status
         picModem.Image = My.Resources.Arrow
-        i = 0
         While (1)
             ' Each status message may take up to 20 s. A timeout or read failure ends the loop and
             ' re-enables Start.
@@ -358,12 +356,6 @@ Public Class ModemForm
             If status.Contains("NO DATA TO UPLOAD") Then
                 btnStartCmd.Enabled = True
                 Exit Sub
-            End If
-
-
-            i += 0
-            If (i > 1) Then
-                Exit While
             End If
 
         End While
