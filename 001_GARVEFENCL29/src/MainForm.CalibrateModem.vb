@@ -539,10 +539,10 @@ Partial Public Class MainForm
         End If
         ' Redraws on every validation, including after a reset. A new bitmap sized to picBoxRec
         ' goes to drawTableRec and then brushItvRec.
-        Dim drawTime As Bitmap
-        drawTime = New Bitmap(picBoxRec.Width, picBoxRec.Height)
-        drawTableRec(drawTime)
-        brushItvRec(drawTime)
+        Dim bmp As Bitmap
+        bmp = New Bitmap(picBoxRec.Width, picBoxRec.Height)
+        drawTableRec(bmp)
+        brushItvRec(bmp)
     End Sub
     ''' <summary>
     ''' Same check for start3 against stop2; it needs numTotalRec of at least 3.
@@ -577,10 +577,10 @@ Partial Public Class MainForm
             MessageBox.Show("Please arrange time respectively on one day", "Utility")
             tmRecStart3.Value = New DateTime(DateTime.Now.Year, DateTime.Now.Month, DateTime.Now.Day, tmRecStop2.Value.Hour, tmRecStop2.Value.Minute, 0)
         End If
-        Dim drawTime As Bitmap
-        drawTime = New Bitmap(picBoxRec.Width, picBoxRec.Height)
-        drawTableRec(drawTime)
-        brushItvRec(drawTime)
+        Dim bmp As Bitmap
+        bmp = New Bitmap(picBoxRec.Width, picBoxRec.Height)
+        drawTableRec(bmp)
+        brushItvRec(bmp)
     End Sub
     ''' <summary>
     ''' Same check for start4 against stop3; it needs numTotalRec of at least 4.
@@ -615,10 +615,10 @@ Partial Public Class MainForm
             MessageBox.Show("Please arrange time respectively on one day", "Utility")
             tmRecStart4.Value = New DateTime(DateTime.Now.Year, DateTime.Now.Month, DateTime.Now.Day, tmRecStop3.Value.Hour, tmRecStop3.Value.Minute, 0)
         End If
-        Dim drawTime As Bitmap
-        drawTime = New Bitmap(picBoxRec.Width, picBoxRec.Height)
-        drawTableRec(drawTime)
-        brushItvRec(drawTime)
+        Dim bmp As Bitmap
+        bmp = New Bitmap(picBoxRec.Width, picBoxRec.Height)
+        drawTableRec(bmp)
+        brushItvRec(bmp)
     End Sub
     ''' <summary>
     ''' Same check for start5 against stop4; it needs numTotalRec of at least 5.
@@ -653,10 +653,10 @@ Partial Public Class MainForm
             MessageBox.Show("Please arrange time respectively on one day", "Utility")
             tmRecStart5.Value = New DateTime(DateTime.Now.Year, DateTime.Now.Month, DateTime.Now.Day, tmRecStop4.Value.Hour, tmRecStop4.Value.Minute, 0)
         End If
-        Dim drawTime As Bitmap
-        drawTime = New Bitmap(picBoxRec.Width, picBoxRec.Height)
-        drawTableRec(drawTime)
-        brushItvRec(drawTime)
+        Dim bmp As Bitmap
+        bmp = New Bitmap(picBoxRec.Width, picBoxRec.Height)
+        drawTableRec(bmp)
+        brushItvRec(bmp)
     End Sub
     ''' <summary>
     ''' Same check for start6 against stop5; it needs numTotalRec of at least 6.
@@ -691,10 +691,10 @@ Partial Public Class MainForm
             MessageBox.Show("Please arrange time respectively on one day", "Utility")
             tmRecStart6.Value = New DateTime(DateTime.Now.Year, DateTime.Now.Month, DateTime.Now.Day, tmRecStop5.Value.Hour, tmRecStop5.Value.Minute, 0)
         End If
-        Dim drawTime As Bitmap
-        drawTime = New Bitmap(picBoxRec.Width, picBoxRec.Height)
-        drawTableRec(drawTime)
-        brushItvRec(drawTime)
+        Dim bmp As Bitmap
+        bmp = New Bitmap(picBoxRec.Width, picBoxRec.Height)
+        drawTableRec(bmp)
+        brushItvRec(bmp)
     End Sub
 
     'Time stop
@@ -731,10 +731,10 @@ Partial Public Class MainForm
             MessageBox.Show("Please arrange time respectively on one day", "Utility")
             tmRecStop2.Value = New DateTime(DateTime.Now.Year, DateTime.Now.Month, DateTime.Now.Day, tmRecStart2.Value.Hour, tmRecStart2.Value.Minute, 0)
         End If
-        Dim drawTime As Bitmap
-        drawTime = New Bitmap(picBoxRec.Width, picBoxRec.Height)
-        drawTableRec(drawTime)
-        brushItvRec(drawTime)
+        Dim bmp As Bitmap
+        bmp = New Bitmap(picBoxRec.Width, picBoxRec.Height)
+        drawTableRec(bmp)
+        brushItvRec(bmp)
     End Sub
 
 #End Region

@@ -28,7 +28,7 @@ Partial Public Class MainForm
             ' picker is ignored.
             If numTotalRec.Value < 3 Then Return
 
-            Dim bmTime As Bitmap
+            Dim bmp As Bitmap
             Dim baseSeconds As Integer
             Dim vStartTime As Integer
             Dim vStopTime As Integer
@@ -82,9 +82,9 @@ Partial Public Class MainForm
             ' The chart is redrawn whether or not a reset happened, and after the reset, so it is
             ' built from the stop value as it stands now. A new bitmap of the picture box's
             ' current size is made on each call.
-            bmTime = New Bitmap(picBoxRec.Width, picBoxRec.Height)
-            drawTableRec(bmTime)
-            brushItvRec(bmTime)
+            bmp = New Bitmap(picBoxRec.Width, picBoxRec.Height)
+            drawTableRec(bmp)
+            brushItvRec(bmp)
         End If
     End Sub
 
@@ -96,7 +96,7 @@ Partial Public Class MainForm
         If RecordMode.Text = "Multi-Interval" Then
             If numTotalRec.Value < 4 Then Return
 
-            Dim bmTime As Bitmap
+            Dim bmp As Bitmap
             Dim baseSeconds As Integer
             Dim vStartTime As Integer
             Dim vStopTime As Integer
@@ -131,9 +131,9 @@ Partial Public Class MainForm
                                                 tmRecStart4.Value.Minute, 0)
             End If
 
-            bmTime = New Bitmap(picBoxRec.Width, picBoxRec.Height)
-            drawTableRec(bmTime)
-            brushItvRec(bmTime)
+            bmp = New Bitmap(picBoxRec.Width, picBoxRec.Height)
+            drawTableRec(bmp)
+            brushItvRec(bmp)
         End If
     End Sub
 
@@ -145,7 +145,7 @@ Partial Public Class MainForm
         If RecordMode.Text = "Multi-Interval" Then
             If numTotalRec.Value < 5 Then Return
 
-            Dim bmTime As Bitmap
+            Dim bmp As Bitmap
             Dim baseSeconds As Integer
             Dim vStartTime As Integer
             Dim vStopTime As Integer
@@ -180,9 +180,9 @@ Partial Public Class MainForm
                                                 tmRecStart5.Value.Minute, 0)
             End If
 
-            bmTime = New Bitmap(picBoxRec.Width, picBoxRec.Height)
-            drawTableRec(bmTime)
-            brushItvRec(bmTime)
+            bmp = New Bitmap(picBoxRec.Width, picBoxRec.Height)
+            drawTableRec(bmp)
+            brushItvRec(bmp)
         End If
     End Sub
 
@@ -194,7 +194,7 @@ Partial Public Class MainForm
         If RecordMode.Text = "Multi-Interval" Then
             If numTotalRec.Value < 6 Then Return
 
-            Dim bmTime As Bitmap
+            Dim bmp As Bitmap
             Dim baseSeconds As Integer
             Dim vStartTime As Integer
             Dim vStopTime As Integer
@@ -229,9 +229,9 @@ Partial Public Class MainForm
                                                 tmRecStart6.Value.Minute, 0)
             End If
 
-            bmTime = New Bitmap(picBoxRec.Width, picBoxRec.Height)
-            drawTableRec(bmTime)
-            brushItvRec(bmTime)
+            bmp = New Bitmap(picBoxRec.Width, picBoxRec.Height)
+            drawTableRec(bmp)
+            brushItvRec(bmp)
         End If
     End Sub
 
