@@ -108,71 +108,71 @@ Partial Class MainForm
 
 
         'Record Week 
-        Dim Week As UInt16 = 0
-        Dim WeekNumber As UInt16 = 0
+        Dim dayMask As UInt16 = 0
+        Dim dayBit As UInt16 = 0
 
-        Dim Number As UInteger
-        Dim HourNumber As UInt16
+        Dim hourMask As UInteger
+        Dim hourBit As UInt16
 
 
-        WeekNumber = 0
-        Week = 0
+        dayBit = 0
+        dayMask = 0
         For Each chk As CheckBox In chkRecWeeks
             If chk.Checked = True Then
                 ' One bit per checkbox in collection order, so reordering chkRecWeeks changes the
                 ' stored mask. Checking the first and third boxes gives 1 + 4 = 5. UInt16 holds at
                 ' most 16 boxes.
-                Week += 1 << WeekNumber
+                dayMask += 1 << dayBit
             End If
-            WeekNumber += 1
+            dayBit += 1
         Next
         With CType((BscRecordCtrl.DataSource), bcRecordCtrl)
-            .Record_Day_Week = Week
+            .Record_Day_Week = dayMask
         End With
 
         'Upload Week
-        WeekNumber = 0
+        dayBit = 0
         ' Both counters are reused, so they are reset here; otherwise the upload mask would start
         ' from the record mask and the shift would begin past bit 0.
-        Week = 0
+        dayMask = 0
         For Each chk As CheckBox In chkUplWeeks
             If chk.Checked = True Then
-                Week += 1 << WeekNumber
+                dayMask += 1 << dayBit
             End If
-            WeekNumber += 1
+            dayBit += 1
         Next
         With CType((BscUploadCtrl.DataSource), bcUploadCtrl)
-            .Upload_Day_Week = Week
+            .Upload_Day_Week = dayMask
         End With
 
 
         ' Reset for the same reason before the hour masks are built.
-        HourNumber = 0
-        Number = 0
+        hourBit = 0
+        hourMask = 0
         ' chkRecHours
         For Each chk As CheckBox In chkRecHours
             If chk.Checked = True Then
                 ' Same bit packing in 32 bits. Checking hour boxes 0 and 23 gives 1 + 8388608 =
                 ' 8388609.
-                Number += 1 << HourNumber
+                hourMask += 1 << hourBit
             End If
-            HourNumber += 1
+            hourBit += 1
         Next
         With CType((BscRecordCtrl.DataSource), bcRecordCtrl)
-            .Record_Hour_Day = Number
+            .Record_Hour_Day = hourMask
         End With
 
-        HourNumber = 0
-        Number = 0
+        hourBit = 0
+        hourMask = 0
         ' chkUploadHours
         For Each chk As CheckBox In chkUplHours
             If chk.Checked = True Then
-                Number += 1 << HourNumber
+                hourMask += 1 << hourBit
             End If
-            HourNumber += 1
+            hourBit += 1
         Next
         With CType((BscUploadCtrl.DataSource), bcUploadCtrl)
-            .Upload_Hour_Day = Number
+            .Upload_Hour_Day = hourMask
         End With
 
 
