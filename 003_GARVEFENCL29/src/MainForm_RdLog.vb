@@ -32,18 +32,18 @@ Partial Public Class MainForm
         Else
             RecvData = mHwConfig.CurrentChannel.GetByteData
             Dim RecvStr As String
-            Dim Index As UInt32
+            Dim entryCount As UInt32
             RecvStr = System.Text.Encoding.ASCII.GetString(RecvData)
             ' Only a reply containing LGNM> is tested for emptiness. Any other reply falls through
             ' to the read.
             If RecvStr.Contains("LGNM>") Then
-                Dim ind() As Byte
+                Dim countBytes() As Byte
                 ' Skips the five characters of "LGNM>" and passes the next 16. The reply needs at
                 ' least 21 characters.
-                ind = ConvValueAsciiToByte(RecvStr.Substring(5, 16), 16)
+                countBytes = ConvValueAsciiToByte(RecvStr.Substring(5, 16), 16)
                 ' Reads only the first four bytes of the converted value.
-                Index = BitConverter.ToUInt32(ind, 0)
-                If Index = 0 Then
+                entryCount = BitConverter.ToUInt32(countBytes, 0)
+                If entryCount = 0 Then
                     MessageBox.Show("Logger state is empty", "Utility")
                     Exit Sub
                 End If
@@ -66,7 +66,7 @@ Partial Public Class MainForm
                 Else
                     Dim i As Integer
                     ' Sends RLOG once for each entry the logger reported.
-                    For i = 0 To CLng(Index) - 1
+                    For i = 0 To CLng(entryCount) - 1
                         Msg = System.Text.Encoding.ASCII.GetBytes("#FFRLOG" + vbCr)
                         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
                         If mHwConfig.CurrentChannel.SendMessage(Msg) = False Then
