@@ -626,10 +626,9 @@ Partial Public Class MainForm
             fstr.Write(fbuf, 0, strLine.Length)
 
             Dim Record_buf() As Byte
-            Dim Record_len As Integer
-            Dim Remain_total As Integer
-            Dim Temp_total As UInt16
-            Dim Str_temp As String = ""
+            Dim batchBytes As Integer
+            Dim recordsLeft As Integer
+            Dim recordsRequested As UInt16
             Dim downloadedBytes As Integer = 0
             Dim totalBytes As Integer
             Dim recordsWritten As Integer
@@ -649,25 +648,25 @@ Partial Public Class MainForm
             ' records of 51 bytes give 5100.
             totalBytes = total * mDownloadRecordSize
             downloadedBytes = 0
-            Remain_total = total
+            recordsLeft = total
             Do
                 ' This requests at most 32768 records at a time. The count goes out as four hex
                 ' digits, so 32768 is sent as "8000".
-                If Remain_total > 32768 Then
-                    Temp_total = 32768
+                If recordsLeft > 32768 Then
+                    recordsRequested = 32768
                 Else
-                    Temp_total = CUShort(Remain_total)
+                    recordsRequested = CUShort(recordsLeft)
                 End If
 
-                str = Temp_total.ToString("X4")
+                str = recordsRequested.ToString("X4")
 
                 sendBytes = System.Text.Encoding.ASCII.GetBytes("#FFRRE2" + str + vbCr)
                 mHwConfig.CurrentChannel.ReceiveTimeout = 1000
-                Record_len = Temp_total * mDownloadRecordSize
+                batchBytes = recordsRequested * mDownloadRecordSize
 
                 Dim isReading As Boolean = True
                 Dim readbytes As Integer = 0
-                Dim ReadBytes_Temporary As Integer
+                Dim bytesRead As Integer
                 ' The bulk data is read from the serial port directly. Any channel that is not a
                 ' bcChannelUSB throws InvalidCastException here, and the function returns False.
                 Dim comPort As System.IO.Ports.SerialPort = CType(mHwConfig.CurrentChannel, MELVANEX.bcChannelUSB).COMPort
@@ -677,34 +676,33 @@ Partial Public Class MainForm
                     comPort.ReadExisting()
                 End If
                 comPort.Write(sendBytes, 0, sendBytes.Length)
-                ' An upper bound of Record_len gives one spare byte beyond the data.
-                ReDim Record_buf(Record_len)
-                ' This polls every 10 ms and ends when exactly Record_len bytes have arrived. It
+                ' An upper bound of batchBytes gives one spare byte beyond the data.
+                ReDim Record_buf(batchBytes)
+                ' This polls every 10 ms and ends when exactly batchBytes bytes have arrived. It
                 ' throws when no byte arrives within 1000 ms.
                 Dim lastDataTime As DateTime = DateTime.Now
                 While (isReading = True)
-                    ReadBytes_Temporary = comPort.BytesToRead
-                    ReadBytes_Temporary = comPort.Read(Record_buf, readbytes, ReadBytes_Temporary)
-                    If ReadBytes_Temporary > 0 Then
+                    bytesRead = comPort.BytesToRead
+                    bytesRead = comPort.Read(Record_buf, readbytes, bytesRead)
+                    If bytesRead > 0 Then
                         lastDataTime = DateTime.Now
                     ElseIf (DateTime.Now - lastDataTime).TotalMilliseconds > 1000 Then
                         Throw New Exception("Download timeout")
                     End If
-                    readbytes += ReadBytes_Temporary
-                    downloadedBytes += ReadBytes_Temporary
+                    readbytes += bytesRead
+                    downloadedBytes += bytesRead
                     ' downloadedBytes counts bytes over all chunks, so the bar fills once for the
                     ' whole download rather than once per chunk.
                     progressBar.Value = CInt(downloadedBytes * progressBar.Maximum / totalBytes)
-                    Str_temp = "Download " + downloadedBytes.ToString + " of " + totalBytes.ToString + " Bytes"
-                    tlsLabel.Text = Str_temp
+                    tlsLabel.Text = "Download " + downloadedBytes.ToString + " of " + totalBytes.ToString + " Bytes"
 
                     Thread.Sleep(10)
-                    If (readbytes = Record_len) Then
+                    If (readbytes = batchBytes) Then
                         isReading = False
                     End If
                 End While
                 ptr = 0
-                While (Temp_total > 0)
+                While (recordsRequested > 0)
                     ' The timestamp is a UInt16 year, then one byte each for month, day, hour,
                     ' minute and second. It is written out as DD/MM/YYYY,hh:mm:ss.
                     YYY = BitConverter.ToUInt16(Record_buf, ptr)
@@ -754,11 +752,11 @@ Partial Public Class MainForm
                         ' Unlike the AI and DI slots, ptr moves here only for enabled tags, so the
                         ' record is read as holding values for those tags only.
                         If (chkTagEn(idx).Checked = True) Then
-                            Dim temp_p As Integer = 0
+                            Dim decimals As Integer = 0
                             Dim temp_float_val As Single = 0.0
 
                             If ((idx >= 0) And (idx < __TOTAL_NUM)) Then
-                                temp_p = numDiPoints(idx).Value
+                                decimals = numDiPoints(idx).Value
                                 ' The width follows data_type: 0 is UInt32 and 1 is Single, both 4
                                 ' bytes, and 2 is an 8-byte Double. Any other value writes nothing
                                 ' and leaves ptr unchanged.
@@ -766,31 +764,31 @@ Partial Public Class MainForm
                                     Case 0
                                         Dim uint_val As UInt32
                                         uint_val = BitConverter.ToUInt32(Record_buf, ptr)
-                                        strLine += "," + uint_val.ToString(Format_Point(temp_p))
+                                        strLine += "," + uint_val.ToString(Format_Point(decimals))
                                         ptr += 4
                                     Case 1
                                         Dim float_val_1 As Single
                                         float_val_1 = BitConverter.ToSingle(Record_buf, ptr)
-                                        strLine += "," + float_val_1.ToString(Format_Point(temp_p))
+                                        strLine += "," + float_val_1.ToString(Format_Point(decimals))
                                         ptr += 4
                                     Case 2
                                         Dim double_val As Double
                                         double_val = BitConverter.ToDouble(Record_buf, ptr)
-                                        strLine += "," + double_val.ToString(Format_Point(temp_p))
+                                        strLine += "," + double_val.ToString(Format_Point(decimals))
                                         ptr += 8
                                 End Select
                             ElseIf (idx = 2) Then
                                 'battery
-                                temp_p = 1
+                                decimals = 1
                                 temp_float_val = BitConverter.ToSingle(Record_buf, ptr)
-                                strLine += "," + temp_float_val.ToString(Format_Point(temp_p))
+                                strLine += "," + temp_float_val.ToString(Format_Point(decimals))
                                 ptr += 4
 
                             ElseIf (idx = 3) Then
                                 'signal
-                                temp_p = 2
+                                decimals = 2
                                 temp_float_val = BitConverter.ToSingle(Record_buf, ptr)
-                                strLine += "," + temp_float_val.ToString(Format_Point(temp_p))
+                                strLine += "," + temp_float_val.ToString(Format_Point(decimals))
                                 ptr += 4
                             End If
 
@@ -804,8 +802,8 @@ Partial Public Class MainForm
                     Array.ConstrainedCopy(tbuf, 0, fbuf, 0, strLine.Length)
                     fstr.Write(fbuf, 0, strLine.Length)
 
-                    Remain_total -= 1
-                    Temp_total -= 1
+                    recordsLeft -= 1
+                    recordsRequested -= 1
                     ' recordsWritten counts records written across all chunks, and reaching total is
                     ' the only way out of the Do loop.
                     recordsWritten += 1
