@@ -169,10 +169,10 @@ Partial Public Class MainForm
             End If
             progressBar.PerformStep()
 
-            Dim strHex As String
+            Dim reply As String
             tmpByteData = mHwConfig.CurrentChannel.GetByteData
-            strHex = Encoding.ASCII.GetString(tmpByteData)
-            If Not strHex.Contains("SVCR>OK") Then
+            reply = Encoding.ASCII.GetString(tmpByteData)
+            If Not reply.Contains("SVCR>OK") Then
                 Throw New Exception("Save config fail")
             End If
             ' Steps add up to 92, so the bar is forced to full at the end.
@@ -355,13 +355,13 @@ Partial Public Class MainForm
                 Throw New Exception(mHwConfig.ErrMessage)
             End If
 
-            Dim strHex As String
+            Dim reply As String
             tmpByteData = mHwConfig.CurrentChannel.GetByteData
-            strHex = Encoding.ASCII.GetString(tmpByteData)
+            reply = Encoding.ASCII.GetString(tmpByteData)
             ' The button text and the calibration controls change only after the device confirms
             ' with "TGEN>OK". The frequency entry and the calibrate and save buttons are enabled
             ' only while the generator runs.
-            If (strHex.Contains("TGEN>OK")) Then
+            If (reply.Contains("TGEN>OK")) Then
                 If btnGenClk.Text.Contains("Run") Then
                     btnGenClk.Text = "Stop"
                     txtFreq.Enabled = True
@@ -406,17 +406,17 @@ Partial Public Class MainForm
                 Throw New Exception(mHwConfig.ErrMessage)
             End If
 
-            Dim strHex As String
+            Dim reply As String
             tmpByteData = mHwConfig.CurrentChannel.GetByteData
-            strHex = Encoding.ASCII.GetString(tmpByteData)
+            reply = Encoding.ASCII.GetString(tmpByteData)
 
             signByte = 0 : magnitude = 0 : rtcValue = 0
             ' The parse assumes the reply starts with "TREA>". Characters 5-6 hold the sign byte
             ' and 7-8 the magnitude, both hex. Example: "TREA>0105" gives -5 and "TREA>003F" gives
             ' 63. A sign byte other than 0 or 1 leaves the value 0.
-            If (strHex.Contains("TREA>0")) Then
-                signByte = Convert.ToByte(strHex.Substring(5, 2), 16)
-                magnitude = Convert.ToByte(strHex.Substring(7, 2), 16)
+            If (reply.Contains("TREA>0")) Then
+                signByte = Convert.ToByte(reply.Substring(5, 2), 16)
+                magnitude = Convert.ToByte(reply.Substring(7, 2), 16)
                 ' Only the low 6 bits carry the magnitude (0..63). This keeps the negated value
                 ' inside SByte range.
                 magnitude = magnitude And &H3F
@@ -454,7 +454,7 @@ Partial Public Class MainForm
                 Throw New Exception("Please put number only")
             End If
 
-            Dim strHex As String = ""
+            Dim errorHex As String = ""
             Dim tmpByteData() As Byte
             Dim rtcError, rtcValue As Single
 
@@ -484,14 +484,14 @@ Partial Public Class MainForm
                 ' errorCode is at most 63, so it fits in the first byte of the Int16. On
                 ' little-endian Windows that byte is the low byte.
                 Array.ConstrainedCopy(errorBytes, 0, cmdData, 0, 1)
-                strHex = ConvByteToAscii(cmdData)
-                cmdData = Encoding.ASCII.GetBytes("#FFTCAL00" + strHex + Chr(13))
+                errorHex = ConvByteToAscii(cmdData)
+                cmdData = Encoding.ASCII.GetBytes("#FFTCAL00" + errorHex + Chr(13))
             Else
                 errorCode = rtcError / 2.035 * -1 : If errorCode > &H3F Then Throw New Exception("Error is over range")
                 errorBytes = BitConverter.GetBytes(CType(errorCode, Int16))
                 Array.ConstrainedCopy(errorBytes, 0, cmdData, 0, 1)
-                strHex = ConvByteToAscii(cmdData)
-                cmdData = Encoding.ASCII.GetBytes("#FFTCAL01" + strHex + Chr(13))
+                errorHex = ConvByteToAscii(cmdData)
+                cmdData = Encoding.ASCII.GetBytes("#FFTCAL01" + errorHex + Chr(13))
             End If
 
             ' send calibration
@@ -501,8 +501,8 @@ Partial Public Class MainForm
             End If
 
             tmpByteData = mHwConfig.CurrentChannel.GetByteData
-            strHex = Encoding.ASCII.GetString(tmpByteData)
-            If Not (strHex.Contains("TCAL>OK")) Then
+            Dim reply As String = Encoding.ASCII.GetString(tmpByteData)
+            If Not (reply.Contains("TCAL>OK")) Then
                 Throw New Exception("Send command fail")
             End If
         Catch ex As Exception
@@ -524,11 +524,11 @@ Partial Public Class MainForm
             Return
         End If
 
-        Dim strHex As String
+        Dim reply As String
         tmpByteData = mHwConfig.CurrentChannel.GetByteData
 
-        strHex = Encoding.ASCII.GetString(tmpByteData)
-        If strHex.Contains("SVCR>OK") Then
+        reply = Encoding.ASCII.GetString(tmpByteData)
+        If reply.Contains("SVCR>OK") Then
             MessageBox.Show("Save Config OK", "Utility")
         End If
     End Sub
