@@ -162,7 +162,7 @@ Partial Public Class MainForm
 
             ' Asks the device to store the written registers in flash. Success requires "SVCR>OK"
             ' in the reply.
-            Dim tmpByteData() As Byte = Encoding.ASCII.GetBytes("#FFSVCR" + Chr(13))
+            Dim tmpByteData() As Byte = Encoding.ASCII.GetBytes("#FFSVCR" + vbCr)
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If Not mHwConfig.CurrentChannel.SendMessage(tmpByteData) Then
                 Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
@@ -346,9 +346,9 @@ Partial Public Class MainForm
             ' The action follows the button text. If the text holds neither "Run" nor "Stop", a
             ' single zero byte is sent.
             If btnGenClk.Text.Contains("Run") Then
-                tmpByteData = Encoding.ASCII.GetBytes("#FFTGEN01" + Chr(13))
+                tmpByteData = Encoding.ASCII.GetBytes("#FFTGEN01" + vbCr)
             ElseIf btnGenClk.Text.Contains("Stop") Then
-                tmpByteData = Encoding.ASCII.GetBytes("#FFTGEN00" + Chr(13))
+                tmpByteData = Encoding.ASCII.GetBytes("#FFTGEN00" + vbCr)
             End If
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If Not mHwConfig.CurrentChannel.SendMessage(tmpByteData) Then
@@ -400,7 +400,7 @@ Partial Public Class MainForm
             Dim signByte, magnitude As Byte
             Dim rtcValue As SByte
 
-            tmpByteData = Encoding.ASCII.GetBytes("#FFTREA" + Chr(13))
+            tmpByteData = Encoding.ASCII.GetBytes("#FFTREA" + vbCr)
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If Not mHwConfig.CurrentChannel.SendMessage(tmpByteData) Then
                 Throw New Exception(mHwConfig.ErrMessage)
@@ -485,13 +485,13 @@ Partial Public Class MainForm
                 ' little-endian Windows that byte is the low byte.
                 Array.ConstrainedCopy(errorBytes, 0, cmdData, 0, 1)
                 errorHex = ConvByteToAscii(cmdData)
-                cmdData = Encoding.ASCII.GetBytes("#FFTCAL00" + errorHex + Chr(13))
+                cmdData = Encoding.ASCII.GetBytes("#FFTCAL00" + errorHex + vbCr)
             Else
                 errorCode = rtcError / 2.035 * -1 : If errorCode > &H3F Then Throw New Exception("Error is over range")
                 errorBytes = BitConverter.GetBytes(CType(errorCode, Int16))
                 Array.ConstrainedCopy(errorBytes, 0, cmdData, 0, 1)
                 errorHex = ConvByteToAscii(cmdData)
-                cmdData = Encoding.ASCII.GetBytes("#FFTCAL01" + errorHex + Chr(13))
+                cmdData = Encoding.ASCII.GetBytes("#FFTCAL01" + errorHex + vbCr)
             End If
 
             ' send calibration
@@ -516,7 +516,7 @@ Partial Public Class MainForm
         End If
         ' Unlike the other commands, this does not check the connection first. A reply without
         ' "SVCR>OK" shows no message.
-        Dim tmpByteData() As Byte = Encoding.ASCII.GetBytes("#FFSVCR" + Chr(13))
+        Dim tmpByteData() As Byte = Encoding.ASCII.GetBytes("#FFSVCR" + vbCr)
 
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         If Not mHwConfig.CurrentChannel.SendMessage(tmpByteData) Then
