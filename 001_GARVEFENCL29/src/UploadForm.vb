@@ -331,9 +331,9 @@ Public Class UploadForm
         Dim recCount As UInt16
         Dim totalRec As Integer
         Dim restNum As Integer
-        Dim chk1 As Byte
-        Dim chk2 As Byte
-        Dim chk3 As Byte
+        Dim recDay As Byte
+        Dim recMonth As Byte
+        Dim recYear As Byte
         Dim seqNum As UInt16
         Dim values() As String
         Dim i As Integer
@@ -435,7 +435,7 @@ Public Class UploadForm
                 While recCount > 0
                     str = uploadFile.ReadLine
                     ' Each line has fixed columns separated by one character: fLen at 0-1, fType
-                    ' at 3-4, seqNum at 6-9, then chk1, chk2 and chk3 at 11, 14 and 17. The
+                    ' at 3-4, seqNum at 6-9, then recDay, recMonth and recYear at 11, 14 and 17. The
                     ' comma-separated values start at column 20. The fields are decimal text
                     ' converted with CByte and CUShort.
                     tmpStr = str.Substring(0, 2)
@@ -447,11 +447,11 @@ Public Class UploadForm
                     tmpStr = str.Substring(6, 4)
                     seqNum = CUShort(tmpStr)
                     tmpStr = str.Substring(11, 2)
-                    chk1 = CByte(tmpStr)
+                    recDay = CByte(tmpStr)
                     tmpStr = str.Substring(14, 2)
-                    chk2 = CByte(tmpStr)
+                    recMonth = CByte(tmpStr)
                     tmpStr = str.Substring(17, 2)
-                    chk3 = CByte(tmpStr)
+                    recYear = CByte(tmpStr)
                     str = str.Substring(20)
                     ' The values hold only the checked channels, AI first and then DI, in control
                     ' order. The index i advances only on checked boxes, so the file columns must
@@ -460,9 +460,9 @@ Public Class UploadForm
 
                     allData = allData & ControlChars.CrLf
                     'caculate Time
-                    allData = allData + chk3.ToString("X2")
-                    allData = allData + chk2.ToString("X2")
-                    allData = allData + chk1.ToString("X2")
+                    allData = allData + recYear.ToString("X2")
+                    allData = allData + recMonth.ToString("X2")
+                    allData = allData + recDay.ToString("X2")
 
                     'Caculate DataType and Status
                     allData = allData & "01"
