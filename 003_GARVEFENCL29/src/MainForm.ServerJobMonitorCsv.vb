@@ -54,7 +54,7 @@ Partial Public Class MainForm
         ' Choosing No sends nothing to the device.
         If MessageBox.Show(strMessage, "Utility", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then Exit Sub
 
-        Dim sendBytes(1) As Byte
+        Dim sendBytes As Byte()
         If cbxCommand.Text.Contains("Create device") Then
             If radNewTab.Checked = True Then
                 If chkBackup.Checked = True Then
@@ -372,7 +372,7 @@ Partial Public Class MainForm
             Exit Sub
         End If
 
-        Dim sendBytes(1) As Byte
+        Dim sendBytes As Byte()
         Dim len As Integer
         Dim ptr As Integer
         Dim uint_val As UInt32
@@ -501,15 +501,8 @@ Partial Public Class MainForm
         Dim Temp_Max_Rec_Size As UInt16
         Dim Temp_conter_Type As Byte
         Dim sendBytes As Byte()
-        Dim strSendCmd As String
 
-        ' The globals are written only at the end, so any early return keeps their previous
-        ' values.
-        Temp_Max_Rec_Size = gMax_Rec_Size
-        Temp_conter_Type = gConterDataType
-
-        strSendCmd = "#FFRCTY" + vbCr
-        sendBytes = System.Text.Encoding.ASCII.GetBytes(strSendCmd)
+        sendBytes = System.Text.Encoding.ASCII.GetBytes("#FFRCTY" + vbCr)
         mHwConfig.CurrentChannel.ReceiveTimeout = 5000
         If mHwConfig.CurrentChannel.SendMessage(sendBytes) = False Then
             MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
@@ -544,6 +537,8 @@ Partial Public Class MainForm
         ' The value comes from a single byte, so the record size read here is 0 to 255.
         Temp_Max_Rec_Size = byteVals(1)
 
+        ' The globals are written only here at the end, so any early return keeps their previous
+        ' values.
         gMax_Rec_Size = Temp_Max_Rec_Size
         gConterDataType = Temp_conter_Type
 

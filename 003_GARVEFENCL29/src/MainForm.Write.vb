@@ -401,8 +401,7 @@ Partial Public Class MainForm
         End If
 
         Try
-            Dim bData(1) As Byte
-            bData = System.Text.Encoding.ASCII.GetBytes("#FFRNUM" & vbCr)
+            Dim bData As Byte() = System.Text.Encoding.ASCII.GetBytes("#FFRNUM" & vbCr)
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If Not mHwConfig.CurrentChannel.SendMessage(bData) Then
                 MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
