@@ -47,25 +47,25 @@ Partial Public Class MainForm
                 'Model Name
                 xIndex = 0
                 ' Fixed-width fields are decoded whole and their zero padding is cut off.
-                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 12).TrimEnd(Chr(0))
+                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 12).TrimEnd(ControlChars.NullChar)
                 ivs.Model_Name = xStr
                 xIndex += 12
                 'FW version
-                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 8).TrimEnd(Chr(0))
+                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 8).TrimEnd(ControlChars.NullChar)
                 ivs.FW_Version = xStr
                 xIndex += 8
                 'HW version
-                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 6).TrimEnd(Chr(0))
+                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 6).TrimEnd(ControlChars.NullChar)
                 ivs.HW_Version = xStr
                 xIndex += 6
                 'Serial Number
-                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 8).TrimEnd(Chr(0))
+                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 8).TrimEnd(ControlChars.NullChar)
                 ivs.Serial_Number = xStr
                 ' The serial number field takes 16 bytes in the file although only its first 8 are
                 ' decoded, so the module name starts at offset 42 (12 + 8 + 6 + 16).
                 xIndex += 16
                 'Module Name
-                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 12).TrimEnd(Chr(0))
+                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 12).TrimEnd(ControlChars.NullChar)
                 ivs.Module_Name = xStr
                 ' The 12-byte module name is followed by 10 bytes of padding, which brings the
                 ' block to 64 (42 + 22).
@@ -76,15 +76,15 @@ Partial Public Class MainForm
                 xIndex = 0
                 Dim inw As bcNetworkInfo = BscNetworkInfo.DataSource
                 'Access Name
-                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 32).TrimEnd(Chr(0))
+                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 32).TrimEnd(ControlChars.NullChar)
                 inw.Access_Point_Name = xStr
                 xIndex += 32
                 'User Name
-                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 16).TrimEnd(Chr(0))
+                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 16).TrimEnd(ControlChars.NullChar)
                 inw.User_Name = xStr
                 xIndex += 16
                 'Password
-                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 16).TrimEnd(Chr(0))
+                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 16).TrimEnd(ControlChars.NullChar)
                 inw.Password = xStr
                 xIndex += 16
 
@@ -94,7 +94,7 @@ Partial Public Class MainForm
                 ' Remote host is 24–55 and the port is the UInt16 at 56–57.
                 xIndex = 24
                 'Remote Host
-                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 32).TrimEnd(Chr(0))
+                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 32).TrimEnd(ControlChars.NullChar)
                 inw.Remote_Host = xStr
                 xIndex += 32
                 'Remote Port
@@ -105,11 +105,11 @@ Partial Public Class MainForm
                 spConfig.Read(xBuffer, 0, 64)
                 xIndex = 0
                 'Path
-                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 32).TrimEnd(Chr(0))
+                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 32).TrimEnd(ControlChars.NullChar)
                 inw.Path = xStr
                 xIndex += 32
                 'Script
-                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 32).TrimEnd(Chr(0))
+                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 32).TrimEnd(ControlChars.NullChar)
                 inw.Script = xStr
                 xIndex += 32
 
@@ -117,11 +117,11 @@ Partial Public Class MainForm
                 spConfig.Read(xBuffer, 0, 64)
                 xIndex = 0
                 'Group Name
-                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 32).TrimEnd(Chr(0))
+                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 32).TrimEnd(ControlChars.NullChar)
                 inw.Group_Name = xStr
                 xIndex += 32
                 'Group Key
-                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 32).TrimEnd(Chr(0))
+                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 32).TrimEnd(ControlChars.NullChar)
                 inw.Group_Key = xStr
                 xIndex += 32
 
@@ -129,11 +129,11 @@ Partial Public Class MainForm
                 spConfig.Read(xBuffer, 0, 64)
                 xIndex = 0
                 'Table Name
-                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 32).TrimEnd(Chr(0))
+                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 32).TrimEnd(ControlChars.NullChar)
                 inw.Table_Name = xStr
                 xIndex += 32
                 'Device Name
-                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 32).TrimEnd(Chr(0))
+                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 32).TrimEnd(ControlChars.NullChar)
                 inw.Device_Name = xStr
                 xIndex += 32
 
@@ -143,11 +143,11 @@ Partial Public Class MainForm
                     xIndex = 0
                     'Name
                     Dim idinf As bcDigitalInfo = bdDiInfos(i).DataSource
-                    xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 16).TrimEnd(Chr(0))
+                    xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 16).TrimEnd(ControlChars.NullChar)
                     idinf.Name = xStr
                     xIndex += 16
                     'Unit
-                    xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 12).TrimEnd(Chr(0))
+                    xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 12).TrimEnd(ControlChars.NullChar)
                     idinf.Unit = xStr
                     xIndex += 12
                     'Point
@@ -161,11 +161,11 @@ Partial Public Class MainForm
                     idinf.Multiply = BitConverter.ToSingle(xBuffer, xIndex)
                     'Message_ON
                     xIndex += 4
-                    xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 12).TrimEnd(Chr(0))
+                    xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 12).TrimEnd(ControlChars.NullChar)
                     idinf.Message_On = xStr
                     xIndex += 12
                     'Message_OFF
-                    xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 16).TrimEnd(Chr(0))
+                    xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 16).TrimEnd(ControlChars.NullChar)
                     idinf.Message_Off = xStr
                     xIndex += 16
                 Next
@@ -176,11 +176,11 @@ Partial Public Class MainForm
                     xIndex = 0
                     Dim iaif As bcAnalogInfo = bdAnalogs(i).DataSource
                     'Name
-                    xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 16).TrimEnd(Chr(0))
+                    xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 16).TrimEnd(ControlChars.NullChar)
                     iaif.Name = xStr
                     xIndex += 16
                     'Unit
-                    xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 12).TrimEnd(Chr(0))
+                    xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 12).TrimEnd(ControlChars.NullChar)
                     iaif.Unit = xStr
                     xIndex += 12
                     iaif.Point = xBuffer(28)
@@ -303,7 +303,7 @@ Partial Public Class MainForm
                 iai.Span1_4 = BitConverter.ToSingle(xBuffer, xIndex)
                 xIndex += 4
                 'NTP
-                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 32).TrimEnd(Chr(0))
+                xStr = System.Text.ASCIIEncoding.ASCII.GetString(xBuffer, xIndex, 32).TrimEnd(ControlChars.NullChar)
                 iai.NTP_Server = xStr
                 xIndex += 32
 
