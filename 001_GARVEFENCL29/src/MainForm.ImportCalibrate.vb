@@ -466,17 +466,16 @@ Partial Public Class MainForm
 
         Dim xBuffer As Byte()
         Dim xToReceive As Byte()
-        Dim xStr As String
-        xStr = txtWrSerial.Text
+        Dim reply As String
 
-        xBuffer = System.Text.Encoding.ASCII.GetBytes("#FFWSER" & xStr & vbCr)
+        xBuffer = System.Text.Encoding.ASCII.GetBytes("#FFWSER" & txtWrSerial.Text & vbCr)
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         If Not mHwConfig.CurrentChannel.SendMessage(xBuffer) Then
             MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
             Exit Sub
         End If
         xToReceive = mHwConfig.CurrentChannel.GetByteData()
-        xStr = System.Text.Encoding.ASCII.GetString(xToReceive)
+        reply = System.Text.Encoding.ASCII.GetString(xToReceive)
 
         ' The serial number is written first, then SVCR is sent. The success prompt appears only
         ' when its reply contains "SVCR>OK", and nothing is shown otherwise.
@@ -487,9 +486,9 @@ Partial Public Class MainForm
             Exit Sub
         End If
         xToReceive = mHwConfig.CurrentChannel.GetByteData()
-        xStr = System.Text.Encoding.ASCII.GetString(xToReceive)
+        reply = System.Text.Encoding.ASCII.GetString(xToReceive)
 
-        If xStr.Contains("SVCR>OK") Then
+        If reply.Contains("SVCR>OK") Then
             MessageBox.Show("Write serial number completely, Please disconnect USB, and then reset module", "Utility")
         End If
 
