@@ -587,24 +587,24 @@ Partial Public Class MainForm
         mSystem = BscSystemInfo.DataSource
 
         If (RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 3) Then
-            Dim mTimeStartTwo As Integer = 0
+            Dim mTimeStartOne As Integer = 0
             Dim mTimeStopTwo As Integer = 0
             Dim mTimeStartThree As Integer = 0
 
             ''----Convert to seconds----
-            mTimeStartTwo = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
+            mTimeStartOne = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
             mTimeStopTwo = tmRecStop2.Value.Hour * 3600 + tmRecStop2.Value.Minute * 60
-            If (mTimeStopTwo > mTimeStartTwo) Then
-                mTimeStopTwo = mTimeStopTwo - mTimeStartTwo
+            If (mTimeStopTwo > mTimeStartOne) Then
+                mTimeStopTwo = mTimeStopTwo - mTimeStartOne
             Else
-                mTimeStopTwo = 86400 - mTimeStartTwo + mTimeStopTwo
+                mTimeStopTwo = 86400 - mTimeStartOne + mTimeStopTwo
             End If
 
             mTimeStartThree = tmRecStart3.Value.Hour * 3600 + tmRecStart3.Value.Minute * 60
-            If (mTimeStartThree > mTimeStartTwo) Then
-                mTimeStartThree = mTimeStartThree - mTimeStartTwo
+            If (mTimeStartThree > mTimeStartOne) Then
+                mTimeStartThree = mTimeStartThree - mTimeStartOne
             Else
-                mTimeStartThree = 86400 - mTimeStartTwo + mTimeStartThree
+                mTimeStartThree = 86400 - mTimeStartOne + mTimeStartThree
             End If
 
             ' Start 3 must not come before stop 2 in that frame. Equal is allowed.
@@ -623,7 +623,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub tmRecStart4_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStart4.Validated
-        Dim mTimeStartThree As Integer = 0
+        Dim mTimeStartOne As Integer = 0
         Dim mTimeStopThree As Integer = 0
         Dim mTimeStartFour As Integer = 0
 
@@ -631,19 +631,19 @@ Partial Public Class MainForm
 
         If (RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 4) Then
             ''----Convert to seconds----
-            mTimeStartThree = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
+            mTimeStartOne = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
             mTimeStopThree = tmRecStop3.Value.Hour * 3600 + tmRecStop3.Value.Minute * 60
-            If (mTimeStopThree > mTimeStartThree) Then
-                mTimeStopThree = mTimeStopThree - mTimeStartThree
+            If (mTimeStopThree > mTimeStartOne) Then
+                mTimeStopThree = mTimeStopThree - mTimeStartOne
             Else
-                mTimeStopThree = 86400 - mTimeStartThree + mTimeStopThree
+                mTimeStopThree = 86400 - mTimeStartOne + mTimeStopThree
             End If
 
             mTimeStartFour = tmRecStart4.Value.Hour * 3600 + tmRecStart4.Value.Minute * 60
-            If (mTimeStartFour > mTimeStartThree) Then
-                mTimeStartFour = mTimeStartFour - mTimeStartThree
+            If (mTimeStartFour > mTimeStartOne) Then
+                mTimeStartFour = mTimeStartFour - mTimeStartOne
             Else
-                mTimeStartFour = 86400 - mTimeStartThree + mTimeStartFour
+                mTimeStartFour = 86400 - mTimeStartOne + mTimeStartFour
             End If
 
             If (mTimeStartFour < mTimeStopThree) Then
@@ -664,24 +664,24 @@ Partial Public Class MainForm
         mSystem = BscSystemInfo.DataSource
 
         If (RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 5) Then
-            Dim mTimeStartFour As Integer = 0
+            Dim mTimeStartOne As Integer = 0
             Dim mTimeStopFour As Integer = 0
             Dim mTimeStartFive As Integer = 0
 
             ''----Convert to seconds----
-            mTimeStartFour = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
+            mTimeStartOne = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
             mTimeStopFour = tmRecStop4.Value.Hour * 3600 + tmRecStop4.Value.Minute * 60
-            If (mTimeStopFour > mTimeStartFour) Then
-                mTimeStopFour = mTimeStopFour - mTimeStartFour
+            If (mTimeStopFour > mTimeStartOne) Then
+                mTimeStopFour = mTimeStopFour - mTimeStartOne
             Else
-                mTimeStopFour = 86400 - mTimeStartFour + mTimeStopFour
+                mTimeStopFour = 86400 - mTimeStartOne + mTimeStopFour
             End If
 
             mTimeStartFive = tmRecStart5.Value.Hour * 3600 + tmRecStart5.Value.Minute * 60
-            If (mTimeStartFive > mTimeStartFour) Then
-                mTimeStartFive = mTimeStartFive - mTimeStartFour
+            If (mTimeStartFive > mTimeStartOne) Then
+                mTimeStartFive = mTimeStartFive - mTimeStartOne
             Else
-                mTimeStartFive = 86400 - mTimeStartFour + mTimeStartFive
+                mTimeStartFive = 86400 - mTimeStartOne + mTimeStartFive
             End If
 
             If (mTimeStartFive < mTimeStopFour) Then
@@ -699,7 +699,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub tmRecStart6_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmRecStart6.Validated
-        Dim mTimeStartFive As Integer = 0
+        Dim mTimeStartOne As Integer = 0
         Dim mTimeStopFive As Integer = 0
         Dim mTimeStartSix As Integer = 0
 
@@ -707,19 +707,19 @@ Partial Public Class MainForm
 
         If (RecordMode.Text = "Multi-Interval" AndAlso numTotalRec.Value >= 6) Then
             ''----Convert to seconds----
-            mTimeStartFive = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
+            mTimeStartOne = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
             mTimeStopFive = tmRecStop5.Value.Hour * 3600 + tmRecStop5.Value.Minute * 60
-            If (mTimeStopFive > mTimeStartFive) Then
-                mTimeStopFive = mTimeStopFive - mTimeStartFive
+            If (mTimeStopFive > mTimeStartOne) Then
+                mTimeStopFive = mTimeStopFive - mTimeStartOne
             Else
-                mTimeStopFive = 86400 - mTimeStartFive + mTimeStopFive
+                mTimeStopFive = 86400 - mTimeStartOne + mTimeStopFive
             End If
 
             mTimeStartSix = tmRecStart6.Value.Hour * 3600 + tmRecStart6.Value.Minute * 60
-            If (mTimeStartSix > mTimeStartFive) Then
-                mTimeStartSix = mTimeStartSix - mTimeStartFive
+            If (mTimeStartSix > mTimeStartOne) Then
+                mTimeStartSix = mTimeStartSix - mTimeStartOne
             Else
-                mTimeStartSix = 86400 - mTimeStartFive + mTimeStartSix
+                mTimeStartSix = 86400 - mTimeStartOne + mTimeStartSix
             End If
 
             If (mTimeStartSix < mTimeStopFive) Then
