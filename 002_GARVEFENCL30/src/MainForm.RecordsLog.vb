@@ -137,10 +137,10 @@ Partial Public Class MainForm
             End If
             Dim num2Read As Integer
             Dim numSaveRec As UInteger
-            Dim totalByte, sent As Integer
+            Dim totalByte, downloadedBytes As Integer
             numSaveRec = 0
             totalByte = total * 31
-            sent = 0
+            downloadedBytes = 0
 
             num2Read = total
             While (True)
@@ -186,12 +186,12 @@ Partial Public Class MainForm
                         Throw New Exception("Download timeout")
                     End If
                     numByteRead += numByteAvailable
-                    sent += numByteAvailable
+                    downloadedBytes += numByteAvailable
                     ' With Maximum 100 and 1000 records (31000 bytes), 15500 bytes received show
                     ' 50.
-                    progressBar.Value = CInt((sent * progressBar.Maximum) / totalByte)
+                    progressBar.Value = CInt((downloadedBytes * progressBar.Maximum) / totalByte)
 
-                    state = "Download " & sent.ToString & " of " & totalByte.ToString & " Bytes"
+                    state = "Download " & downloadedBytes.ToString & " of " & totalByte.ToString & " Bytes"
                     tlsLabel.Text = state
                     ' The loop runs on the UI thread, so Refresh is what keeps the bar and label
                     ' painted.
