@@ -553,8 +553,8 @@ Partial Public Class MainForm
                 Return False
             End If
 
-            sndByte = mHwConfig.CurrentChannel.GetByteData
-            sRespMsg = System.Text.Encoding.ASCII.GetString(sndByte)
+            Dim replyBytes As Byte() = mHwConfig.CurrentChannel.GetByteData
+            sRespMsg = System.Text.Encoding.ASCII.GetString(replyBytes)
 
             If sRespMsg.Contains("BINM>ERROR") = True Then
                 strResp = "Index of record is error"
@@ -645,6 +645,7 @@ Partial Public Class MainForm
                 Dim nLength As Int32
                 Dim waitloop As Boolean = True
                 Dim iCnt As Int32 = 0
+                Dim blockBytes As Byte()
                 nLength = iReadTotal * iDeltaByte
 
                 With CType(mHwConfig.CurrentChannel, MELVANEX.bcChannelUSB)
@@ -658,7 +659,7 @@ Partial Public Class MainForm
                     ' binary block is read raw, byte for byte.
                     .COMPort.Write(sndByte, 0, sndByte.Length)
 
-                    ReDim sndByte(nLength)
+                    ReDim blockBytes(nLength)
                     Dim nByte As Int32
 
                     ' This keeps reading whatever has arrived until exactly nLength bytes of this
@@ -666,7 +667,7 @@ Partial Public Class MainForm
                     Dim lastDataTime As DateTime = DateTime.Now
                     Do While waitloop = True
                         nByte = .COMPort.BytesToRead
-                        nByte = .COMPort.Read(sndByte, iCnt, nByte)
+                        nByte = .COMPort.Read(blockBytes, iCnt, nByte)
                         If nByte > 0 Then
                             lastDataTime = DateTime.Now
                         ElseIf (DateTime.Now - lastDataTime).TotalMilliseconds > 1000 Then
@@ -695,26 +696,26 @@ Partial Public Class MainForm
                 ' The fields are parsed in the order given in the iDeltaByte layout. The checked
                 ' channels must match those used to size the request and write the header.
                 While iReadTotal > 0
-                    iYear = System.BitConverter.ToUInt16(sndByte, cnt)
+                    iYear = System.BitConverter.ToUInt16(blockBytes, cnt)
                     cnt = cnt + 2
-                    iMonth = sndByte(cnt)
+                    iMonth = blockBytes(cnt)
                     cnt = cnt + 1
-                    iDay = sndByte(cnt)
+                    iDay = blockBytes(cnt)
                     cnt = cnt + 1
                     strLine = iDay.ToString("00") & "/" & iMonth.ToString("00") & "/" & CType(iYear, String) & ","
-                    iVals = sndByte(cnt)
+                    iVals = blockBytes(cnt)
                     cnt = cnt + 1
                     strLine = strLine & iVals.ToString("00") & ":"
-                    iVals = sndByte(cnt)
+                    iVals = blockBytes(cnt)
                     cnt = cnt + 1
                     strLine = strLine & iVals.ToString("00") & ":"
-                    iVals = sndByte(cnt)
+                    iVals = blockBytes(cnt)
                     cnt = cnt + 1
                     strLine = strLine & iVals.ToString("00")
 
                     For ii As Int32 = 0 To 2 - 1
                         If chkAiCtrls(ii).Checked = True Then
-                            fVals = System.BitConverter.ToSingle(sndByte, cnt)
+                            fVals = System.BitConverter.ToSingle(blockBytes, cnt)
                             strLine = strLine & "," & fVals.ToString(Format_Point(Convert.ToInt32(numAiPoints(ii).Value)))
 
                             ' The first record seeds both the maximum and the minimum, so values
@@ -738,7 +739,7 @@ Partial Public Class MainForm
 
                     For i As Int32 = 0 To 2 - 1
                         If chkDiCtrls(i).Checked = True Then
-                            fVals = System.BitConverter.ToSingle(sndByte, cnt)
+                            fVals = System.BitConverter.ToSingle(blockBytes, cnt)
                             strLine = strLine & "," & fVals.ToString(Format_Point(Convert.ToInt32(numDiPoints(i).Value)))
 
                             ' Counter channels are summed, and status channels count zero as Off

@@ -335,6 +335,7 @@ Partial Public Class MainForm
         Dim objFileStream As FileStream = Nothing
         Dim bytData(511) As Byte
         Dim bytSend() As Byte
+        Dim blockBytes() As Byte
         Dim writeLen As Integer
         Dim index As Integer
         Dim strRead As String
@@ -364,9 +365,9 @@ Partial Public Class MainForm
                 Return False
             End If
 
-            bytSend = mHwConfig.CurrentChannel.GetByteData
+            Dim replyBytes() As Byte = mHwConfig.CurrentChannel.GetByteData
 
-            strRead = System.Text.Encoding.ASCII.GetString(bytSend)
+            strRead = System.Text.Encoding.ASCII.GetString(replyBytes)
             If strRead.Contains("BINM>ERROR") = True Then
                 Throw New System.Exception("Unable to set index")
             End If
@@ -399,7 +400,7 @@ Partial Public Class MainForm
             recNum = total
             objFileStream = File.Open(FileName, FileMode.Create)
             ' ReDim with upper bound numBytes makes numBytes + 1 bytes. Only the first numBytes
-            ' are filled per record, and the same holds for bytSend with sizeByte.
+            ' are filled per record, and the same holds for blockBytes with sizeByte.
             ReDim bytRead(0 To numBytes)
             writeLen = CreateHeaderWDA(bytData)
             objFileStream.Write(bytData, 0, writeLen)
@@ -441,7 +442,7 @@ Partial Public Class MainForm
 
                 USBPort.COMPort.Write(bytSend, 0, bytSend.Length)
 
-                ReDim bytSend(sizeByte)
+                ReDim blockBytes(sizeByte)
 
                 ' This loop ends when sizeByte bytes have arrived, and throws when no byte arrives
                 ' within 1000 ms. It runs on the UI thread, so Me.Refresh keeps the progress
@@ -449,7 +450,7 @@ Partial Public Class MainForm
                 Dim lastDataTime As DateTime = DateTime.Now
                 While (continue_loop = True)
                     bytesRead = Math.Min(USBPort.COMPort.BytesToRead, sizeByte - bytesReceived)
-                    bytesRead = USBPort.COMPort.Read(bytSend, bytesReceived, bytesRead)
+                    bytesRead = USBPort.COMPort.Read(blockBytes, bytesReceived, bytesRead)
                     If bytesRead > 0 Then
                         lastDataTime = DateTime.Now
                     ElseIf (DateTime.Now - lastDataTime).TotalMilliseconds > 1000 Then
@@ -472,7 +473,7 @@ Partial Public Class MainForm
                 While (recSize > 0)
                     System.Array.Clear(bytData, 0, bytData.Length)
                     System.Array.Clear(bytRead, 0, numBytes)
-                    System.Array.ConstrainedCopy(bytSend, index, bytRead, 0, numBytes)
+                    System.Array.ConstrainedCopy(blockBytes, index, bytRead, 0, numBytes)
                     index = index + numBytes
                     writeLen = RecordToFile(bytRead, bytData)
                     objFileStream.Write(bytData, 0, writeLen)
