@@ -79,7 +79,7 @@ Partial Public Class MainForm
         End If
         ' Set by any success line and never cleared by a later error, so the final notice says
         ' "completely" if any step reported success.
-        Dim blnSt As Boolean = False
+        Dim isJobSuccessful As Boolean = False
         picModem.Image = My.Resources.Arrow
         Dim idx As Integer
         ' Step 0 never advances idx, so this loop runs until an Exit For or Exit Sub below. Each
@@ -143,25 +143,25 @@ Partial Public Class MainForm
                     picStUp.Image = Nothing
                 ElseIf strResp.Contains("SYNCHRONIZE TIME COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    blnSt = True
+                    isJobSuccessful = True
                 ElseIf strResp.Contains("CREATE DEVICE COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    blnSt = True
+                    isJobSuccessful = True
                 ElseIf strResp.Contains("EDIT DEVICE COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    blnSt = True
+                    isJobSuccessful = True
                 ElseIf strResp.Contains("RECORDS COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    blnSt = True
+                    isJobSuccessful = True
                 ElseIf strResp.Contains("DOWNLOAD CONFIG COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    blnSt = True
+                    isJobSuccessful = True
                 ElseIf strResp.Contains("UPLOAD CONFIG COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    blnSt = True
+                    isJobSuccessful = True
                 ElseIf strResp.Contains("UPLOAD LOGFILE COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    blnSt = True
+                    isJobSuccessful = True
                 ElseIf strResp.Contains("NO DATA FROM SERVER") Then
                     picStUp.Image = My.Resources._Error
                 ElseIf strResp.Contains("PATH FILE IS NOT FOUND") Then
@@ -217,19 +217,19 @@ Partial Public Class MainForm
 
         Dim strNoti As String = ""
         If cbxCommand.Text.Contains("Create device") Then
-            If blnSt = True Then
+            If isJobSuccessful = True Then
                 strNoti = "Create device completely. "
             Else
                 strNoti = "Create device fail. "
             End If
         ElseIf cbxCommand.Text.Contains("Edit device") Then
-            If blnSt = True Then
+            If isJobSuccessful = True Then
                 strNoti = "Edit device completely. "
             Else
                 strNoti = "Edit device fail. "
             End If
         ElseIf cbxCommand.Text.Contains("Upload data") Then
-            If blnSt = True Then
+            If isJobSuccessful = True Then
                 strNoti = "Upload data completely. "
             Else
                 strNoti = "Upload data fail. "
