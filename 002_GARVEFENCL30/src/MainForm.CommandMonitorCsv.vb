@@ -368,28 +368,28 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Downloads total stored records into a CSV file, starting from record index 0, and returns
     ''' False with the reason in strResp. total must be at least 1, because Exit Do is the only way
-    ''' out of the outer loop and it needs Success to reach total.
+    ''' out of the outer loop and it needs recordsWritten to reach total.
     ''' </summary>
     Private Function SaveFileCSV(ByVal FileName As String, ByRef strResp As String, ByVal total As Integer) As Boolean
         Dim fs As System.IO.FileStream = Nothing
         Try
             Dim bytDst(255) As Byte
             Dim bytTmp(255) As Byte
-            Dim ASCII As String
+            Dim hexText As String
             Dim bytIdx(3) As Byte
             ' Index 0 as a 4-byte integer is sent as "00000000", so the download starts at the
             ' first record.
             bytIdx = BitConverter.GetBytes(0)
-            ASCII = ConvByteToAscii(bytIdx)
-            Dim dByte() As Byte = System.Text.Encoding.ASCII.GetBytes("#FFBINM" & ASCII & vbCr)
+            hexText = ConvByteToAscii(bytIdx)
+            Dim dByte() As Byte = System.Text.Encoding.ASCII.GetBytes("#FFBINM" & hexText & vbCr)
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If mHwConfig.CurrentChannel.SendMessage(dByte) = False Then
                 strResp = mHwConfig.CurrentChannel.ErrMessage
                 Return False
             End If
             dByte = mHwConfig.CurrentChannel.GetByteData()
-            ASCII = System.Text.Encoding.ASCII.GetString(dByte)
-            If ASCII.Contains("BINM>ERROR") Then
+            Dim replyText As String = System.Text.Encoding.ASCII.GetString(dByte)
+            If replyText.Contains("BINM>ERROR") Then
                 strResp = "Index of record is error"
                 Return False
             End If
@@ -412,7 +412,7 @@ Partial Public Class MainForm
             fs.Write(bytDst, 0, strWrite.Length)
 
             Dim strTemp As String = ""
-            Dim Success As Integer = 0
+            Dim recordsWritten As Integer = 0
 
             progressBar.Value = 0
             progressBar.Visible = True
@@ -422,19 +422,19 @@ Partial Public Class MainForm
             Dim actBytesTotal As Integer = total * 31
             Dim actBytesCount As Integer = 0
 
-            i = total
+            Dim recordsLeft As Integer = total
             Do
                 Dim dblock As UInt16 = 0
                 ' A block holds at most 32768 records so its count fits the four hex digits sent
                 ' with RRE2. For example, 70000 records are read as 32768, 32768 and 4464.
-                If i > 32768 Then
+                If recordsLeft > 32768 Then
                     dblock = 32768
                 Else
-                    dblock = i
+                    dblock = recordsLeft
                 End If
 
-                ASCII = dblock.ToString("X4")
-                dByte = System.Text.Encoding.ASCII.GetBytes("#FFRRE2" & ASCII & vbCr)
+                hexText = dblock.ToString("X4")
+                dByte = System.Text.Encoding.ASCII.GetBytes("#FFRRE2" & hexText & vbCr)
                 mHwConfig.CurrentChannel.ReceiveTimeout = 1000
                 Dim bytesCount As Integer = dblock * 31
 
@@ -527,13 +527,12 @@ Partial Public Class MainForm
                     System.Text.Encoding.ASCII.GetBytes(strWrite, 0, strWrite.Length, bytTmp, 0)
                     Array.ConstrainedCopy(bytTmp, 0, bytDst, 0, strWrite.Length)
                     fs.Write(bytDst, 0, strWrite.Length)
-                    ' i counts records left in total and dblock those left in this block; Success
-                    ' counts records written.
-                    i -= 1
+                    ' dblock counts the records left in this block.
+                    recordsLeft -= 1
                     dblock -= 1
-                    Success += 1
+                    recordsWritten += 1
                     ' Exit Do leaves both the inner While and the outer Do.
-                    If Success >= total Then
+                    If recordsWritten >= total Then
                         Exit Do
                     End If
                 End While
