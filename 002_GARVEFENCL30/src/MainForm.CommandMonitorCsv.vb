@@ -555,7 +555,6 @@ Partial Public Class MainForm
     ''' the next field.
     ''' </summary>
     Private Function CreateHeaderWDA(ByVal samp As Integer, ByVal startTime As Date, ByRef bytDst() As Byte) As Integer
-        Dim bytTmp(255) As Byte
         Dim nRet, y As Integer
         nRet = 0
         System.Text.Encoding.ASCII.GetBytes("WISCO", 0, 5, bytDst, nRet) : nRet = nRet + 5
