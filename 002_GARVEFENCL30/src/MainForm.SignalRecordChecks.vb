@@ -182,7 +182,7 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub btnSvFlsh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSvFlsh.Click
-        ' Style 4 is MsgBoxStyle.YesNo, so the answer is only Yes or No.
+        ' The answer is only Yes or No.
         If MsgBox("Do you want to save register into flash?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
             Exit Sub
         End If
@@ -223,7 +223,7 @@ Partial Public Class MainForm
             Exit Sub
         End If
 
-        ' Style 4 is Yes/No; No leaves before anything is sent to the logger.
+        ' No leaves before anything is sent to the logger.
         If MsgBox("Do you want to set up modem?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
             Exit Sub
         End If
