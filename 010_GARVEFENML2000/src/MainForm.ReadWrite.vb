@@ -72,7 +72,6 @@ Partial Public Class MainForm
     ''' and the form is updated only when all six reads succeed.
     ''' </summary>
     Private Sub tsBtnRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsBtnRead.Click
-        Dim mHWgroupName As String
         mSystem = CType(BscSystemInfo.DataSource, bcSystemInfo)
         ' The Nothing test has to come first; reading Connected on a missing channel would throw.
         If mHwConfig.CurrentChannel Is Nothing Then
@@ -95,39 +94,33 @@ Partial Public Class MainForm
             ' read, and jumps to Maximum once the form is filled.
             progressBar.Step = 4
             progressBar.PerformStep()
-            mHWgroupName = "ReadSystem"
             ' DoRegProg reports failure by returning False; the thrown exception carries its
             ' ErrMessage to the Catch below, which shows it.
             If mHwConfig.DoRegProg("ReadSystem", "") = False Then
                 Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.PerformStep()
-            mHWgroupName = "ReadNetwork"
-            If mHwConfig.DoRegProg(mHWgroupName, "") = False Then
+            If mHwConfig.DoRegProg("ReadNetwork", "") = False Then
                 Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.Step = 20
             progressBar.PerformStep()
-            mHWgroupName = "ReadDigital"
-            If mHwConfig.DoRegProg(mHWgroupName, "") = False Then
+            If mHwConfig.DoRegProg("ReadDigital", "") = False Then
                 Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.Step = 8
             progressBar.PerformStep()
-            mHWgroupName = "ReadAnalog"
-            If mHwConfig.DoRegProg(mHWgroupName, "") = False Then
+            If mHwConfig.DoRegProg("ReadAnalog", "") = False Then
                 Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.Step = 16
             progressBar.PerformStep()
-            mHWgroupName = "ReadCalendar"
-            If mHwConfig.DoRegProg(mHWgroupName, "") = False Then
+            If mHwConfig.DoRegProg("ReadCalendar", "") = False Then
                 Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.Step = 8
             progressBar.PerformStep()
-            mHWgroupName = "ReadCalibrate"
-            If mHwConfig.DoRegProg(mHWgroupName, "") = False Then
+            If mHwConfig.DoRegProg("ReadCalibrate", "") = False Then
                 Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.Step = 16
@@ -736,26 +729,22 @@ Partial Public Class MainForm
             ' Only Network, Digital, Analog and Calendar are written; System and Calibrate are
             ' read by tsBtnRead but never written here. A failing group stops the rest, and groups
             ' already sent stay written.
-            Dim mHWgroupName As String = "WriteNetwork"
-            If mHwConfig.DoRegProg(mHWgroupName, "") = False Then
+            If mHwConfig.DoRegProg("WriteNetwork", "") = False Then
                 Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.Step = 20
             progressBar.PerformStep()
-            mHWgroupName = "WriteDigital"
-            If mHwConfig.DoRegProg(mHWgroupName, "") = False Then
+            If mHwConfig.DoRegProg("WriteDigital", "") = False Then
                 Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.Step = 16
             progressBar.PerformStep()
-            mHWgroupName = "WriteAnalog"
-            If mHwConfig.DoRegProg(mHWgroupName, "") = False Then
+            If mHwConfig.DoRegProg("WriteAnalog", "") = False Then
                 Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.Step = 20
             progressBar.PerformStep()
-            mHWgroupName = "WriteCalendar"
-            If mHwConfig.DoRegProg(mHWgroupName, "") = False Then
+            If mHwConfig.DoRegProg("WriteCalendar", "") = False Then
                 Throw New Exception(mHwConfig.ErrMessage)
             End If
             progressBar.Step = 16
