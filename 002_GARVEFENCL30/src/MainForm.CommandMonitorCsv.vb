@@ -411,7 +411,6 @@ Partial Public Class MainForm
             Array.ConstrainedCopy(bytTmp, 0, bytDst, 0, strWrite.Length)
             fs.Write(bytDst, 0, strWrite.Length)
 
-            Dim strTemp As String = ""
             Dim recordsWritten As Integer = 0
 
             progressBar.Value = 0
@@ -470,8 +469,7 @@ Partial Public Class MainForm
                     actBytesCount += bytesRcvCount
                     ' reporting process
                     progressBar.Value = CInt((actBytesCount * progressBar.Maximum) / actBytesTotal)
-                    strTemp = "Download " & actBytesCount.ToString & " of " & actBytesTotal.ToString & " Bytes"
-                    tlsLabel.Text = strTemp
+                    tlsLabel.Text = "Download " & actBytesCount.ToString & " of " & actBytesTotal.ToString & " Bytes"
                     ' The UI thread is held in this loop, so the form is repainted here to show
                     ' progress.
                     Refresh()

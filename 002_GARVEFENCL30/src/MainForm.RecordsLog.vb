@@ -112,7 +112,6 @@ Partial Public Class MainForm
             Dim ChnData()() As Byte = {New Byte(30) {}, New Byte(30) {}, New Byte(30) {}}
             Dim sngValue As Single
             Dim index As Integer = 0
-            Dim state As String = ""
 
             strFileName = FileName
             stateRecord = StateRec.FirstSamp
@@ -191,8 +190,7 @@ Partial Public Class MainForm
                     ' 50.
                     progressBar.Value = CInt((downloadedBytes * progressBar.Maximum) / totalByte)
 
-                    state = "Download " & downloadedBytes.ToString & " of " & totalByte.ToString & " Bytes"
-                    tlsLabel.Text = state
+                    tlsLabel.Text = "Download " & downloadedBytes.ToString & " of " & totalByte.ToString & " Bytes"
                     ' The loop runs on the UI thread, so Refresh is what keeps the bar and label
                     ' painted.
                     Me.Refresh()

@@ -594,7 +594,6 @@ Partial Public Class MainForm
             Array.ConstrainedCopy(RespByte, 0, ByteBuff, 0, strLine.Length)
             fs.Write(ByteBuff, 0, strLine.Length)
 
-            Dim sPopup As String = ""
             Dim iRecNum As Int32 = 0
             Dim iDeltaByte As Int32 = 0
             Dim nBytes As Object
@@ -678,8 +677,7 @@ Partial Public Class MainForm
                         ' nBytes is an Object, so this division is late-bound under Option Strict
                         ' Off.
                         progressBar.Value = (iReadNum * progressBar.Maximum) / nBytes
-                        sPopup = "Download " & iReadNum.ToString & " of " & nBytes.ToString & " Bytes"
-                        tlsLabel.Text = sPopup
+                        tlsLabel.Text = "Download " & iReadNum.ToString & " of " & nBytes.ToString & " Bytes"
                         Me.Refresh()
 
                         If iCnt = nLength Then

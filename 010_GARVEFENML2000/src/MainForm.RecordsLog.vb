@@ -344,7 +344,6 @@ Partial Public Class MainForm
         Dim recCount As Integer = 0
         Dim recNum As Integer
         Dim recSize As Integer
-        Dim strMsg As String = ""
 
 
         Try
@@ -461,8 +460,7 @@ Partial Public Class MainForm
                     ' Progress is the received share of totalBytes scaled to the bar's Maximum.
                     ' For example, 9500 of 19000 bytes with Maximum 100 gives 50.
                     progressBar.Value = CInt((accNumBytes * progressBar.Maximum) / totalBytes)
-                    strMsg = "Download " + accNumBytes.ToString + " of " + totalBytes.ToString + " Bytes"
-                    tlsLabel.Text = strMsg
+                    tlsLabel.Text = "Download " + accNumBytes.ToString + " of " + totalBytes.ToString + " Bytes"
                     Me.Refresh()
                     If bytesReceived >= sizeByte Then
                         continue_loop = False
