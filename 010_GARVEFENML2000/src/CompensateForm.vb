@@ -25,7 +25,6 @@ Public Class CompensateForm
         End Get
         Set(ByVal xNewValue As HwConfigBase)
             Dim xValue As Single
-            Dim DRow As DataRow
             mHwConfig = xNewValue
             If mHwConfig Is Nothing Then
                 BscAnalogInfo1.DataSource = GetType(bcAnalogWr)
@@ -35,14 +34,10 @@ Public Class CompensateForm
             Else
                 ' Row i of the Analog_Wr page holds channel i+1, so the page needs at least four
                 ' rows.
-                DRow = mHwConfig.GetPageDT("Analog_Wr").Rows(0)
-                BscAnalogInfo1.DataSource = New bcAnalogWr(DRow)
-                DRow = mHwConfig.GetPageDT("Analog_Wr").Rows(1)
-                BscAnalogInfo2.DataSource = New bcAnalogWr(DRow)
-                DRow = mHwConfig.GetPageDT("Analog_Wr").Rows(2)
-                BscAnalogInfo3.DataSource = New bcAnalogWr(DRow)
-                DRow = mHwConfig.GetPageDT("Analog_Wr").Rows(3)
-                BscAnalogInfo4.DataSource = New bcAnalogWr(DRow)
+                BscAnalogInfo1.DataSource = New bcAnalogWr(mHwConfig.GetPageDT("Analog_Wr").Rows(0))
+                BscAnalogInfo2.DataSource = New bcAnalogWr(mHwConfig.GetPageDT("Analog_Wr").Rows(1))
+                BscAnalogInfo3.DataSource = New bcAnalogWr(mHwConfig.GetPageDT("Analog_Wr").Rows(2))
+                BscAnalogInfo4.DataSource = New bcAnalogWr(mHwConfig.GetPageDT("Analog_Wr").Rows(3))
                 RefreshAllBindingSource()
                 GetFromNonBindingData()
             End If
