@@ -82,7 +82,7 @@ Partial Public Class MainForm
     Private Sub brushItvRec(ByRef bmp As Bitmap)
         Dim startHr, startMin, stopHr, stopMin As Integer       '@ recStartTime
         Dim i, ypos, barHeight, nextDayHeight As Integer
-        Dim secs1, secs2 As Integer                             '@ recStartTime[i], recStopTime[i]
+        Dim startSecs, stopSecs As Integer
         Dim brush() As Brush
         Dim crossedMidnight As Boolean
         picBoxRec.Image = bmp
@@ -105,12 +105,12 @@ Partial Public Class MainForm
                 startMin = recStartTime(i).Value.Minute
                 stopHr = (recStopTime(i).Value.Hour)
                 stopMin = recStopTime(i).Value.Minute
-                secs1 = startHr * (3600) + startMin * (60)
-                secs2 = stopHr * (3600) + stopMin * (60)
+                startSecs = startHr * (3600) + startMin * (60)
+                stopSecs = stopHr * (3600) + stopMin * (60)
 
                 'adjusts censored periods
                 If (crossedMidnight = False AndAlso i > 0) Then
-                    If (((recStopTime(i - 1).Value.Hour * 3600) + (recStopTime(i - 1).Value.Minute * 60)) > secs1) Then
+                    If (((recStopTime(i - 1).Value.Hour * 3600) + (recStopTime(i - 1).Value.Minute * 60)) > startSecs) Then
                         crossedMidnight = True
                     End If
                 End If
@@ -135,12 +135,12 @@ Partial Public Class MainForm
                 End If
                 ' Equal start and stop is drawn as a full 24 hours only for the first period. For
                 ' later periods it adds nothing beyond the part-hour piece.
-                If (secs1 = secs2) Then
+                If (startSecs = stopSecs) Then
                     If i = 0 Then
                         barHeight = barHeight + (24 - startHr) * YHEIGH
                         nextDayHeight += (stopHr * YHEIGH) + stopMin
                     End If
-                ElseIf (secs1 < secs2) Then
+                ElseIf (startSecs < stopSecs) Then
                     barHeight = barHeight + (stopHr - startHr) * YHEIGH
                     barHeight = barHeight + stopMin
                 Else
@@ -208,7 +208,7 @@ Partial Public Class MainForm
                 picBoxRec.Invalidate()
                 ' This is checked after drawing, so the period that crosses midnight is drawn in
                 ' its own column and only the periods after it shift.
-                If secs1 > secs2 Then
+                If startSecs > stopSecs Then
                     crossedMidnight = True
                 End If
             Next
