@@ -21,32 +21,32 @@ Partial Public Class MainForm
     Private Sub tmUplStart4_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStart4.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 4 Then
-                Dim sec1 As Integer = 0
-                Dim sec2 As Integer = 0
-                Dim sec3 As Integer = 0
-                sec1 = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
-                sec2 = tmUplStop3.Value.Hour * 3600 + tmUplStop3.Value.Minute * 60
+                Dim baseSeconds As Integer = 0
+                Dim boundOffset As Integer = 0
+                Dim timeOffset As Integer = 0
+                baseSeconds = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+                boundOffset = tmUplStop3.Value.Hour * 3600 + tmUplStop3.Value.Minute * 60
                 ' For example, tmUplStart1 at 22:00 (79200 s) and tmUplStop3 at 02:00 (7200 s)
                 ' give 86400 - 79200 + 7200 = 14400, four hours after the first start. A time
                 ' equal to tmUplStart1 is not greater, so it counts as 86400, the very end of the
                 ' day.
-                If sec2 > sec1 Then
-                    sec2 = sec2 - sec1
+                If boundOffset > baseSeconds Then
+                    boundOffset = boundOffset - baseSeconds
                 Else
-                    sec2 = 86400 - sec1 + sec2
+                    boundOffset = 86400 - baseSeconds + boundOffset
                 End If
-                sec3 = tmUplStart4.Value.Hour * 3600 + tmUplStart4.Value.Minute * 60
-                If sec3 > sec1 Then
-                    sec3 = sec3 - sec1
+                timeOffset = tmUplStart4.Value.Hour * 3600 + tmUplStart4.Value.Minute * 60
+                If timeOffset > baseSeconds Then
+                    timeOffset = timeOffset - baseSeconds
                 Else
-                    sec3 = 86400 - sec1 + sec3
+                    timeOffset = 86400 - baseSeconds + timeOffset
                 End If
                 ' A start earlier than the previous stop is rejected; equal times are allowed.
-                If sec3 < sec2 Then
+                If timeOffset < boundOffset Then
                     MsgBox("Please arrange time respectively on one day")
                     ' The reset copies the previous stop's hour and minute, with seconds 0, onto
                     ' today's date. Assigning Value raises this handler again, but the new value
-                    ' equals sec2, so the check passes and does not loop.
+                    ' equals boundOffset, so the check passes and does not loop.
                     tmUplStart4.Value = New System.DateTime(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStop3.Value.Hour, tmUplStop3.Value.Minute, 0)
                 End If
             End If
@@ -59,23 +59,23 @@ Partial Public Class MainForm
     Private Sub tmUplStart5_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStart5.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 5 Then
-                Dim sec1 As Integer = 0
-                Dim sec2 As Integer = 0
-                Dim sec3 As Integer = 0
-                sec1 = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
-                sec2 = tmUplStop4.Value.Hour * 3600 + tmUplStop4.Value.Minute * 60
-                If sec2 > sec1 Then
-                    sec2 = sec2 - sec1
+                Dim baseSeconds As Integer = 0
+                Dim boundOffset As Integer = 0
+                Dim timeOffset As Integer = 0
+                baseSeconds = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+                boundOffset = tmUplStop4.Value.Hour * 3600 + tmUplStop4.Value.Minute * 60
+                If boundOffset > baseSeconds Then
+                    boundOffset = boundOffset - baseSeconds
                 Else
-                    sec2 = 86400 - sec1 + sec2
+                    boundOffset = 86400 - baseSeconds + boundOffset
                 End If
-                sec3 = tmUplStart5.Value.Hour * 3600 + tmUplStart5.Value.Minute * 60
-                If sec3 > sec1 Then
-                    sec3 = sec3 - sec1
+                timeOffset = tmUplStart5.Value.Hour * 3600 + tmUplStart5.Value.Minute * 60
+                If timeOffset > baseSeconds Then
+                    timeOffset = timeOffset - baseSeconds
                 Else
-                    sec3 = 86400 - sec1 + sec3
+                    timeOffset = 86400 - baseSeconds + timeOffset
                 End If
-                If sec3 < sec2 Then
+                If timeOffset < boundOffset Then
                     MsgBox("Please arrange time respectively on one day")
                     tmUplStart5.Value = New System.DateTime(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStop4.Value.Hour, tmUplStop4.Value.Minute, 0)
                 End If
@@ -89,23 +89,23 @@ Partial Public Class MainForm
     Private Sub tmUplStart6_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStart6.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 6 Then
-                Dim sec1 As Integer = 0
-                Dim sec2 As Integer = 0
-                Dim sec3 As Integer = 0
-                sec1 = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
-                sec2 = tmUplStop5.Value.Hour * 3600 + tmUplStop5.Value.Minute * 60
-                If sec2 > sec1 Then
-                    sec2 = sec2 - sec1
+                Dim baseSeconds As Integer = 0
+                Dim boundOffset As Integer = 0
+                Dim timeOffset As Integer = 0
+                baseSeconds = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+                boundOffset = tmUplStop5.Value.Hour * 3600 + tmUplStop5.Value.Minute * 60
+                If boundOffset > baseSeconds Then
+                    boundOffset = boundOffset - baseSeconds
                 Else
-                    sec2 = 86400 - sec1 + sec2
+                    boundOffset = 86400 - baseSeconds + boundOffset
                 End If
-                sec3 = tmUplStart6.Value.Hour * 3600 + tmUplStart6.Value.Minute * 60
-                If sec3 > sec1 Then
-                    sec3 = sec3 - sec1
+                timeOffset = tmUplStart6.Value.Hour * 3600 + tmUplStart6.Value.Minute * 60
+                If timeOffset > baseSeconds Then
+                    timeOffset = timeOffset - baseSeconds
                 Else
-                    sec3 = 86400 - sec1 + sec3
+                    timeOffset = 86400 - baseSeconds + timeOffset
                 End If
-                If sec3 < sec2 Then
+                If timeOffset < boundOffset Then
                     MsgBox("Please arrange time respectively on one day")
                     tmUplStart6.Value = New System.DateTime(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStop5.Value.Hour, tmUplStop5.Value.Minute, 0)
                 End If
@@ -120,23 +120,23 @@ Partial Public Class MainForm
     Private Sub tmUplStop2_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStop2.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 2 Then
-                Dim sec1 As Integer = 0
-                Dim sec2 As Integer = 0
-                Dim sec3 As Integer = 0
-                sec1 = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
-                sec2 = tmUplStart2.Value.Hour * 3600 + tmUplStart2.Value.Minute * 60
-                If sec2 > sec1 Then
-                    sec2 = sec2 - sec1
+                Dim baseSeconds As Integer = 0
+                Dim boundOffset As Integer = 0
+                Dim timeOffset As Integer = 0
+                baseSeconds = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+                boundOffset = tmUplStart2.Value.Hour * 3600 + tmUplStart2.Value.Minute * 60
+                If boundOffset > baseSeconds Then
+                    boundOffset = boundOffset - baseSeconds
                 Else
-                    sec2 = 86400 - sec1 + sec2
+                    boundOffset = 86400 - baseSeconds + boundOffset
                 End If
-                sec3 = tmUplStop2.Value.Hour * 3600 + tmUplStop2.Value.Minute * 60
-                If sec3 > sec1 Then
-                    sec3 = sec3 - sec1
+                timeOffset = tmUplStop2.Value.Hour * 3600 + tmUplStop2.Value.Minute * 60
+                If timeOffset > baseSeconds Then
+                    timeOffset = timeOffset - baseSeconds
                 Else
-                    sec3 = 86400 - sec1 + sec3
+                    timeOffset = 86400 - baseSeconds + timeOffset
                 End If
-                If sec3 < sec2 Then
+                If timeOffset < boundOffset Then
                     MsgBox("Please arrange time respectively on one day")
                     tmUplStop2.Value = New System.DateTime(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStart2.Value.Hour, tmUplStart2.Value.Minute, 0)
                 End If
@@ -150,23 +150,23 @@ Partial Public Class MainForm
     Private Sub tmUplStop3_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStop3.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 3 Then
-                Dim sec1 As Integer = 0
-                Dim sec2 As Integer = 0
-                Dim sec3 As Integer = 0
-                sec1 = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
-                sec2 = tmUplStart3.Value.Hour * 3600 + tmUplStart3.Value.Minute * 60
-                If sec2 > sec1 Then
-                    sec2 = sec2 - sec1
+                Dim baseSeconds As Integer = 0
+                Dim boundOffset As Integer = 0
+                Dim timeOffset As Integer = 0
+                baseSeconds = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+                boundOffset = tmUplStart3.Value.Hour * 3600 + tmUplStart3.Value.Minute * 60
+                If boundOffset > baseSeconds Then
+                    boundOffset = boundOffset - baseSeconds
                 Else
-                    sec2 = 86400 - sec1 + sec2
+                    boundOffset = 86400 - baseSeconds + boundOffset
                 End If
-                sec3 = tmUplStop3.Value.Hour * 3600 + tmUplStop3.Value.Minute * 60
-                If sec3 > sec1 Then
-                    sec3 = sec3 - sec1
+                timeOffset = tmUplStop3.Value.Hour * 3600 + tmUplStop3.Value.Minute * 60
+                If timeOffset > baseSeconds Then
+                    timeOffset = timeOffset - baseSeconds
                 Else
-                    sec3 = 86400 - sec1 + sec3
+                    timeOffset = 86400 - baseSeconds + timeOffset
                 End If
-                If sec3 < sec2 Then
+                If timeOffset < boundOffset Then
                     MsgBox("Please arrange time respectively on one day")
                     tmUplStop3.Value = New System.DateTime(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStart3.Value.Hour, tmUplStart3.Value.Minute, 0)
                 End If
@@ -180,23 +180,23 @@ Partial Public Class MainForm
     Private Sub tmUplStop4_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStop4.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 4 Then
-                Dim sec1 As Integer = 0
-                Dim sec2 As Integer = 0
-                Dim sec3 As Integer = 0
-                sec1 = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
-                sec2 = tmUplStart4.Value.Hour * 3600 + tmUplStart4.Value.Minute * 60
-                If sec2 > sec1 Then
-                    sec2 = sec2 - sec1
+                Dim baseSeconds As Integer = 0
+                Dim boundOffset As Integer = 0
+                Dim timeOffset As Integer = 0
+                baseSeconds = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+                boundOffset = tmUplStart4.Value.Hour * 3600 + tmUplStart4.Value.Minute * 60
+                If boundOffset > baseSeconds Then
+                    boundOffset = boundOffset - baseSeconds
                 Else
-                    sec2 = 86400 - sec1 + sec2
+                    boundOffset = 86400 - baseSeconds + boundOffset
                 End If
-                sec3 = tmUplStop4.Value.Hour * 3600 + tmUplStop4.Value.Minute * 60
-                If sec3 > sec1 Then
-                    sec3 = sec3 - sec1
+                timeOffset = tmUplStop4.Value.Hour * 3600 + tmUplStop4.Value.Minute * 60
+                If timeOffset > baseSeconds Then
+                    timeOffset = timeOffset - baseSeconds
                 Else
-                    sec3 = 86400 - sec1 + sec3
+                    timeOffset = 86400 - baseSeconds + timeOffset
                 End If
-                If sec3 < sec2 Then
+                If timeOffset < boundOffset Then
                     MsgBox("Please arrange time respectively on one day")
                     tmUplStop4.Value = New System.DateTime(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStart4.Value.Hour, tmUplStart4.Value.Minute, 0)
                 End If
@@ -210,23 +210,23 @@ Partial Public Class MainForm
     Private Sub tmUplStop5_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStop5.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 5 Then
-                Dim sec1 As Integer = 0
-                Dim sec2 As Integer = 0
-                Dim sec3 As Integer = 0
-                sec1 = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
-                sec2 = tmUplStart5.Value.Hour * 3600 + tmUplStart5.Value.Minute * 60
-                If sec2 > sec1 Then
-                    sec2 = sec2 - sec1
+                Dim baseSeconds As Integer = 0
+                Dim boundOffset As Integer = 0
+                Dim timeOffset As Integer = 0
+                baseSeconds = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+                boundOffset = tmUplStart5.Value.Hour * 3600 + tmUplStart5.Value.Minute * 60
+                If boundOffset > baseSeconds Then
+                    boundOffset = boundOffset - baseSeconds
                 Else
-                    sec2 = 86400 - sec1 + sec2
+                    boundOffset = 86400 - baseSeconds + boundOffset
                 End If
-                sec3 = tmUplStop5.Value.Hour * 3600 + tmUplStop5.Value.Minute * 60
-                If sec3 > sec1 Then
-                    sec3 = sec3 - sec1
+                timeOffset = tmUplStop5.Value.Hour * 3600 + tmUplStop5.Value.Minute * 60
+                If timeOffset > baseSeconds Then
+                    timeOffset = timeOffset - baseSeconds
                 Else
-                    sec3 = 86400 - sec1 + sec3
+                    timeOffset = 86400 - baseSeconds + timeOffset
                 End If
-                If sec3 < sec2 Then
+                If timeOffset < boundOffset Then
                     MsgBox("Please arrange time respectively on one day")
                     tmUplStop5.Value = New System.DateTime(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStart5.Value.Hour, tmUplStart5.Value.Minute, 0)
                 End If
@@ -240,23 +240,23 @@ Partial Public Class MainForm
     Private Sub tmUplStop6_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmUplStop6.Validated
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 6 Then
-                Dim sec1 As Integer = 0
-                Dim sec2 As Integer = 0
-                Dim sec3 As Integer = 0
-                sec1 = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
-                sec2 = tmUplStart6.Value.Hour * 3600 + tmUplStart6.Value.Minute * 60
-                If sec2 > sec1 Then
-                    sec2 = sec2 - sec1
+                Dim baseSeconds As Integer = 0
+                Dim boundOffset As Integer = 0
+                Dim timeOffset As Integer = 0
+                baseSeconds = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+                boundOffset = tmUplStart6.Value.Hour * 3600 + tmUplStart6.Value.Minute * 60
+                If boundOffset > baseSeconds Then
+                    boundOffset = boundOffset - baseSeconds
                 Else
-                    sec2 = 86400 - sec1 + sec2
+                    boundOffset = 86400 - baseSeconds + boundOffset
                 End If
-                sec3 = tmUplStop6.Value.Hour * 3600 + tmUplStop6.Value.Minute * 60
-                If sec3 > sec1 Then
-                    sec3 = sec3 - sec1
+                timeOffset = tmUplStop6.Value.Hour * 3600 + tmUplStop6.Value.Minute * 60
+                If timeOffset > baseSeconds Then
+                    timeOffset = timeOffset - baseSeconds
                 Else
-                    sec3 = 86400 - sec1 + sec3
+                    timeOffset = 86400 - baseSeconds + timeOffset
                 End If
-                If sec3 < sec2 Then
+                If timeOffset < boundOffset Then
                     MsgBox("Please arrange time respectively on one day")
                     tmUplStop6.Value = New System.DateTime(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStart6.Value.Hour, tmUplStart6.Value.Minute, 0)
                 End If

@@ -14,32 +14,32 @@ Partial Public Class MainForm
         If RecordMode.Text = "Multi-Interval" Then
             ' The sixth interval is only checked when at least six recording intervals are in use.
             If numTotalRec.Value >= 6 Then
-                Dim timeStamp1 As Integer = 0
-                Dim timeStamp2 As Integer = 0
-                Dim timeStamp3 As Integer = 0
+                Dim baseSeconds As Integer = 0
+                Dim boundOffset As Integer = 0
+                Dim timeOffset As Integer = 0
 
-                timeStamp1 = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
-                timeStamp2 = tmRecStart6.Value.Hour * 3600 + tmRecStart6.Value.Minute * 60
+                baseSeconds = tmRecStart1.Value.Hour * 3600 + tmRecStart1.Value.Minute * 60
+                boundOffset = tmRecStart6.Value.Hour * 3600 + tmRecStart6.Value.Minute * 60
                 ' Shift start 6 onto the day that begins at start 1. With start 1 at 22:00 (79200)
                 ' and start 6 at 01:00 (3600), the result is 86400 - 79200 + 3600 = 10800, three
                 ' hours into the day. A time equal to start 1 gives 86400, the end of that day,
                 ' not 0.
-                If timeStamp2 > timeStamp1 Then
-                    timeStamp2 = timeStamp2 - timeStamp1
+                If boundOffset > baseSeconds Then
+                    boundOffset = boundOffset - baseSeconds
                 Else
-                    timeStamp2 = 86400 - timeStamp1 + timeStamp2
+                    boundOffset = 86400 - baseSeconds + boundOffset
                 End If
-                timeStamp3 = tmRecStop6.Value.Hour * 3600 + tmRecStop6.Value.Minute * 60
+                timeOffset = tmRecStop6.Value.Hour * 3600 + tmRecStop6.Value.Minute * 60
                 ' The same shift for stop 6, so both ends compare on one clock that never wraps.
-                If timeStamp3 > timeStamp1 Then
-                    timeStamp3 = timeStamp3 - timeStamp1
+                If timeOffset > baseSeconds Then
+                    timeOffset = timeOffset - baseSeconds
                 Else
-                    timeStamp3 = 86400 - timeStamp1 + timeStamp3
+                    timeOffset = 86400 - baseSeconds + timeOffset
                 End If
 
                 ' Stop 6 must not come before start 6 within the day that begins at start 1. Equal
                 ' values pass, so a zero-length interval is allowed.
-                If timeStamp3 < timeStamp2 Then
+                If timeOffset < boundOffset Then
                     MessageBox.Show("Please arrange time respectively on one day", mSystem.Model_Name)
                     ' Rejected input is reset to start 6, the nearest allowed value. Only hour and
                     ' minute are compared, so today's date here has no effect on the check.
@@ -65,27 +65,27 @@ Partial Public Class MainForm
         If UploadMode.Text = "Multi-Interval" Then
             ' Only checked when a second upload interval is in use.
             If numTotalUpl.Value >= 2 Then
-                Dim timeStamp1 As Integer = 0
-                Dim timeStamp2 As Integer = 0
-                Dim timeStamp3 As Integer = 0
+                Dim baseSeconds As Integer = 0
+                Dim boundOffset As Integer = 0
+                Dim timeOffset As Integer = 0
 
                 ' Seconds since midnight, shifted so upload start 1 is zero. For example, 23:30 to
                 ' 00:15 is 86400 - 84600 + 900 = 2700.
-                timeStamp1 = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
-                timeStamp2 = tmUplStop1.Value.Hour * 3600 + tmUplStop1.Value.Minute * 60
-                If timeStamp2 > timeStamp1 Then
-                    timeStamp2 = timeStamp2 - timeStamp1
+                baseSeconds = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+                boundOffset = tmUplStop1.Value.Hour * 3600 + tmUplStop1.Value.Minute * 60
+                If boundOffset > baseSeconds Then
+                    boundOffset = boundOffset - baseSeconds
                 Else
-                    timeStamp2 = 86400 - timeStamp1 + timeStamp2
+                    boundOffset = 86400 - baseSeconds + boundOffset
                 End If
-                timeStamp3 = tmUplStart2.Value.Hour * 3600 + tmUplStart2.Value.Minute * 60
-                If timeStamp3 > timeStamp1 Then
-                    timeStamp3 = timeStamp3 - timeStamp1
+                timeOffset = tmUplStart2.Value.Hour * 3600 + tmUplStart2.Value.Minute * 60
+                If timeOffset > baseSeconds Then
+                    timeOffset = timeOffset - baseSeconds
                 Else
-                    timeStamp3 = 86400 - timeStamp1 + timeStamp3
+                    timeOffset = 86400 - baseSeconds + timeOffset
                 End If
 
-                If timeStamp3 < timeStamp2 Then
+                If timeOffset < boundOffset Then
                     MessageBox.Show("Please arrange time respectively on one day", mSystem.Model_Name)
                     tmUplStart2.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStop1.Value.Hour, tmUplStop1.Value.Minute, 0)
                 End If
@@ -102,25 +102,25 @@ Partial Public Class MainForm
 
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 3 Then
-                Dim timeStamp1 As Integer = 0
-                Dim timeStamp2 As Integer = 0
-                Dim timeStamp3 As Integer = 0
+                Dim baseSeconds As Integer = 0
+                Dim boundOffset As Integer = 0
+                Dim timeOffset As Integer = 0
 
-                timeStamp1 = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
-                timeStamp2 = tmUplStop2.Value.Hour * 3600 + tmUplStop2.Value.Minute * 60
-                If timeStamp2 > timeStamp1 Then
-                    timeStamp2 = timeStamp2 - timeStamp1
+                baseSeconds = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+                boundOffset = tmUplStop2.Value.Hour * 3600 + tmUplStop2.Value.Minute * 60
+                If boundOffset > baseSeconds Then
+                    boundOffset = boundOffset - baseSeconds
                 Else
-                    timeStamp2 = 86400 - timeStamp1 + timeStamp2
+                    boundOffset = 86400 - baseSeconds + boundOffset
                 End If
-                timeStamp3 = tmUplStart3.Value.Hour * 3600 + tmUplStart3.Value.Minute * 60
-                If timeStamp3 > timeStamp1 Then
-                    timeStamp3 = timeStamp3 - timeStamp1
+                timeOffset = tmUplStart3.Value.Hour * 3600 + tmUplStart3.Value.Minute * 60
+                If timeOffset > baseSeconds Then
+                    timeOffset = timeOffset - baseSeconds
                 Else
-                    timeStamp3 = 86400 - timeStamp1 + timeStamp3
+                    timeOffset = 86400 - baseSeconds + timeOffset
                 End If
 
-                If timeStamp3 < timeStamp2 Then
+                If timeOffset < boundOffset Then
                     MessageBox.Show("Please arrange time respectively on one day", mSystem.Model_Name)
                     tmUplStart3.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStop2.Value.Hour, tmUplStop2.Value.Minute, 0)
                 End If
@@ -135,25 +135,25 @@ Partial Public Class MainForm
 
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 4 Then
-                Dim timeStamp1 As Integer = 0
-                Dim timeStamp2 As Integer = 0
-                Dim timeStamp3 As Integer = 0
+                Dim baseSeconds As Integer = 0
+                Dim boundOffset As Integer = 0
+                Dim timeOffset As Integer = 0
 
-                timeStamp1 = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
-                timeStamp2 = tmUplStop3.Value.Hour * 3600 + tmUplStop3.Value.Minute * 60
-                If timeStamp2 > timeStamp1 Then
-                    timeStamp2 = timeStamp2 - timeStamp1
+                baseSeconds = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+                boundOffset = tmUplStop3.Value.Hour * 3600 + tmUplStop3.Value.Minute * 60
+                If boundOffset > baseSeconds Then
+                    boundOffset = boundOffset - baseSeconds
                 Else
-                    timeStamp2 = 86400 - timeStamp1 + timeStamp2
+                    boundOffset = 86400 - baseSeconds + boundOffset
                 End If
-                timeStamp3 = tmUplStart4.Value.Hour * 3600 + tmUplStart4.Value.Minute * 60
-                If timeStamp3 > timeStamp1 Then
-                    timeStamp3 = timeStamp3 - timeStamp1
+                timeOffset = tmUplStart4.Value.Hour * 3600 + tmUplStart4.Value.Minute * 60
+                If timeOffset > baseSeconds Then
+                    timeOffset = timeOffset - baseSeconds
                 Else
-                    timeStamp3 = 86400 - timeStamp1 + timeStamp3
+                    timeOffset = 86400 - baseSeconds + timeOffset
                 End If
 
-                If timeStamp3 < timeStamp2 Then
+                If timeOffset < boundOffset Then
                     MessageBox.Show("Please arrange time respectively on one day", mSystem.Model_Name)
                     tmUplStart4.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStop3.Value.Hour, tmUplStop3.Value.Minute, 0)
                 End If
@@ -168,25 +168,25 @@ Partial Public Class MainForm
 
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 5 Then
-                Dim timeStamp1 As Integer = 0
-                Dim timeStamp2 As Integer = 0
-                Dim timeStamp3 As Integer = 0
+                Dim baseSeconds As Integer = 0
+                Dim boundOffset As Integer = 0
+                Dim timeOffset As Integer = 0
 
-                timeStamp1 = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
-                timeStamp2 = tmUplStop4.Value.Hour * 3600 + tmUplStop4.Value.Minute * 60
-                If timeStamp2 > timeStamp1 Then
-                    timeStamp2 = timeStamp2 - timeStamp1
+                baseSeconds = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+                boundOffset = tmUplStop4.Value.Hour * 3600 + tmUplStop4.Value.Minute * 60
+                If boundOffset > baseSeconds Then
+                    boundOffset = boundOffset - baseSeconds
                 Else
-                    timeStamp2 = 86400 - timeStamp1 + timeStamp2
+                    boundOffset = 86400 - baseSeconds + boundOffset
                 End If
-                timeStamp3 = tmUplStart5.Value.Hour * 3600 + tmUplStart5.Value.Minute * 60
-                If timeStamp3 > timeStamp1 Then
-                    timeStamp3 = timeStamp3 - timeStamp1
+                timeOffset = tmUplStart5.Value.Hour * 3600 + tmUplStart5.Value.Minute * 60
+                If timeOffset > baseSeconds Then
+                    timeOffset = timeOffset - baseSeconds
                 Else
-                    timeStamp3 = 86400 - timeStamp1 + timeStamp3
+                    timeOffset = 86400 - baseSeconds + timeOffset
                 End If
 
-                If timeStamp3 < timeStamp2 Then
+                If timeOffset < boundOffset Then
                     MessageBox.Show("Please arrange time respectively on one day", mSystem.Model_Name)
                     tmUplStart5.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStop4.Value.Hour, tmUplStop4.Value.Minute, 0)
                 End If
@@ -201,25 +201,25 @@ Partial Public Class MainForm
 
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 6 Then
-                Dim timeStamp1 As Integer = 0
-                Dim timeStamp2 As Integer = 0
-                Dim timeStamp3 As Integer = 0
+                Dim baseSeconds As Integer = 0
+                Dim boundOffset As Integer = 0
+                Dim timeOffset As Integer = 0
 
-                timeStamp1 = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
-                timeStamp2 = tmUplStop5.Value.Hour * 3600 + tmUplStop5.Value.Minute * 60
-                If timeStamp2 > timeStamp1 Then
-                    timeStamp2 = timeStamp2 - timeStamp1
+                baseSeconds = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+                boundOffset = tmUplStop5.Value.Hour * 3600 + tmUplStop5.Value.Minute * 60
+                If boundOffset > baseSeconds Then
+                    boundOffset = boundOffset - baseSeconds
                 Else
-                    timeStamp2 = 86400 - timeStamp1 + timeStamp2
+                    boundOffset = 86400 - baseSeconds + boundOffset
                 End If
-                timeStamp3 = tmUplStart6.Value.Hour * 3600 + tmUplStart6.Value.Minute * 60
-                If timeStamp3 > timeStamp1 Then
-                    timeStamp3 = timeStamp3 - timeStamp1
+                timeOffset = tmUplStart6.Value.Hour * 3600 + tmUplStart6.Value.Minute * 60
+                If timeOffset > baseSeconds Then
+                    timeOffset = timeOffset - baseSeconds
                 Else
-                    timeStamp3 = 86400 - timeStamp1 + timeStamp3
+                    timeOffset = 86400 - baseSeconds + timeOffset
                 End If
 
-                If timeStamp3 < timeStamp2 Then
+                If timeOffset < boundOffset Then
                     MessageBox.Show("Please arrange time respectively on one day", mSystem.Model_Name)
                     tmUplStart6.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStop5.Value.Hour, tmUplStop5.Value.Minute, 0)
                 End If
@@ -235,25 +235,25 @@ Partial Public Class MainForm
 
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 2 Then
-                Dim timeStamp1 As Integer = 0
-                Dim timeStamp2 As Integer = 0
-                Dim timeStamp3 As Integer = 0
+                Dim baseSeconds As Integer = 0
+                Dim boundOffset As Integer = 0
+                Dim timeOffset As Integer = 0
 
-                timeStamp1 = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
-                timeStamp2 = tmUplStart2.Value.Hour * 3600 + tmUplStart2.Value.Minute * 60
-                If timeStamp2 > timeStamp1 Then
-                    timeStamp2 = timeStamp2 - timeStamp1
+                baseSeconds = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+                boundOffset = tmUplStart2.Value.Hour * 3600 + tmUplStart2.Value.Minute * 60
+                If boundOffset > baseSeconds Then
+                    boundOffset = boundOffset - baseSeconds
                 Else
-                    timeStamp2 = 86400 - timeStamp1 + timeStamp2
+                    boundOffset = 86400 - baseSeconds + boundOffset
                 End If
-                timeStamp3 = tmUplStop2.Value.Hour * 3600 + tmUplStop2.Value.Minute * 60
-                If timeStamp3 > timeStamp1 Then
-                    timeStamp3 = timeStamp3 - timeStamp1
+                timeOffset = tmUplStop2.Value.Hour * 3600 + tmUplStop2.Value.Minute * 60
+                If timeOffset > baseSeconds Then
+                    timeOffset = timeOffset - baseSeconds
                 Else
-                    timeStamp3 = 86400 - timeStamp1 + timeStamp3
+                    timeOffset = 86400 - baseSeconds + timeOffset
                 End If
 
-                If timeStamp3 < timeStamp2 Then
+                If timeOffset < boundOffset Then
                     MessageBox.Show("Please arrange time respectively on one day", mSystem.Model_Name)
                     tmUplStop2.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStart2.Value.Hour, tmUplStart2.Value.Minute, 0)
                 End If
@@ -268,25 +268,25 @@ Partial Public Class MainForm
 
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 3 Then
-                Dim timeStamp1 As Integer = 0
-                Dim timeStamp2 As Integer = 0
-                Dim timeStamp3 As Integer = 0
+                Dim baseSeconds As Integer = 0
+                Dim boundOffset As Integer = 0
+                Dim timeOffset As Integer = 0
 
-                timeStamp1 = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
-                timeStamp2 = tmUplStart3.Value.Hour * 3600 + tmUplStart3.Value.Minute * 60
-                If timeStamp2 > timeStamp1 Then
-                    timeStamp2 = timeStamp2 - timeStamp1
+                baseSeconds = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+                boundOffset = tmUplStart3.Value.Hour * 3600 + tmUplStart3.Value.Minute * 60
+                If boundOffset > baseSeconds Then
+                    boundOffset = boundOffset - baseSeconds
                 Else
-                    timeStamp2 = 86400 - timeStamp1 + timeStamp2
+                    boundOffset = 86400 - baseSeconds + boundOffset
                 End If
-                timeStamp3 = tmUplStop3.Value.Hour * 3600 + tmUplStop3.Value.Minute * 60
-                If timeStamp3 > timeStamp1 Then
-                    timeStamp3 = timeStamp3 - timeStamp1
+                timeOffset = tmUplStop3.Value.Hour * 3600 + tmUplStop3.Value.Minute * 60
+                If timeOffset > baseSeconds Then
+                    timeOffset = timeOffset - baseSeconds
                 Else
-                    timeStamp3 = 86400 - timeStamp1 + timeStamp3
+                    timeOffset = 86400 - baseSeconds + timeOffset
                 End If
 
-                If timeStamp3 < timeStamp2 Then
+                If timeOffset < boundOffset Then
                     MessageBox.Show("Please arrange time respectively on one day", mSystem.Model_Name)
                     tmUplStop3.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStart3.Value.Hour, tmUplStart3.Value.Minute, 0)
                 End If
@@ -301,25 +301,25 @@ Partial Public Class MainForm
 
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 4 Then
-                Dim timeStamp1 As Integer = 0
-                Dim timeStamp2 As Integer = 0
-                Dim timeStamp3 As Integer = 0
+                Dim baseSeconds As Integer = 0
+                Dim boundOffset As Integer = 0
+                Dim timeOffset As Integer = 0
 
-                timeStamp1 = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
-                timeStamp2 = tmUplStart4.Value.Hour * 3600 + tmUplStart4.Value.Minute * 60
-                If timeStamp2 > timeStamp1 Then
-                    timeStamp2 = timeStamp2 - timeStamp1
+                baseSeconds = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+                boundOffset = tmUplStart4.Value.Hour * 3600 + tmUplStart4.Value.Minute * 60
+                If boundOffset > baseSeconds Then
+                    boundOffset = boundOffset - baseSeconds
                 Else
-                    timeStamp2 = 86400 - timeStamp1 + timeStamp2
+                    boundOffset = 86400 - baseSeconds + boundOffset
                 End If
-                timeStamp3 = tmUplStop4.Value.Hour * 3600 + tmUplStop4.Value.Minute * 60
-                If timeStamp3 > timeStamp1 Then
-                    timeStamp3 = timeStamp3 - timeStamp1
+                timeOffset = tmUplStop4.Value.Hour * 3600 + tmUplStop4.Value.Minute * 60
+                If timeOffset > baseSeconds Then
+                    timeOffset = timeOffset - baseSeconds
                 Else
-                    timeStamp3 = 86400 - timeStamp1 + timeStamp3
+                    timeOffset = 86400 - baseSeconds + timeOffset
                 End If
 
-                If timeStamp3 < timeStamp2 Then
+                If timeOffset < boundOffset Then
                     MessageBox.Show("Please arrange time respectively on one day", mSystem.Model_Name)
                     tmUplStop4.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStart4.Value.Hour, tmUplStart4.Value.Minute, 0)
                 End If
@@ -334,25 +334,25 @@ Partial Public Class MainForm
 
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 5 Then
-                Dim timeStamp1 As Integer = 0
-                Dim timeStamp2 As Integer = 0
-                Dim timeStamp3 As Integer = 0
+                Dim baseSeconds As Integer = 0
+                Dim boundOffset As Integer = 0
+                Dim timeOffset As Integer = 0
 
-                timeStamp1 = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
-                timeStamp2 = tmUplStart5.Value.Hour * 3600 + tmUplStart5.Value.Minute * 60
-                If timeStamp2 > timeStamp1 Then
-                    timeStamp2 = timeStamp2 - timeStamp1
+                baseSeconds = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+                boundOffset = tmUplStart5.Value.Hour * 3600 + tmUplStart5.Value.Minute * 60
+                If boundOffset > baseSeconds Then
+                    boundOffset = boundOffset - baseSeconds
                 Else
-                    timeStamp2 = 86400 - timeStamp1 + timeStamp2
+                    boundOffset = 86400 - baseSeconds + boundOffset
                 End If
-                timeStamp3 = tmUplStop5.Value.Hour * 3600 + tmUplStop5.Value.Minute * 60
-                If timeStamp3 > timeStamp1 Then
-                    timeStamp3 = timeStamp3 - timeStamp1
+                timeOffset = tmUplStop5.Value.Hour * 3600 + tmUplStop5.Value.Minute * 60
+                If timeOffset > baseSeconds Then
+                    timeOffset = timeOffset - baseSeconds
                 Else
-                    timeStamp3 = 86400 - timeStamp1 + timeStamp3
+                    timeOffset = 86400 - baseSeconds + timeOffset
                 End If
 
-                If timeStamp3 < timeStamp2 Then
+                If timeOffset < boundOffset Then
                     MessageBox.Show("Please arrange time respectively on one day", mSystem.Model_Name)
                     tmUplStop5.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStart5.Value.Hour, tmUplStart5.Value.Minute, 0)
                 End If
@@ -367,25 +367,25 @@ Partial Public Class MainForm
 
         If UploadMode.Text = "Multi-Interval" Then
             If numTotalUpl.Value >= 6 Then
-                Dim timeStamp1 As Integer = 0
-                Dim timeStamp2 As Integer = 0
-                Dim timeStamp3 As Integer = 0
+                Dim baseSeconds As Integer = 0
+                Dim boundOffset As Integer = 0
+                Dim timeOffset As Integer = 0
 
-                timeStamp1 = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
-                timeStamp2 = tmUplStart6.Value.Hour * 3600 + tmUplStart6.Value.Minute * 60
-                If timeStamp2 > timeStamp1 Then
-                    timeStamp2 = timeStamp2 - timeStamp1
+                baseSeconds = tmUplStart1.Value.Hour * 3600 + tmUplStart1.Value.Minute * 60
+                boundOffset = tmUplStart6.Value.Hour * 3600 + tmUplStart6.Value.Minute * 60
+                If boundOffset > baseSeconds Then
+                    boundOffset = boundOffset - baseSeconds
                 Else
-                    timeStamp2 = 86400 - timeStamp1 + timeStamp2
+                    boundOffset = 86400 - baseSeconds + boundOffset
                 End If
-                timeStamp3 = tmUplStop6.Value.Hour * 3600 + tmUplStop6.Value.Minute * 60
-                If timeStamp3 > timeStamp1 Then
-                    timeStamp3 = timeStamp3 - timeStamp1
+                timeOffset = tmUplStop6.Value.Hour * 3600 + tmUplStop6.Value.Minute * 60
+                If timeOffset > baseSeconds Then
+                    timeOffset = timeOffset - baseSeconds
                 Else
-                    timeStamp3 = 86400 - timeStamp1 + timeStamp3
+                    timeOffset = 86400 - baseSeconds + timeOffset
                 End If
 
-                If timeStamp3 < timeStamp2 Then
+                If timeOffset < boundOffset Then
                     MessageBox.Show("Please arrange time respectively on one day", mSystem.Model_Name)
                     tmUplStop6.Value = New Date(Date.Now.Year, Date.Now.Month, Date.Now.Day, tmUplStart6.Value.Hour, tmUplStart6.Value.Minute, 0)
                 End If
