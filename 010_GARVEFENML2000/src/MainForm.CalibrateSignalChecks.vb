@@ -120,8 +120,8 @@ Partial Public Class MainForm
                 ' reply must begin with the tag. ConvValueAsciiToByte turns them into the
                 ' bytes of a Single. A reply shorter than 13 characters makes Substring throw
                 ' out of this handler.
-                mStartAddr = ConvValueAsciiToByte(mRecCmdStr.Substring(5, 8), 8)
-                mFloat = BitConverter.ToSingle(mStartAddr, 0)
+                Dim valueBytes() As Byte = ConvValueAsciiToByte(mRecCmdStr.Substring(5, 8), 8)
+                mFloat = BitConverter.ToSingle(valueBytes, 0)
                 txtMinVolt.Text = CStr(mFloat)
             End If
         End If
@@ -151,8 +151,8 @@ Partial Public Class MainForm
             If (mRecCmdStr.Contains("RDVT>")) Then
                 ' Same layout as the min read: five-character tag, then eight characters for
                 ' the Single.
-                mStartAddr = ConvValueAsciiToByte(mRecCmdStr.Substring(5, 8), 8)
-                mFloat = BitConverter.ToSingle(mStartAddr, 0)
+                Dim valueBytes() As Byte = ConvValueAsciiToByte(mRecCmdStr.Substring(5, 8), 8)
+                mFloat = BitConverter.ToSingle(valueBytes, 0)
                 txtMaxVolt.Text = CStr(mFloat)
             End If
         End If
@@ -202,7 +202,6 @@ Partial Public Class MainForm
         Dim mSendCmd() As Byte
         Dim mRecCmd() As Byte
         Dim mRecCmdStr As String
-        Dim mStartAddr() As Byte
         Dim mFloat As Single
 
         mSystem = BscSystemInfo.DataSource
@@ -304,8 +303,8 @@ Partial Public Class MainForm
                     ' Same layout as RDVT: five-character tag, then eight characters that
                     ' become a Single, shown with two decimals. A short or malformed reply
                     ' throws into the Catch.
-                    mStartAddr = ConvValueAsciiToByte(mRecCmdStr.Substring(5, 8), 8)
-                    mFloat = BitConverter.ToSingle(mStartAddr, 0)
+                    Dim valueBytes() As Byte = ConvValueAsciiToByte(mRecCmdStr.Substring(5, 8), 8)
+                    mFloat = BitConverter.ToSingle(valueBytes, 0)
                     txtSignal.Text = mFloat.ToString("F2")
 
                     ''----Read net-work registration---
