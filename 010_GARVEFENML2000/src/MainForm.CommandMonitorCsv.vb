@@ -388,7 +388,7 @@ Partial Public Class MainForm
 
             For ii As Int32 = 0 To 2 - 1
                 mAnalogInfo(3) = CType(bdAnalogs(3).DataSource, bcAnalogInfo)
-                Dim i As Object
+                Dim i As Integer
 
                 ' When analog 3 has type &H64, the two displayed fields use config entries 0 and
                 ' 2; otherwise they use entries 0 and 1. This mapping must match the one in the
@@ -399,7 +399,7 @@ Partial Public Class MainForm
                     i = ii
                 End If
 
-                If mAnalogInfo(CType(i, Int32)).Control = 1 Then
+                If mAnalogInfo(i).Control = 1 Then
                     iVals = iVals + 8
                 End If
             Next
@@ -420,7 +420,7 @@ Partial Public Class MainForm
 
             For aa As Int32 = 0 To 2 - 1
                 mAnalogInfo(3) = CType(bdAnalogs(3).DataSource, bcAnalogInfo)
-                Dim aVal As Object
+                Dim aVal As Integer
 
                 If mAnalogInfo(3).Type = &H64 Then
                     aVal = aa * 2
@@ -428,7 +428,7 @@ Partial Public Class MainForm
                     aVal = aa
                 End If
 
-                If mAnalogInfo(CType(aVal, Int32)).Control = 1 Then
+                If mAnalogInfo(aVal).Control = 1 Then
                     ' BitConverter reads in the machine's byte order (little-endian on x86).
                     ' Channels are taken in the same order they were counted above.
                     fVals = System.BitConverter.ToSingle(ByteVals, iCnt)
