@@ -638,9 +638,7 @@ Partial Public Class MainForm
             g.FillRectangle(Brushes.White, New Rectangle(0, 0, 321, 301))
             For y As Integer = 0 To 24
                 For x As Integer = 0 To 7
-                    ' The fixed 39 x 11 fill sits one pixel inside a cell and is not derived from
-                    ' XWIDTH or YHEIGH, so change them together.
-                    Dim fillRec As New Rectangle(x * XWIDTH + 1, y * YHEIGH + 1, 39, 11)
+                    Dim fillRec As New Rectangle(x * XWIDTH + 1, y * YHEIGH + 1, XWIDTH - 1, YHEIGH - 1)
                     'draw top label
                     If y = 0 Then
                         g.DrawRectangle(Pens.Black, x * XWIDTH, y * YHEIGH, XWIDTH, YHEIGH)
@@ -776,40 +774,40 @@ Partial Public Class MainForm
                     For x As Integer = 1 To 7
                         If chkRecWeeks(x - 1).Checked = True Then
                             ' Shifted intervals go one column to the right, and column 7 wraps to
-                            ' column 1 at pixel 41.
+                            ' column 1 at pixel XWIDTH + 1.
                             If shiftToNextDay = True Then 'last interval
                                 If x = 7 Then
-                                    g.FillRectangle(brs(k), New Rectangle(41, y, 39, TotalHourYAxis))
+                                    g.FillRectangle(brs(k), New Rectangle(XWIDTH + 1, y, XWIDTH - 1, TotalHourYAxis))
                                     If TotalHourYAxis > 0 Then
                                         ' These lines mark the top and bottom edges of the bar and
                                         ' are skipped when the bar has no height.
-                                        g.DrawLine(Pens.Black, XWIDTH, y - 1, 80, y - 1)
-                                        g.DrawLine(Pens.Black, XWIDTH, y + TotalHourYAxis - 1, 80, y + TotalHourYAxis - 1)
+                                        g.DrawLine(Pens.Black, XWIDTH, y - 1, XWIDTH * 2, y - 1)
+                                        g.DrawLine(Pens.Black, XWIDTH, y + TotalHourYAxis - 1, XWIDTH * 2, y + TotalHourYAxis - 1)
                                     End If
                                 Else
-                                    g.FillRectangle(brs(k), New Rectangle(((x + 1) * XWIDTH) + 1, y, 39, TotalHourYAxis))
+                                    g.FillRectangle(brs(k), New Rectangle(((x + 1) * XWIDTH) + 1, y, XWIDTH - 1, TotalHourYAxis))
                                     If TotalHourYAxis > 0 Then
                                         g.DrawLine(Pens.Black, (x + 1) * XWIDTH, y - 1, (x + 2) * XWIDTH, y - 1)
                                         g.DrawLine(Pens.Black, (x + 1) * XWIDTH, y + TotalHourYAxis - 1, (x + 2) * XWIDTH, y + TotalHourYAxis - 1)
                                     End If
                                 End If
                             Else
-                                g.FillRectangle(brs(k), New Rectangle((x * XWIDTH) + 1, y, 39, TotalHourYAxis))
+                                g.FillRectangle(brs(k), New Rectangle((x * XWIDTH) + 1, y, XWIDTH - 1, TotalHourYAxis))
                                 If TotalHourYAxis > 0 Then
                                     g.DrawLine(Pens.Black, x * XWIDTH, y - 1, (x + 1) * XWIDTH, y - 1)
                                     g.DrawLine(Pens.Black, x * XWIDTH, y + TotalHourYAxis - 1, (x + 1) * XWIDTH, y + TotalHourYAxis - 1)
                                 End If
-                                ' The part after midnight is drawn from the top row, at pixel 13,
+                                ' The part after midnight is drawn from the top row, at pixel YHEIGH + 1,
                                 ' of the next day's column, with column 7 wrapping to column 1.
                                 If TotalHourStarter > 0 Then
                                     If x = 7 Then
-                                        g.FillRectangle(brs(k), New Rectangle(41, 13, 39, TotalHourStarter))
+                                        g.FillRectangle(brs(k), New Rectangle(XWIDTH + 1, YHEIGH + 1, XWIDTH - 1, TotalHourStarter))
                                         If TotalHourStarter > 0 Then
-                                            g.DrawLine(Pens.Black, XWIDTH, YHEIGH, 80, YHEIGH)
-                                            g.DrawLine(Pens.Black, XWIDTH, YHEIGH + TotalHourStarter, 80, YHEIGH + TotalHourStarter)
+                                            g.DrawLine(Pens.Black, XWIDTH, YHEIGH, XWIDTH * 2, YHEIGH)
+                                            g.DrawLine(Pens.Black, XWIDTH, YHEIGH + TotalHourStarter, XWIDTH * 2, YHEIGH + TotalHourStarter)
                                         End If
                                     Else
-                                        g.FillRectangle(brs(k), New Rectangle(((x + 1) * XWIDTH) + 1, 13, 39, TotalHourStarter))
+                                        g.FillRectangle(brs(k), New Rectangle(((x + 1) * XWIDTH) + 1, YHEIGH + 1, XWIDTH - 1, TotalHourStarter))
                                         If TotalHourStarter > 0 Then
                                             g.DrawLine(Pens.Black, (x + 1) * XWIDTH, YHEIGH, (x + 2) * XWIDTH, YHEIGH)
                                             g.DrawLine(Pens.Black, (x + 1) * XWIDTH, YHEIGH + TotalHourStarter, (x + 2) * XWIDTH, YHEIGH + TotalHourStarter)
