@@ -105,6 +105,7 @@ Public Class frmModem
     Private Sub btnStartCmd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartCmd.Click
         Dim SendBuf As Byte()
         Dim RecvBuf As Byte()
+        Dim strCmd As String
         Dim strResp As String
         Dim strMac As String
         '
@@ -149,23 +150,23 @@ Public Class frmModem
                 End If
 
                 'write access point
-                strResp = "#FFWAPN" & ControlChars.Cr
+                strCmd = "#FFWAPN" & ControlChars.Cr
 
             ElseIf cbxCommand.Text.Contains("Register device") Then
                 ' Every command ends with a carriage return, ControlChars.Cr.
-                strResp = "#FFREGT" & ControlChars.Cr
+                strCmd = "#FFREGT" & ControlChars.Cr
             ElseIf cbxCommand.Text.Contains("Synchronise current time") Then
-                strResp = "#FFRTIM" & ControlChars.Cr
+                strCmd = "#FFRTIM" & ControlChars.Cr
             ElseIf cbxCommand.Text.Contains("Download config file from server") Then
-                strResp = "#FFDCFG" & ControlChars.Cr
+                strCmd = "#FFDCFG" & ControlChars.Cr
             ElseIf cbxCommand.Text.Contains("Upload config file to server") Then
-                strResp = "#FFUCFG" & ControlChars.Cr
+                strCmd = "#FFUCFG" & ControlChars.Cr
             ElseIf cbxCommand.Text.Contains("Upload log file to server") Then
-                strResp = "#FFULOG" & ControlChars.Cr
+                strCmd = "#FFULOG" & ControlChars.Cr
             ElseIf cbxCommand.Text.Contains("Download firmware file from server") Then
-                strResp = "#FFDFIR" & ControlChars.Cr
+                strCmd = "#FFDFIR" & ControlChars.Cr
             Else
-                strResp = ""
+                strCmd = ""
 
             End If
 
@@ -186,9 +187,9 @@ Public Class frmModem
 
             ' An upper bound of 13 + length gives 14 + length bytes, with the command starting at
             ' offset 14 right after the header. "#FFREGT" plus CR is 8 characters, so the buffer
-            ' is 22 bytes. An unmatched command leaves strResp empty, and only the header is sent.
-            ReDim Preserve SendBuf(12 + strResp.Length + 1)
-            Encoding.ASCII.GetBytes(strResp, 0, strResp.Length, SendBuf, 14)
+            ' is 22 bytes. An unmatched command leaves strCmd empty, and only the header is sent.
+            ReDim Preserve SendBuf(12 + strCmd.Length + 1)
+            Encoding.ASCII.GetBytes(strCmd, 0, strCmd.Length, SendBuf, 14)
             '
             Dim xChannUdp As bcChannelUDP = CType(Me.mHwConfig.CurrentChannel, bcChannelUDP)
             ' The cast above throws when the current channel is not UDP, and the Catch shows that
@@ -277,6 +278,7 @@ Public Class frmModem
     Private Sub btnSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetup.Click
         Dim SendBuf As Byte()
         Dim RecvBuf As Byte()
+        Dim strCmd As String
         Dim strResp As String
         Dim strMac As String
         '
@@ -317,10 +319,10 @@ Public Class frmModem
             Encoding.ASCII.GetBytes(strMac, 0, strMac.Length, SendBuf, 0)
 
             'svcr
-            strResp = "#FFSVCR" & ControlChars.Cr
+            strCmd = "#FFSVCR" & ControlChars.Cr
 
-            ReDim Preserve SendBuf(12 + strResp.Length + 1)
-            Encoding.ASCII.GetBytes(strResp, 0, strResp.Length, SendBuf, 14)
+            ReDim Preserve SendBuf(12 + strCmd.Length + 1)
+            Encoding.ASCII.GetBytes(strCmd, 0, strCmd.Length, SendBuf, 14)
             If Me.mHwConfig.CurrentChannel.SendMessage(SendBuf) = False Then
                 Throw New Exception(Me.mHwConfig.CurrentChannel.ErrMessage)
             End If
@@ -334,7 +336,7 @@ Public Class frmModem
 
 
             '#FFWAPN
-            strResp = "#FFWAPN" & ControlChars.Cr
+            strCmd = "#FFWAPN" & ControlChars.Cr
 
             ' This rebuilds the same 14-byte header and command layout as in btnStartCmd.
             strMac = Me.mSystem.MAC_Address
@@ -348,8 +350,8 @@ Public Class frmModem
             ReDim SendBuf(13)
             Encoding.ASCII.GetBytes(strMac, 0, strMac.Length, SendBuf, 0)
 
-            ReDim Preserve SendBuf(12 + strResp.Length + 1)
-            Encoding.ASCII.GetBytes(strResp, 0, strResp.Length, SendBuf, 14)
+            ReDim Preserve SendBuf(12 + strCmd.Length + 1)
+            Encoding.ASCII.GetBytes(strCmd, 0, strCmd.Length, SendBuf, 14)
 
             Dim xChannUdp As bcChannelUDP = CType(Me.mHwConfig.CurrentChannel, bcChannelUDP)
             xChannUdp.ReceiveTimeout = 15
