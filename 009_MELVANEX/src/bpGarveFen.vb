@@ -538,17 +538,17 @@ Public Class bpGarveFen
             Dim tKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("HARDWARE\DEVICEMAP\SERIALCOMM")
             ' If the SERIALCOMM key is absent, tKey is Nothing; this call then throws and the
             ' outer Catch returns Nothing.
-            Dim tS() As String = tKey.GetValueNames()
+            Dim tValueNames() As String = tKey.GetValueNames()
 
             Dim tPortName As String = String.Empty
-            For Each tN As String In tS
-                If tN = "(default)" Then
+            For Each tValueName As String In tValueNames
+                If tValueName = "(default)" Then
                     Continue For
                 End If
                 Try
                     ' In SERIALCOMM the value name is the device name and the value data is the
                     ' port name, e.g. "COM3"; the value name is stored as PortType.
-                    tPortName = tKey.GetValue(tN)
+                    tPortName = tKey.GetValue(tValueName)
                 Catch ex As Exception
                     tKey.Close()
                     Return Nothing
@@ -556,7 +556,7 @@ Public Class bpGarveFen
                 Try
                     ' PortName is the primary key, so a repeated port name throws here and the
                     ' whole list returns Nothing.
-                    tResp.Rows.Add(New Object() {tPortName, tN, ""})
+                    tResp.Rows.Add(New Object() {tPortName, tValueName, ""})
                 Catch ex As Exception
                     tKey.Close()
                     mErrMessage = ex.Message
@@ -577,17 +577,16 @@ Public Class bpGarveFen
             ' against the ports already listed.
             tKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Enum\USB\VID_0000&PID_3210")
             If tKey IsNot Nothing Then
-                Dim tKey2() As String = tKey.GetSubKeyNames
-                For Each tS1 As String In tKey2
-                    'tS1 is Folder
-                    tRegComkey = tKey.OpenSubKey(tS1 & "\Device Parameters")
+                Dim tInstanceNames() As String = tKey.GetSubKeyNames
+                For Each tInstanceName As String In tInstanceNames
+                    tRegComkey = tKey.OpenSubKey(tInstanceName & "\Device Parameters")
                     If tRegComkey Is Nothing = False Then
                         tUsbPortName = tRegComkey.GetValue("PortName")
                         tRow = tResp.Rows.Find(tUsbPortName)
                         If tRow Is Nothing = False Then
                             ' A matched port gets the instance folder name as DeviceName. USB
                             ' ports missing from SERIALCOMM are never added.
-                            tRow("DeviceName") = tS1
+                            tRow("DeviceName") = tInstanceName
                         End If
 
                         tRegComkey.Close()
