@@ -116,18 +116,18 @@ Public Class frmAbout
         ' And evaluates both sides, but TypeOf on Nothing is False, so a missing node does not
         ' throw.
         If (Not xmlNode Is Nothing And TypeOf (xmlNode) Is XmlElement = True) Then
-            ' mode indexes strTags and starts at 0, so the first tag, already found through "//",
-            ' is skipped. Each later tag must be a direct child of the previous one. For
-            ' ("ZALDEDOR", "Common", "Model"), Model's text is read when mode = 2.
-            Dim mode As UInt32
+            ' tagIndex starts at 0, so the first tag, already found through "//", is skipped.
+            ' Each later tag must be a direct child of the previous one. For
+            ' ("ZALDEDOR", "Common", "Model"), Model's text is read when tagIndex = 2.
+            Dim tagIndex As UInt32
             For Each x In strTags
-                If (mode > 0) Then
+                If (tagIndex > 0) Then
                     Dim xmlChildNode As XmlNode
 
                     ' traverse subnode in xml document
-                    xmlChildNode = xmlNode.SelectSingleNode(strTags(mode))
+                    xmlChildNode = xmlNode.SelectSingleNode(strTags(tagIndex))
                     If (Not xmlChildNode Is Nothing And TypeOf (xmlChildNode) Is XmlElement = True) Then
-                        If (mode = UBound(strTags)) Then
+                        If (tagIndex = UBound(strTags)) Then
                             ' OK, get innertext
                             swWriter.WriteLine(xmlChildNode.InnerText)
                         Else
@@ -143,7 +143,7 @@ Public Class frmAbout
                     End If
                 End If
 
-                mode += 1
+                tagIndex += 1
             Next
         End If
         swWriter.Close()
