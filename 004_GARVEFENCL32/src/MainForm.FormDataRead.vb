@@ -93,58 +93,58 @@ Partial Public Class MainForm
         CType(BscRecordCtrl.DataSource, bcRecordCtrl).Record_Mode = RecordMode.SelectedIndex
         CType(BscUploadCtrl.DataSource, bcUploadCtrl).Upload_Mode = UploadMode.SelectedIndex
 
-        Dim tmpVal As UInt16, bitIdx As UInt16
+        Dim dayMask As UInt16, dayBit As UInt16
 
         'recording week day
-        bitIdx = 0
-        tmpVal = 0
+        dayBit = 0
+        dayMask = 0
         ' Checkbox n in the collection's order sets bit n. Checking the first and third boxes
         ' gives 1 + 4 = 5, and checking seven boxes gives 127. Reordering the collection moves the
         ' days to other bits.
         For Each thisCheck As CheckBox In chkRecWeeks
             If thisCheck.Checked = True Then
-                tmpVal += (1 << bitIdx)
+                dayMask += (1 << dayBit)
             End If
-            bitIdx += 1
+            dayBit += 1
         Next
-        CType(BscRecordCtrl.DataSource, bcRecordCtrl).Record_Day_Week = tmpVal
+        CType(BscRecordCtrl.DataSource, bcRecordCtrl).Record_Day_Week = dayMask
 
         ' uploading week day
-        bitIdx = 0
-        tmpVal = 0
+        dayBit = 0
+        dayMask = 0
         For Each thisCheck As CheckBox In chkUplWeeks
             If thisCheck.Checked = True Then
-                tmpVal += (1 << bitIdx)
+                dayMask += (1 << dayBit)
             End If
-            bitIdx += 1
+            dayBit += 1
         Next
-        CType(BscUploadCtrl.DataSource, bcUploadCtrl).Upload_Day_Week = tmpVal
+        CType(BscUploadCtrl.DataSource, bcUploadCtrl).Upload_Day_Week = dayMask
 
         'recording Hour
-        Dim tmpVal2 As UInt32, i2 As UInt16
-        i2 = 0
-        tmpVal2 = 0
+        Dim hourMask As UInt32, hourBit As UInt16
+        hourBit = 0
+        hourMask = 0
         ' Same bit packing as the week mask, held in 32 bits. Boxes 0 and 23 give 1 + 8388608 =
         ' 8388609. The shift is done on an Integer, so a box at index 31 or above would not map to
         ' its own bit.
         For Each thisCheck As CheckBox In chkRecHours
             If thisCheck.Checked = True Then
-                tmpVal2 += (1 << i2)
+                hourMask += (1 << hourBit)
             End If
-            i2 += 1
+            hourBit += 1
         Next
-        CType(BscRecordCtrl.DataSource, bcRecordCtrl).Record_Hour_Day = tmpVal2
+        CType(BscRecordCtrl.DataSource, bcRecordCtrl).Record_Hour_Day = hourMask
 
         ' uploading Hour
-        i2 = 0
-        tmpVal2 = 0
+        hourBit = 0
+        hourMask = 0
         For Each thisCheck As CheckBox In chkUplHours
             If thisCheck.Checked = True Then
-                tmpVal2 += (1 << i2)
+                hourMask += (1 << hourBit)
             End If
-            i2 += 1
+            hourBit += 1
         Next
-        CType(BscUploadCtrl.DataSource, bcUploadCtrl).Upload_Hour_Day = tmpVal2
+        CType(BscUploadCtrl.DataSource, bcUploadCtrl).Upload_Hour_Day = hourMask
         ' All six rows are written even when numTotalRec enables fewer, so disabled rows still
         ' send their current values.
         For i As Integer = 0 To 5
