@@ -70,8 +70,8 @@ Partial Public Class MainForm
         Dim cmdData As Byte()
         Dim TxData As String
         Dim ch As Byte = 0
-        ' This value is sent as the second word after the address in every read frame.
-        Dim val As UInt16 = 1
+        ' The read length in bytes, sent as the word after the address in every read frame.
+        Dim byteLength As UInt16 = 1
         Dim dataType As Byte = 0
 
         For ch = 0 To __AI_NUM - 1
@@ -81,7 +81,7 @@ Partial Public Class MainForm
             cmdData = BitConverter.GetBytes(CType(512 + (ch * 64) + 29, UInt16))
             TxData = ConvByteToAsciiSwap(cmdData)
 
-            cmdData = BitConverter.GetBytes(val)
+            cmdData = BitConverter.GetBytes(byteLength)
             TxData = TxData + ConvByteToAsciiSwap(cmdData)
 
             cmdData = System.Text.Encoding.ASCII.GetBytes("#FFRREG" + TxData + vbCr)
@@ -116,7 +116,7 @@ Partial Public Class MainForm
         Dim TxData As [String] = ""
         Dim set_type As Byte = 0
         Dim ch As Byte = 0
-        Dim val As UInt16 = 0
+        Dim regAddr As UInt16 = 0
         Dim maxValue As Single = 0.0F
         Dim minValue As Single = 0.0F
         Dim strAiUnit As String = ""
@@ -124,11 +124,11 @@ Partial Public Class MainForm
 
         ' This is the type register read in btnGetType_Click (512 + ch * 64 + 29) with bit 15
         ' added, since &H8200 = &H8000 + 512. For example, ch 1 gives 33280 + 64 + 29 = 33373.
-        val = CType(&H8200 + ch * 64 + 29, UInt16)
+        regAddr = CType(&H8200 + ch * 64 + 29, UInt16)
         set_type = getComboAiType()
         TxData = TxData + set_type.ToString("X2")
         ' 255 is &HFF, the same value the hand-built frames carry as "FF" after '#'.
-        cmdData = mProtocol.EncodeWREG(255, val, TxData)
+        cmdData = mProtocol.EncodeWREG(255, regAddr, TxData)
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         ' A send failure ends the method before the unit and range writes. A reply without REG>OK
         ' only skips updating the bound object, and the next write still goes out.
@@ -147,7 +147,7 @@ Partial Public Class MainForm
         End If
 
         'ai unit
-        val = CType(512 + ch * 64 + 16, UInt16)
+        regAddr = CType(512 + ch * 64 + 16, UInt16)
         If cbxAiType.SelectedIndex = 0 Then
             strAiUnit = "mA"
         ElseIf cbxAiType.SelectedIndex = 1 Then
@@ -161,7 +161,7 @@ Partial Public Class MainForm
         cmdData = System.Text.Encoding.ASCII.GetBytes(TxData)
 
         TxData = ConvByteToAscii(cmdData)
-        cmdData = mProtocol.EncodeWREG(255, val, TxData)
+        cmdData = mProtocol.EncodeWREG(255, regAddr, TxData)
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         If Not mHwConfig.CurrentChannel.SendMessage(cmdData) Then
             MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
@@ -176,7 +176,7 @@ Partial Public Class MainForm
         End If
 
         'write max and min
-        val = CType(&H8200 + ch * 64 + 32, UInt16)
+        regAddr = CType(&H8200 + ch * 64 + 32, UInt16)
         ' The ranges are fixed per type: current 4 to 20, voltage 0 to 5, pressure 0 to 10.
         If cbxAiType.SelectedIndex = 0 Then
             minValue = 4.0
@@ -203,7 +203,7 @@ Partial Public Class MainForm
         cmdData = BitConverter.GetBytes(minValue)
         TxData = TxData + ConvByteToAscii(cmdData)
 
-        cmdData = mProtocol.EncodeWREG(255, val, TxData)
+        cmdData = mProtocol.EncodeWREG(255, regAddr, TxData)
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         If Not mHwConfig.CurrentChannel.SendMessage(cmdData) Then
             MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
