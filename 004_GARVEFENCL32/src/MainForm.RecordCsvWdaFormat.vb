@@ -135,31 +135,34 @@ Partial Public Class MainForm
                     End If
                 End While
 
-                Dim tmp1 As Int32
-                Dim tmp2 As Int32
-                Dim tmp3 As Int32
+                Dim year As Int32
+                Dim month As Int32
+                Dim day As Int32
+                Dim hour As Int32
+                Dim minute As Int32
+                Dim second As Int32
 
-                Dim tptr As Int32 = 0
+                Dim srcPos As Int32 = 0
                 While num > 0
-                    ' The timestamp is the first 7 bytes: a little-endian 16-bit year, then two
-                    ' date bytes printed as byte 3 / byte 2 / year, then three time bytes.
-                    tmp1 = BitConverter.ToUInt16(bytSD, tptr)
-                    tptr += 2
-                    tmp2 = bytSD(tptr)
-                    tptr += 1
-                    tmp3 = bytSD(tptr)
-                    tptr += 1
-                    CSV = tmp3.ToString("00") & "/" & tmp2.ToString("00") & "/" & tmp1 & ","
+                    ' The timestamp is the first 7 bytes: a little-endian 16-bit year, then
+                    ' month and day bytes printed as day/month/year, then hour, minute and second.
+                    year = BitConverter.ToUInt16(bytSD, srcPos)
+                    srcPos += 2
+                    month = bytSD(srcPos)
+                    srcPos += 1
+                    day = bytSD(srcPos)
+                    srcPos += 1
+                    CSV = day.ToString("00") & "/" & month.ToString("00") & "/" & year & ","
 
-                    tmp3 = bytSD(tptr)
-                    tptr += 1
-                    CSV += tmp3.ToString("00") & ":"
-                    tmp3 = bytSD(tptr)
-                    tptr += 1
-                    CSV += tmp3.ToString("00") & ":"
-                    tmp3 = bytSD(tptr)
-                    tptr += 1
-                    CSV += tmp3.ToString("00")
+                    hour = bytSD(srcPos)
+                    srcPos += 1
+                    CSV += hour.ToString("00") & ":"
+                    minute = bytSD(srcPos)
+                    srcPos += 1
+                    CSV += minute.ToString("00") & ":"
+                    second = bytSD(srcPos)
+                    srcPos += 1
+                    CSV += second.ToString("00")
 
                     Dim sVal As Single
                     ' Every record holds all four analog and both digital values, 4 bytes each,
@@ -167,20 +170,20 @@ Partial Public Class MainForm
                     ' aligned: analog at 7 to 22, digital at 23 to 30, tags from 31.
                     For count = 0 To __AI_NUM - 1
                         If chkAiCtrls(count).Checked = True Then
-                            sVal = BitConverter.ToSingle(bytSD, tptr)
+                            sVal = BitConverter.ToSingle(bytSD, srcPos)
                             ' Format_Point is indexed by the points value, so it needs an entry
                             ' for every value the control allows.
                             CSV += "," + sVal.ToString(Format_Point(numAiPoints(count).Value))
                         End If
-                        tptr += 4
+                        srcPos += 4
                     Next
 
                     For count = 0 To __DI_NUM - 1
                         If chkDiCtrls(count).Checked = True Then
-                            sVal = BitConverter.ToSingle(bytSD, tptr)
+                            sVal = BitConverter.ToSingle(bytSD, srcPos)
                             CSV += "," + sVal.ToString(Format_Point(numDiPoints(count).Value))
                         End If
-                        tptr += 4
+                        srcPos += 4
                     Next
 
                     Dim iPoint As Int32 = 0
@@ -200,29 +203,29 @@ Partial Public Class MainForm
                                 Select Case CType(bdTagInfo(count).DataSource, bcTagInfo).data_type
                                     Case 0
                                         Dim uiVal As UInt32
-                                        uiVal = BitConverter.ToUInt32(bytSD, tptr)
+                                        uiVal = BitConverter.ToUInt32(bytSD, srcPos)
                                         CSV += "," + uiVal.ToString(Format_Point(iPoint))
-                                        tptr += 4
+                                        srcPos += 4
                                     Case 1
-                                        sVal = BitConverter.ToSingle(bytSD, tptr)
+                                        sVal = BitConverter.ToSingle(bytSD, srcPos)
                                         CSV += "," + sVal.ToString(Format_Point(iPoint))
-                                        tptr += 4
+                                        srcPos += 4
                                     Case 2
                                         Dim dbVal As Double
-                                        dbVal = BitConverter.ToDouble(bytSD, tptr)
+                                        dbVal = BitConverter.ToDouble(bytSD, srcPos)
                                         CSV += "," + dbVal.ToString(Format_Point(iPoint))
-                                        tptr += 8
+                                        srcPos += 8
                                 End Select
                             ElseIf count = 2 Then
                                 iPoint = 1
-                                fValue2 = BitConverter.ToSingle(bytSD, tptr)
+                                fValue2 = BitConverter.ToSingle(bytSD, srcPos)
                                 CSV += "," + fValue2.ToString(Format_Point(iPoint))
-                                tptr += 4
+                                srcPos += 4
                             ElseIf count = 3 Then
                                 iPoint = 2
-                                fValue2 = BitConverter.ToSingle(bytSD, tptr)
+                                fValue2 = BitConverter.ToSingle(bytSD, srcPos)
                                 CSV += "," + fValue2.ToString(Format_Point(iPoint))
-                                tptr += 4
+                                srcPos += 4
                             End If
                         Else
                             ' A disabled tag still occupies its bytes in the record, so skip it by
@@ -230,16 +233,16 @@ Partial Public Class MainForm
                             If count >= 0 And count < __TOTAL_NUM Then
                                 Select Case CType(bdTagInfo(count).DataSource, bcTagInfo).data_type
                                     Case 0
-                                        tptr += 4
+                                        srcPos += 4
                                     Case 1
-                                        tptr += 4
+                                        srcPos += 4
                                     Case 2
-                                        tptr += 8
+                                        srcPos += 8
                                 End Select
                             ElseIf count = 2 Then
-                                tptr += 4
+                                srcPos += 4
                             ElseIf count = 3 Then
-                                tptr += 4
+                                srcPos += 4
                             End If
                         End If
                     Next
