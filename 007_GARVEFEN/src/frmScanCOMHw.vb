@@ -89,21 +89,21 @@ Public Class frmScanCOMHw
             Dim xColsCOM = xCOMTable.Columns
             xColsCOM.Add("DeviceName", GetType(String))
             xColsCOM.Add("COMPORT", GetType(String))
-            xSerialCOMM = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Enum\USB\VID_0000&PID_3210")
+            Dim xUsbKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SYSTEM\CurrentControlSet\Enum\USB\VID_0000&PID_3210")
             Dim xCOMKey As Microsoft.Win32.RegistryKey
-            Dim xXRow As DataRow
-            Dim xDevice As String
-            For Each xStr As String In xSerialCOMM.GetSubKeyNames
-                xCOMKey = xSerialCOMM.OpenSubKey(xStr & "\Device Parameters")
-                xDevice = xCOMKey.GetValue("PortName")
-                xXRow = xTable.Rows.Find(xDevice)
-                If Not xXRow Is Nothing Then
-                    xXRow("DeviceName") = xStr
+            Dim xPortRow As DataRow
+            Dim xUsbPortName As String
+            For Each xInstanceName As String In xUsbKey.GetSubKeyNames
+                xCOMKey = xUsbKey.OpenSubKey(xInstanceName & "\Device Parameters")
+                xUsbPortName = xCOMKey.GetValue("PortName")
+                xPortRow = xTable.Rows.Find(xUsbPortName)
+                If Not xPortRow Is Nothing Then
+                    xPortRow("DeviceName") = xInstanceName
                 End If
                 xCOMKey.Close()
 
             Next
-            xSerialCOMM.Close()
+            xUsbKey.Close()
             mdtCOM = xTable
             Return True
         Catch ex As Exception
