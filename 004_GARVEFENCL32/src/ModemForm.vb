@@ -119,39 +119,40 @@ Public Class ModemForm
             Exit Sub
         End If
 
-        Dim bRec() As Byte
+        Dim sendBuf() As Byte
+        Dim recBuf() As Byte
 
         If cbxCommand.Text.Contains("Synchronize current time") Then
             ' Each command is sent as ASCII text ending in a carriage return (Chr(13)).
-            bRec = System.Text.Encoding.ASCII.GetBytes("#FFSNTM" & Chr(13))
+            sendBuf = System.Text.Encoding.ASCII.GetBytes("#FFSNTM" & Chr(13))
         ElseIf cbxCommand.Text.Contains("Download config file from server") Then
-            bRec = System.Text.Encoding.ASCII.GetBytes("#FFDCFG" & Chr(13))
+            sendBuf = System.Text.Encoding.ASCII.GetBytes("#FFDCFG" & Chr(13))
         ElseIf cbxCommand.Text.Contains("Upload config file to server") Then
-            bRec = System.Text.Encoding.ASCII.GetBytes("#FFUCFG" & Chr(13))
+            sendBuf = System.Text.Encoding.ASCII.GetBytes("#FFUCFG" & Chr(13))
         ElseIf cbxCommand.Text.Contains("Upload log file to server") Then
-            bRec = System.Text.Encoding.ASCII.GetBytes("#FFULOG" & Chr(13))
+            sendBuf = System.Text.Encoding.ASCII.GetBytes("#FFULOG" & Chr(13))
         ElseIf cbxCommand.Text.Contains("Set up modem") Then
-            bRec = System.Text.Encoding.ASCII.GetBytes("#FFSAPN" & Chr(13))
+            sendBuf = System.Text.Encoding.ASCII.GetBytes("#FFSAPN" & Chr(13))
         Else
             Exit Sub
         End If
 
         ' 1000 ms is the wait for the device's first reply to the command.
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
-        If Not mHwConfig.CurrentChannel.SendMessage(bRec) Then
+        If Not mHwConfig.CurrentChannel.SendMessage(sendBuf) Then
             MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
             Exit Sub
         End If
 
-        bRec = mHwConfig.CurrentChannel.GetByteData
-        Dim m_sMsg As String = System.Text.Encoding.ASCII.GetString(bRec)
+        recBuf = mHwConfig.CurrentChannel.GetByteData
+        Dim status As String = System.Text.Encoding.ASCII.GetString(recBuf)
 
         ' "OK" means the device accepted the command. The button stays disabled while progress
         ' messages stream in, and is re-enabled only by "END OF", "NO DATA TO UPLOAD" or a failed
         ' read. On BUSY or any other reply the handler returns before any stage icon is set.
-        If m_sMsg.Contains("OK") Then
+        If status.Contains("OK") Then
             btnStartCmd.Enabled = False
-        ElseIf m_sMsg.Contains("BUSY") Then
+        ElseIf status.Contains("BUSY") Then
             MessageBox.Show("Modem is busy, please start later", "Utility")
             Exit Sub
         Else
@@ -175,130 +176,130 @@ Public Class ModemForm
             ' next stage with an arrow. Failure marks the stage with an error and clears the later
             ' ones.
             If mHwConfig.CurrentChannel.ReadMessage Then
-                bRec = mHwConfig.CurrentChannel.GetByteData
-                m_sMsg = System.Text.Encoding.ASCII.GetString(bRec)
-                If m_sMsg.Contains("MODEM IS ON") Then
+                recBuf = mHwConfig.CurrentChannel.GetByteData
+                status = System.Text.Encoding.ASCII.GetString(recBuf)
+                If status.Contains("MODEM IS ON") Then
                     picModem.Image = My.Resources.OK
                     picStGPRS.Image = My.Resources.Arrow
                     picStServ.Image = Nothing
                     picStUp.Image = Nothing
-                ElseIf m_sMsg.Contains("WAITING FOR TURN ON MODEM") Then
+                ElseIf status.Contains("WAITING FOR TURN ON MODEM") Then
                     picModem.Image = My.Resources.Arrow
                     picStGPRS.Image = Nothing
                     picStServ.Image = Nothing
                     picStUp.Image = Nothing
-                ElseIf m_sMsg.Contains("RESTART MODEM") Then
+                ElseIf status.Contains("RESTART MODEM") Then
                     picModem.Image = My.Resources.Arrow
                     picStGPRS.Image = Nothing
                     picStServ.Image = Nothing
                     picStUp.Image = Nothing
-                ElseIf m_sMsg.Contains("UNABLE TO TURN ON MODEM") Then
+                ElseIf status.Contains("UNABLE TO TURN ON MODEM") Then
                     picModem.Image = My.Resources._Error
                     picStGPRS.Image = Nothing
                     picStServ.Image = Nothing
                     picStUp.Image = Nothing
-                ElseIf m_sMsg.Contains(">> CONNECT GPRS COMPLETELY") Then
+                ElseIf status.Contains(">> CONNECT GPRS COMPLETELY") Then
                     picStGPRS.Image = My.Resources.OK
                     picStServ.Image = My.Resources.Arrow
                     picStUp.Image = Nothing
-                ElseIf m_sMsg.Contains("UNABLE TO DETECT BAUDRATE") Then
+                ElseIf status.Contains("UNABLE TO DETECT BAUDRATE") Then
                     picStGPRS.Image = My.Resources._Error
                     picStServ.Image = Nothing
                     picStUp.Image = Nothing
-                ElseIf m_sMsg.Contains("UNABLE TO DETECT SIM") Then
+                ElseIf status.Contains("UNABLE TO DETECT SIM") Then
                     picStGPRS.Image = My.Resources._Error
                     picStServ.Image = Nothing
                     picStUp.Image = Nothing
-                ElseIf m_sMsg.Contains("UNABLE TO REGISTER NETWORK") Then
+                ElseIf status.Contains("UNABLE TO REGISTER NETWORK") Then
                     picStGPRS.Image = My.Resources._Error
                     picStServ.Image = Nothing
                     picStUp.Image = Nothing
-                ElseIf m_sMsg.Contains(">> CONNECT GPRS FAIL") Then
+                ElseIf status.Contains(">> CONNECT GPRS FAIL") Then
                     picStGPRS.Image = My.Resources._Error
                     picStServ.Image = Nothing
                     picStUp.Image = Nothing
-                ElseIf m_sMsg.Contains(">> CONNECT GPRS TIME-OUT") Then
+                ElseIf status.Contains(">> CONNECT GPRS TIME-OUT") Then
                     picStGPRS.Image = My.Resources._Error
                     picStServ.Image = Nothing
                     picStUp.Image = Nothing
-                ElseIf m_sMsg.Contains("QUERY REMOTE IP FAIL") Then
+                ElseIf status.Contains("QUERY REMOTE IP FAIL") Then
                     picStServ.Image = My.Resources._Error
                     picStUp.Image = Nothing
-                ElseIf m_sMsg.Contains("QUERY REMOTE IP TIME-OUT") Then
+                ElseIf status.Contains("QUERY REMOTE IP TIME-OUT") Then
                     picStServ.Image = My.Resources._Error
                     picStUp.Image = Nothing
-                ElseIf m_sMsg.Contains(">> CONNECT SERVER COMPLETELY") Then
+                ElseIf status.Contains(">> CONNECT SERVER COMPLETELY") Then
                     picStServ.Image = My.Resources.OK
                     picStUp.Image = My.Resources.Arrow
-                ElseIf m_sMsg.Contains(">> CONNECT SERVER FAIL") Then
+                ElseIf status.Contains(">> CONNECT SERVER FAIL") Then
                     picStServ.Image = My.Resources._Error
                     picStUp.Image = Nothing
-                ElseIf m_sMsg.Contains(">> CONNECT SERVER TIME-OUT") Then
+                ElseIf status.Contains(">> CONNECT SERVER TIME-OUT") Then
                     picStServ.Image = My.Resources._Error
                     picStUp.Image = Nothing
-                ElseIf m_sMsg.Contains("SYNCHRONIZE TIME COMPLETELY") Then
+                ElseIf status.Contains("SYNCHRONIZE TIME COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
                     bSuccess = True
-                ElseIf m_sMsg.Contains("CREATE DEVICE COMPLETELY") Then
+                ElseIf status.Contains("CREATE DEVICE COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
                     bSuccess = True
-                ElseIf m_sMsg.Contains("EDIT DEVICE COMPLETELY") Then
+                ElseIf status.Contains("EDIT DEVICE COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
                     bSuccess = True
-                ElseIf m_sMsg.Contains("RECORDS COMPLETELY") Then
+                ElseIf status.Contains("RECORDS COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
                     bSuccess = True
-                ElseIf m_sMsg.Contains("DOWNLOAD CONFIG COMPLETELY") Then
+                ElseIf status.Contains("DOWNLOAD CONFIG COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
                     bSuccess = True
-                ElseIf m_sMsg.Contains("UPLOAD CONFIG COMPLETELY") Then
+                ElseIf status.Contains("UPLOAD CONFIG COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
                     bSuccess = True
-                ElseIf m_sMsg.Contains("UPLOAD LOGFILE COMPLETELY") Then
+                ElseIf status.Contains("UPLOAD LOGFILE COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
                     bSuccess = True
-                ElseIf m_sMsg.Contains("NO DATA FROM SERVER") Then
+                ElseIf status.Contains("NO DATA FROM SERVER") Then
                     picStUp.Image = My.Resources._Error
-                ElseIf m_sMsg.Contains("PATH FILE IS NOT FOUND") Then
+                ElseIf status.Contains("PATH FILE IS NOT FOUND") Then
                     picStUp.Image = My.Resources._Error
-                ElseIf m_sMsg.Contains("SERVER IS FORBIDDEN") Then
+                ElseIf status.Contains("SERVER IS FORBIDDEN") Then
                     picStUp.Image = My.Resources._Error
-                ElseIf m_sMsg.Contains("SERVER IS UNAVAILABLE") Then
+                ElseIf status.Contains("SERVER IS UNAVAILABLE") Then
                     picStUp.Image = My.Resources._Error
-                ElseIf m_sMsg.Contains("REDIRECT ERROR") Then
+                ElseIf status.Contains("REDIRECT ERROR") Then
                     picStUp.Image = My.Resources._Error
-                ElseIf m_sMsg.Contains("SEND DATA FAIL") Then
+                ElseIf status.Contains("SEND DATA FAIL") Then
                     picStUp.Image = My.Resources._Error
-                ElseIf m_sMsg.Contains("SEND DATA TIME-OUT") Then
+                ElseIf status.Contains("SEND DATA TIME-OUT") Then
                     picStUp.Image = My.Resources._Error
-                ElseIf m_sMsg.Contains("GROUP NAME IS WRONG") Then
+                ElseIf status.Contains("GROUP NAME IS WRONG") Then
                     picStUp.Image = My.Resources._Error
-                ElseIf m_sMsg.Contains("GROUP KEY IS WRONG") Then
+                ElseIf status.Contains("GROUP KEY IS WRONG") Then
                     picStUp.Image = My.Resources._Error
-                ElseIf m_sMsg.Contains("DEVICE IS NOT FOUND") Then
+                ElseIf status.Contains("DEVICE IS NOT FOUND") Then
                     picStUp.Image = My.Resources._Error
-                ElseIf m_sMsg.Contains("CHECK SUM ERROR") Then
+                ElseIf status.Contains("CHECK SUM ERROR") Then
                     picStUp.Image = My.Resources._Error
-                ElseIf m_sMsg.Contains("TAG IS NOT MATCHED") Then
+                ElseIf status.Contains("TAG IS NOT MATCHED") Then
                     picStUp.Image = My.Resources._Error
-                ElseIf m_sMsg.Contains("DOWNLOAD CONFIG FAIL") Then
+                ElseIf status.Contains("DOWNLOAD CONFIG FAIL") Then
                     picStUp.Image = My.Resources._Error
-                ElseIf m_sMsg.Contains("HTTP ERROR") Then
+                ElseIf status.Contains("HTTP ERROR") Then
                     picStUp.Image = My.Resources._Error
-                ElseIf m_sMsg.Contains("SCRIPT ERROR") Then
+                ElseIf status.Contains("SCRIPT ERROR") Then
                     picStUp.Image = My.Resources._Error
                 End If
-                ShowMessage(m_sMsg)
+                ShowMessage(status)
             Else
                 MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
                 btnStartCmd.Enabled = True
                 Exit For
             End If
             ' Tested after ShowMessage, so the closing message is still shown in the response box.
-            If m_sMsg.Contains("END OF") Then
+            If status.Contains("END OF") Then
                 btnStartCmd.Enabled = True
                 Exit For
-            ElseIf m_sMsg.Contains("NO DATA TO UPLOAD") Then
+            ElseIf status.Contains("NO DATA TO UPLOAD") Then
                 btnStartCmd.Enabled = True
                 ' Exit Sub skips the result summary and the save prompt.
                 Exit Sub
@@ -343,14 +344,14 @@ Public Class ModemForm
                 If svRec.ShowDialog = Windows.Forms.DialogResult.OK Then
 
                     'Save file
-                    Dim m_WrStream As IO.StreamWriter
+                    Dim objWriter As IO.StreamWriter
                     ' False overwrites an existing file rather than appending to it.
-                    m_WrStream = My.Computer.FileSystem.OpenTextFileWriter(svRec.FileName, False)
+                    objWriter = My.Computer.FileSystem.OpenTextFileWriter(svRec.FileName, False)
 
                     ' Write string to file
-                    m_WrStream.Write(txtCmdResp.Text)
+                    objWriter.Write(txtCmdResp.Text)
                     ' Close file
-                    m_WrStream.Close()
+                    objWriter.Close()
 
                     MessageBox.Show("Save file completely", "Utility")
                 End If
