@@ -323,7 +323,7 @@ Public Class UploadForm
     End Function
     Private Function uploadData() As String
 
-        Dim mSrReader As StreamReader = Nothing
+        Dim recordReader As StreamReader = Nothing
         Dim buff() As Byte
         Dim li_RecCount As UShort = 0
         Dim li_IdCtrl As UShort
@@ -353,7 +353,8 @@ Public Class UploadForm
         Dim StrSerialNumber As String
         Dim RequestLength As Integer
 
-        Dim pData() As String
+        Dim column As String
+        Dim values() As String
 
         ' Settings are read from the main display's bound data sources each time an upload starts.
         StrSerialNumber = CType(mHwConfig.MainDisp.BscSystemInfo.DataSource, bcSystemInfo).Serial_Number
@@ -378,7 +379,7 @@ Public Class UploadForm
             ' RECNUM=0, and then the loop ends.
             recordTotal = System.IO.File.ReadAllLines(fileName).Length
             recordsLeft = recordTotal
-            mSrReader = New StreamReader(fileName)
+            recordReader = New StreamReader(fileName)
 
             Do
                 ' At most 1000 records per request, and each batch opens its own connection.
@@ -451,24 +452,24 @@ Public Class UploadForm
 
                 ' Convert each record of the file to hex data
                 While li_RecCount > 0
-                    str = mSrReader.ReadLine()
+                    str = recordReader.ReadLine()
                     ' Each line has fixed columns: type 0-1, invalid 3-4, id 6-9, day 11-12, month
                     ' 14-15 and year 17-18. The characters between them are skipped. Channel
                     ' values start at 20, separated by commas, and are parsed as decimal text
                     ' before being written as hex.
-                    postData = str.Substring(0, 2)
-                    li_Type = CByte(postData)
-                    postData = str.Substring(3, 2)
-                    li_Invalid = CByte(postData)
-                    postData = str.Substring(6, 4)
-                    li_IdCtrl = CUShort(postData)
-                    postData = str.Substring(11, 2)
-                    li_DD = CByte(postData)
-                    postData = str.Substring(14, 2)
-                    li_MM = CByte(postData)
-                    postData = str.Substring(17, 2)
-                    li_YY = CByte(postData)
-                    pData = str.Substring(20).Split(","c)
+                    column = str.Substring(0, 2)
+                    li_Type = CByte(column)
+                    column = str.Substring(3, 2)
+                    li_Invalid = CByte(column)
+                    column = str.Substring(6, 4)
+                    li_IdCtrl = CUShort(column)
+                    column = str.Substring(11, 2)
+                    li_DD = CByte(column)
+                    column = str.Substring(14, 2)
+                    li_MM = CByte(column)
+                    column = str.Substring(17, 2)
+                    li_YY = CByte(column)
+                    values = str.Substring(20).Split(","c)
 
                     RequestStr += vbNewLine
                     RequestStr += li_YY.ToString("X2")
@@ -485,7 +486,7 @@ Public Class UploadForm
                             ' i counts only checked channels, so the line's values must hold the
                             ' checked channels in AI-then-DI order. This is the same order used by
                             ' BuildTagNumberList and GetRecordHexLength.
-                            Dim AiValue As Single = Single.Parse(pData(i), Globalization.CultureInfo.InvariantCulture)
+                            Dim AiValue As Single = Single.Parse(values(i), Globalization.CultureInfo.InvariantCulture)
                             i = i + 1
                             buff = BitConverter.GetBytes(AiValue)
                             ' Bytes are written in the reverse of BitConverter order. On a
@@ -499,7 +500,7 @@ Public Class UploadForm
                     Next
                     For Each chk In chkDiCtrls
                         If chk.Checked Then
-                            Dim DiValue As Single = Single.Parse(pData(i), Globalization.CultureInfo.InvariantCulture)
+                            Dim DiValue As Single = Single.Parse(values(i), Globalization.CultureInfo.InvariantCulture)
                             i = i + 1
                             buff = BitConverter.GetBytes(DiValue)
                             RequestStr += buff(3).ToString("X2")
@@ -544,15 +545,15 @@ Public Class UploadForm
                     Throw New System.Exception("Upload data error!, please check network setting")
                 End If
             Loop While recordsSent < recordTotal
-            mSrReader.Close()
-            mSrReader = Nothing
+            recordReader.Close()
+            recordReader = Nothing
 
             If ResultString.Contains("Ok:UDTTG") Then
                 Return "Upload data completely"
             End If
         Catch ex As Exception
-            If IsNothing(mSrReader) = False Then
-                mSrReader.Close()
+            If IsNothing(recordReader) = False Then
+                recordReader.Close()
             End If
             If IsNothing(Wissock) = False Then
                 Wissock.Close()
