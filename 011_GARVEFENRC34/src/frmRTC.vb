@@ -49,7 +49,7 @@ Public Class frmRTC
 
     Private Sub Read_Time()
         If ((mHwConfig.CurrentChannel IsNot Nothing) AndAlso (mHwConfig.CurrentChannel.Connected = True)) Then
-            Dim mResponse As Byte()
+            Dim xResponse As Byte()
             Dim xFrame As Byte()
             Dim xSendMsg As String
             Dim strConvert As String
@@ -82,8 +82,8 @@ Public Class frmRTC
 
                 If mHwConfig.CurrentChannel.SendMessage(xFrame) = True Then
 
-                    mResponse = mHwConfig.CurrentChannel.GetByteData
-                    strConvert = ASCIIEncoding.ASCII.GetString(mResponse)
+                    xResponse = mHwConfig.CurrentChannel.GetByteData
+                    strConvert = ASCIIEncoding.ASCII.GetString(xResponse)
                     tlsLabel.Text = ""
                     If (strConvert.Contains("RRTC>")) Then
 
@@ -135,9 +135,10 @@ Public Class frmRTC
             ' Polling stops only after the confirm box, so ticks may still read during it; it
             ' stays off while an error box shows and restarts in Finally.
             tmrOneSec.Enabled = False
-            Dim mRTCbyte(7) As Byte
-            Dim mSend As String
-            Dim mResponse As Byte()
+            Dim xRtcBytes(7) As Byte
+            Dim xFrame As Byte()
+            Dim rtcText As String
+            Dim xResponse As Byte()
             Dim xConv As Byte()
             Dim xIndex As Integer
 
@@ -146,42 +147,42 @@ Public Class frmRTC
             'Year
             xConv = BitConverter.GetBytes(xTime.Year)
             ' Puts the year high byte first on a little-endian host: 2013 = &H07DD gives 07, DD.
-            mRTCbyte(0) = xConv(1)
-            mRTCbyte(1) = xConv(0)
+            xRtcBytes(0) = xConv(1)
+            xRtcBytes(1) = xConv(0)
             xIndex = 2
 
             'Month
             xConv = BitConverter.GetBytes(xTime.Month)
             ' Only the low byte of each field is kept; every value here is below 256. DayOfWeek
             ' counts Sunday as 0.
-            Array.ConstrainedCopy(xConv, 0, mRTCbyte, xIndex, 1)
+            Array.ConstrainedCopy(xConv, 0, xRtcBytes, xIndex, 1)
             xIndex = xIndex + 1
             'Day
             xConv = BitConverter.GetBytes(xTime.Day)
-            Array.ConstrainedCopy(xConv, 0, mRTCbyte, xIndex, 1)
+            Array.ConstrainedCopy(xConv, 0, xRtcBytes, xIndex, 1)
             xIndex = xIndex + 1
             'DayOfWeek
             xConv = BitConverter.GetBytes(CInt(xTime.DayOfWeek))
-            Array.ConstrainedCopy(xConv, 0, mRTCbyte, xIndex, 1)
+            Array.ConstrainedCopy(xConv, 0, xRtcBytes, xIndex, 1)
             xIndex = xIndex + 1
 
             'Hours
             xConv = BitConverter.GetBytes(xTime.Hour)
-            Array.ConstrainedCopy(xConv, 0, mRTCbyte, xIndex, 1)
+            Array.ConstrainedCopy(xConv, 0, xRtcBytes, xIndex, 1)
             xIndex = xIndex + 1
             'Minute
             xConv = BitConverter.GetBytes(xTime.Minute)
-            Array.ConstrainedCopy(xConv, 0, mRTCbyte, xIndex, 1)
+            Array.ConstrainedCopy(xConv, 0, xRtcBytes, xIndex, 1)
             xIndex = xIndex + 1
             'Second
             xConv = BitConverter.GetBytes(xTime.Second)
-            Array.ConstrainedCopy(xConv, 0, mRTCbyte, xIndex, 1)
+            Array.ConstrainedCopy(xConv, 0, xRtcBytes, xIndex, 1)
             xIndex = xIndex + 1
 
             ' The 8 bytes become 16 hex digits, so the command is 24 characters and the whole
             ' packet 38 bytes.
-            mSend = ConvByteToAscii(mRTCbyte)
-            mSend = "#" & "FFW" & "RTC" & mSend & vbCr
+            rtcText = ConvByteToAscii(xRtcBytes)
+            rtcText = "#" & "FFW" & "RTC" & rtcText & vbCr
 
             Dim xMacAddress As String
 
@@ -193,23 +194,22 @@ Public Class frmRTC
             xMacAddress = xMacAddress.Remove(xMacAddress.IndexOf("-"), 1)
             xMacAddress = "*" & xMacAddress & "*"
 
-            mRTCbyte = New Byte(13) {}
-            ' The 8-byte field buffer is replaced here once its hex text is held in mSend.
-            System.Text.ASCIIEncoding.ASCII.GetBytes(xMacAddress, 0, xMacAddress.Length, mRTCbyte, 0)
+            xFrame = New Byte(13) {}
+            System.Text.ASCIIEncoding.ASCII.GetBytes(xMacAddress, 0, xMacAddress.Length, xFrame, 0)
 
-            ReDim Preserve mRTCbyte(13 + mSend.Length)
-            ASCIIEncoding.ASCII.GetBytes(mSend, 0, mSend.Length, mRTCbyte, 14)
+            ReDim Preserve xFrame(13 + rtcText.Length)
+            ASCIIEncoding.ASCII.GetBytes(rtcText, 0, rtcText.Length, xFrame, 14)
 
 
-            If mHwConfig.CurrentChannel.SendMessage(mRTCbyte) = False Then
+            If mHwConfig.CurrentChannel.SendMessage(xFrame) = False Then
                 Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
             End If
 
-            mResponse = mHwConfig.CurrentChannel.GetByteData
-            mSend = ASCIIEncoding.ASCII.GetString(mResponse)
+            xResponse = mHwConfig.CurrentChannel.GetByteData
+            rtcText = ASCIIEncoding.ASCII.GetString(xResponse)
             ' Only a reply containing "WRTC>ERROR" counts as failure; any other reply is reported
             ' as success.
-            If (mSend.Contains("WRTC>ERROR")) Then
+            If (rtcText.Contains("WRTC>ERROR")) Then
                 Throw New Exception("Write current time to module fail")
             End If
 
@@ -247,47 +247,48 @@ Public Class frmRTC
 
         Try
             tmrOneSec.Enabled = False
-            Dim mRTCbyte(7) As Byte
-            Dim mSend As String
+            Dim xRtcBytes(7) As Byte
+            Dim xFrame As Byte()
+            Dim rtcText As String
 
-            Dim mResponse As Byte()
+            Dim xResponse As Byte()
             Dim xConv As Byte()
             Dim xIndex As Integer
 
             'Year
             xConv = BitConverter.GetBytes(dtModule.Value.Year)
-            mRTCbyte(0) = xConv(1)
-            mRTCbyte(1) = xConv(0)
+            xRtcBytes(0) = xConv(1)
+            xRtcBytes(1) = xConv(0)
             xIndex = 2
 
             'Month
             xConv = BitConverter.GetBytes(dtModule.Value.Month)
-            Array.ConstrainedCopy(xConv, 0, mRTCbyte, xIndex, 1)
+            Array.ConstrainedCopy(xConv, 0, xRtcBytes, xIndex, 1)
             xIndex = xIndex + 1
             'Day
             xConv = BitConverter.GetBytes(dtModule.Value.Day)
-            Array.ConstrainedCopy(xConv, 0, mRTCbyte, xIndex, 1)
+            Array.ConstrainedCopy(xConv, 0, xRtcBytes, xIndex, 1)
             xIndex = xIndex + 1
             'DayOfWeek
             xConv = BitConverter.GetBytes(CInt(dtModule.Value.DayOfWeek))
-            Array.ConstrainedCopy(xConv, 0, mRTCbyte, xIndex, 1)
+            Array.ConstrainedCopy(xConv, 0, xRtcBytes, xIndex, 1)
             xIndex = xIndex + 1
 
             'Hours
             xConv = BitConverter.GetBytes(dtModule.Value.Hour)
-            Array.ConstrainedCopy(xConv, 0, mRTCbyte, xIndex, 1)
+            Array.ConstrainedCopy(xConv, 0, xRtcBytes, xIndex, 1)
             xIndex = xIndex + 1
             'Minute
             xConv = BitConverter.GetBytes(dtModule.Value.Minute)
-            Array.ConstrainedCopy(xConv, 0, mRTCbyte, xIndex, 1)
+            Array.ConstrainedCopy(xConv, 0, xRtcBytes, xIndex, 1)
             xIndex = xIndex + 1
             'Second
             xConv = BitConverter.GetBytes(dtModule.Value.Second)
-            Array.ConstrainedCopy(xConv, 0, mRTCbyte, xIndex, 1)
+            Array.ConstrainedCopy(xConv, 0, xRtcBytes, xIndex, 1)
             xIndex = xIndex + 1
 
-            mSend = ConvByteToAscii(mRTCbyte)
-            mSend = "#" & "FFW" & "RTC" & mSend & vbCr
+            rtcText = ConvByteToAscii(xRtcBytes)
+            rtcText = "#" & "FFW" & "RTC" & rtcText & vbCr
 
             Dim xMacAddress As String
 
@@ -299,19 +300,19 @@ Public Class frmRTC
             xMacAddress = xMacAddress.Remove(xMacAddress.IndexOf("-"), 1)
             xMacAddress = "*" & xMacAddress & "*"
 
-            mRTCbyte = New Byte(13) {}
-            System.Text.ASCIIEncoding.ASCII.GetBytes(xMacAddress, 0, xMacAddress.Length, mRTCbyte, 0)
+            xFrame = New Byte(13) {}
+            System.Text.ASCIIEncoding.ASCII.GetBytes(xMacAddress, 0, xMacAddress.Length, xFrame, 0)
 
-            ReDim Preserve mRTCbyte(13 + mSend.Length)
-            ASCIIEncoding.ASCII.GetBytes(mSend, 0, mSend.Length, mRTCbyte, 14)
+            ReDim Preserve xFrame(13 + rtcText.Length)
+            ASCIIEncoding.ASCII.GetBytes(rtcText, 0, rtcText.Length, xFrame, 14)
 
-            If mHwConfig.CurrentChannel.SendMessage(mRTCbyte) = False Then
+            If mHwConfig.CurrentChannel.SendMessage(xFrame) = False Then
                 Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)
             End If
 
-            mResponse = mHwConfig.CurrentChannel.GetByteData
-            mSend = ASCIIEncoding.ASCII.GetString(mResponse)
-            If (mSend.Contains("WRTC>ERROR")) Then
+            xResponse = mHwConfig.CurrentChannel.GetByteData
+            rtcText = ASCIIEncoding.ASCII.GetString(xResponse)
+            If (rtcText.Contains("WRTC>ERROR")) Then
                 Throw New Exception("Write current time to module fail")
             End If
 
