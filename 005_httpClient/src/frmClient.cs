@@ -1680,28 +1680,29 @@ namespace httpClient
             return tmpMsg;
         }
         /// <summary>
-        /// Saves one attachment from the GETMSG flow and checks its size and checksum. mAttach must
-        /// hold at least four ':' fields as laid out by extractResponseFromGetMessage. It returns
-        /// Type 4 when saveFile gives an empty path. A failed transfer, size mismatch or checksum
-        /// mismatch gives Type 0, and success gives Type 1.
+        /// Saves one attachment from the GETMSG flow and checks its size and checksum.
+        /// attachFields must hold at least four ':' fields as laid out by
+        /// extractResponseFromGetMessage. It returns Type 4 when saveFile gives an empty path. A
+        /// failed transfer, size mismatch or checksum mismatch gives Type 0, and success gives
+        /// Type 1.
         /// </summary>
-        private guiMessage downloadFile(string[] mAttach, string[] mPath, MessageInfo msgInfo)
+        private guiMessage downloadFile(string[] attachFields, string[] pathSegments, MessageInfo msgInfo)
         {
             string saveTo = string.Empty;
             guiMessage tmpMsg = null;
             // Select Path to save file.
-            Managefile mFile = new Managefile();
-            saveTo = mFile.saveFile(mAttach[1]);
+            Managefile fileManager = new Managefile();
+            saveTo = fileManager.saveFile(attachFields[1]);
             if (saveTo == String.Empty)
             {
-                mFile = null;
+                fileManager = null;
                 tmpMsg = new guiMessage();
                 tmpMsg.Type = guiMessage.CANCEL_TYPE;
                 tmpMsg.MessageHeader = "Downloading File Error";
                 tmpMsg.Message = "Invalid file name.";
                 return tmpMsg;
             }
-            mFile = null;
+            fileManager = null;
             UriBuilder httpbuilder = new UriBuilder();
             string server_name = getServerName();
             string server_port = getPort();
@@ -1714,7 +1715,7 @@ namespace httpClient
             // No separator is added between msgInfo.Path and the file part, so any '/' between
             // them must come from msgInfo.Path. For example, "wis" + "/" + "files/" + "a.bin"
             // gives "wis/files/a.bin".
-            httpbuilder.Path = mPath[0] + @"/" + msgInfo.Path + mAttach[0];
+            httpbuilder.Path = pathSegments[0] + @"/" + msgInfo.Path + attachFields[0];
             this.showProgressBar();
             this.updateLbl("", "Dowloading file from Server.....");
             this.updateProgressbar(100);
@@ -1743,8 +1744,8 @@ namespace httpClient
             // Size and checksum arrive as hex text. Convert.ToInt32 with base 16 reads up to eight
             // digits as a 32-bit two's-complement value, so "1F4" is 500 but "FFFFFFFF" is -1
             // before widening to long. More than eight digits throws OverflowException.
-            long file_size = System.Convert.ToInt32(mAttach[2], 16);
-            long file_cs = System.Convert.ToInt32(mAttach[3], 16);
+            long file_size = System.Convert.ToInt32(attachFields[2], 16);
+            long file_cs = System.Convert.ToInt32(attachFields[3], 16);
             System.IO.FileInfo TheFile = null;
             try
             {
@@ -1752,7 +1753,7 @@ namespace httpClient
             }
             catch (Exception ex)
             {
-                mFile = null;
+                fileManager = null;
                 httpbuilder = null;
                 downloader = null;
                 throw ex;
@@ -1791,34 +1792,34 @@ namespace httpClient
             tmpMsg.Message = "Download complete.";
             return tmpMsg;
         }
-        private guiMessage downloadFile(Message mMsg)
+        private guiMessage downloadFile(Message msg)
         {
             string saveTo = string.Empty;
             guiMessage tmpMsg = null;
             // Select Path to save file.
-            Managefile mFile = new Managefile();
+            Managefile fileManager = new Managefile();
             // Extract attach info
             char[] ch = new char[1];
             ch[0] = ':';
-            string[] mAttach = mMsg.Attach.Split(ch);
-            saveTo = mFile.saveFile(mAttach[0]);
+            string[] attachFields = msg.Attach.Split(ch);
+            saveTo = fileManager.saveFile(attachFields[0]);
             if (saveTo == String.Empty)
             {
-                mFile = null;
+                fileManager = null;
                 tmpMsg = new guiMessage();
                 tmpMsg.Type = guiMessage.ERROR_TYPE;
                 tmpMsg.MessageHeader = "Downloading File Error";
                 tmpMsg.Message = "Invalid file name.";
                 return tmpMsg;
             }
-            mFile = null;
+            fileManager = null;
             UriBuilder httpbuilder = new UriBuilder();
-            string mPath = getPath();
+            string serverPath = getPath();
             string server_name = getServerName();
             string server_port = getPort();
             httpbuilder.Host = server_name;
             httpbuilder.Port = System.Convert.ToInt16(server_port);
-            httpbuilder.Path = mPath + "/" + mMsg.Path + mAttach[0];
+            httpbuilder.Path = serverPath + "/" + msg.Path + attachFields[0];
             this.showProgressBar();
             this.updateLbl("", "Dowloading file from Server.....");
             this.updateProgressbar(100);
@@ -1844,8 +1845,8 @@ namespace httpClient
                 tmpMsg.Message = "Download failed.";
                 return tmpMsg;
             }
-            long file_size = System.Convert.ToInt32(mAttach[1], 16);
-            long file_cs = System.Convert.ToInt32(mAttach[2], 16);
+            long file_size = System.Convert.ToInt32(attachFields[1], 16);
+            long file_cs = System.Convert.ToInt32(attachFields[2], 16);
             System.IO.FileInfo TheFile = null;
             try
             {
@@ -1853,7 +1854,7 @@ namespace httpClient
             }
             catch (Exception ex)
             {
-                mFile = null;
+                fileManager = null;
                 httpbuilder = null;
                 downloader = null;
                 throw ex;
@@ -1889,19 +1890,19 @@ namespace httpClient
             return tmpMsg;
         }
         // This function for selected message file. Not used from PendingFile button.
-        private guiMessage downloadFile(Message mMsg, int index)
+        private guiMessage downloadFile(Message msg, int index)
         {
             string saveTo = string.Empty;
             guiMessage tmpMsg = null;
             // Select Path to save file.
-            Managefile mFile = new Managefile();
+            Managefile fileManager = new Managefile();
             // Extract attach info
-            string[] mAttach = new string[4];
+            string[] attachFields;
             char[] ch = new char[1];
             ch[0] = ':';
             char[] ch2 = new char[1];
             ch2[0] = ',';
-            string[] strfield = mMsg.Attach.Split(ch2);
+            string[] strfield = msg.Attach.Split(ch2);
             int viewcnt = strfield.Length;
             if (index > viewcnt)
             {
@@ -1911,27 +1912,27 @@ namespace httpClient
                 tmpMsg.Message = "Check sum error.";
                 return tmpMsg;
             }
-            mAttach = strfield[index].Split(ch);
-            saveTo = mFile.saveFile(mAttach[1]);
+            attachFields = strfield[index].Split(ch);
+            saveTo = fileManager.saveFile(attachFields[1]);
             if (saveTo == String.Empty)
             {
-                mFile = null;
+                fileManager = null;
                 tmpMsg = new guiMessage();
                 tmpMsg.Type = guiMessage.CANCEL_TYPE;
                 tmpMsg.MessageHeader = "Downloading File Error";
                 tmpMsg.Message = "Invalid file name.";
                 return tmpMsg;
             }
-            mFile = null;
+            fileManager = null;
             UriBuilder httpbuilder = new UriBuilder();
             // Uses the bare server Path, without "message.php", as the first URL segment. With
             // Path "wis" the URL path is "wis/" + the message Path + the file part.
-            string mPath = getserverPath();
+            string serverPath = getserverPath();
             string server_name = getServerName();
             string server_port = getPort();
             httpbuilder.Host = server_name;
             httpbuilder.Port = System.Convert.ToInt16(server_port);
-            httpbuilder.Path = mPath + "/" + mMsg.Path + mAttach[0];
+            httpbuilder.Path = serverPath + "/" + msg.Path + attachFields[0];
             this.showProgressBar();
             // clearProcessStatus zeroes and hides the bar just shown. updateProgressbar below
             // shows it again, so this download animates from 0.
@@ -1960,8 +1961,8 @@ namespace httpClient
                 tmpMsg.Message = "Download failed.";
                 return tmpMsg;
             }
-            long file_size = System.Convert.ToInt32(mAttach[2], 16);
-            long file_cs = System.Convert.ToInt32(mAttach[3], 16);
+            long file_size = System.Convert.ToInt32(attachFields[2], 16);
+            long file_cs = System.Convert.ToInt32(attachFields[3], 16);
             System.IO.FileInfo TheFile = null;
             try
             {
@@ -1969,7 +1970,7 @@ namespace httpClient
             }
             catch (Exception ex)
             {
-                mFile = null;
+                fileManager = null;
                 httpbuilder = null;
                 downloader = null;
                 throw ex;
