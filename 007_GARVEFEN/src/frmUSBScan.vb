@@ -94,23 +94,23 @@ Public Class frmUSBScan
 
         End If
 
-        Dim bs As bcChannelUSB
-        Dim rd0() As Byte
+        Dim usb As bcChannelUSB
+        Dim reply() As Byte
 
         Try
             '-----------------------------------------------------
-            bs = mGarveFen.CreateChannelUSB(mScanComs(mScaningIndex))
+            usb = mGarveFen.CreateChannelUSB(mScanComs(mScaningIndex))
 
-            If Not bs.Connect() Then
+            If Not usb.Connect() Then
                 ' A failed connect skips this port and scanning goes on.
-                MsgBox(bs.ErrMessage)
+                MsgBox(usb.ErrMessage)
             Else
                 Try
                 '--------------------------------------------------------
                 mSendBytes = mProtocol.EncodeRREG(255, 0, 64)
-                If bs.SendMessage(mSendBytes) Then
-                    rd0 = bs.GetByteData
-                    If mProtocol.Decode(rd0) Then
+                If usb.SendMessage(mSendBytes) Then
+                    reply = usb.GetByteData
+                    If mProtocol.Decode(reply) Then
                         ' Each register is 4 characters of MessageData, so these slices span
                         ' registers 0-5, 6-9, 13-16 and 21-26. A reply shorter than 108 characters
                         ' makes Substring throw, which ends the whole scan in the Catch.
@@ -128,7 +128,7 @@ Public Class frmUSBScan
                 End If
 
                 Finally
-                    bs.Disconnect()
+                    usb.Disconnect()
                 End Try
             End If
 
@@ -149,38 +149,38 @@ Public Class frmUSBScan
     Private Sub btnOk_Click(sender As Object, e As EventArgs) Handles btnOk.Click
         Dim rows() As DataRow
         Dim row As DataRow
-        Dim nm As New bcScanSerialHw
-        Dim bs As bcChannelUSB
-        Dim nhw As HwConfigBase
+        Dim scanRow As New bcScanSerialHw
+        Dim usb As bcChannelUSB
+        Dim hwConfig As HwConfigBase
 
         rows = mdtScan.Select("IsSelected=True", "StationNo")
 
         For Each row In rows
-            nm.SourceRow = row
-            bs = mGarveFen.CreateChannelUSB(nm.StationNo)
+            scanRow.SourceRow = row
+            usb = mGarveFen.CreateChannelUSB(scanRow.StationNo)
             ' A device that fails here is skipped, but the dialog still closes with OK.
-            If Not bs.Connect() Then
-                MsgBox(bs.ErrMessage)
+            If Not usb.Connect() Then
+                MsgBox(usb.ErrMessage)
                 Continue For
 
             End If
 
-            nhw = mGarveFen.NewHwConfig(nm.Model_Name & "-" & nm.FW_Version)
-            If nhw Is Nothing Then
-                MsgBox(String.Format("{0} {1}-{2}  Error: {3}", bs.Name, nm.Model_Name, nm.FW_Version, mGarveFen.ErrMessage))
-                bs.Disconnect()
+            hwConfig = mGarveFen.NewHwConfig(scanRow.Model_Name & "-" & scanRow.FW_Version)
+            If hwConfig Is Nothing Then
+                MsgBox(String.Format("{0} {1}-{2}  Error: {3}", usb.Name, scanRow.Model_Name, scanRow.FW_Version, mGarveFen.ErrMessage))
+                usb.Disconnect()
                 Continue For
 
             End If
 
-            nhw.CurrentChannel = bs
-            nhw.StationNo = 255
+            hwConfig.CurrentChannel = usb
+            hwConfig.StationNo = 255
 
-            If nhw.ReadConfig("") Then
-                mGarveFen.AddHwConfigToList(nhw)
+            If hwConfig.ReadConfig("") Then
+                mGarveFen.AddHwConfigToList(hwConfig)
             Else
-                MsgBox(String.Format("{0} {1}-{2}  Read Error: {3}", bs.Name, nm.Model_Name, nm.Serial_no, nhw.ErrMessage))
-                bs.Disconnect()
+                MsgBox(String.Format("{0} {1}-{2}  Read Error: {3}", usb.Name, scanRow.Model_Name, scanRow.Serial_no, hwConfig.ErrMessage))
+                usb.Disconnect()
 
             End If
 
