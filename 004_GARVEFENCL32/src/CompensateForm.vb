@@ -162,7 +162,7 @@ Public Class CompensateForm
             GetFromNonBindingData()
             tlsLabel.Text = "Write compensate value completely"
 
-            Dim xCommand() As Byte = System.Text.Encoding.ASCII.GetBytes("#FFRINP" & Chr(13))
+            Dim xCommand() As Byte = System.Text.Encoding.ASCII.GetBytes("#FFRINP" & vbCr)
             ' The input read gets 5000 ms, while the flash save below allows only 1000 ms.
             mHwConfig.CurrentChannel.ReceiveTimeout = 5000
             If Not mHwConfig.CurrentChannel.SendMessage(xCommand) Then
@@ -215,7 +215,7 @@ Public Class CompensateForm
         ' Yes saves and then closes, No closes without saving, and Cancel leaves the dialog open.
         xDlg = MessageBox.Show("Do you want to save these values into flash?", "Utility", MessageBoxButtons.YesNoCancel)
         If xDlg = DialogResult.Yes Then
-            Dim xCommand() As Byte = System.Text.Encoding.ASCII.GetBytes("#FFSVCR" & Chr(13))
+            Dim xCommand() As Byte = System.Text.Encoding.ASCII.GetBytes("#FFSVCR" & vbCr)
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If Not mHwConfig.CurrentChannel.SendMessage(xCommand) Then
                 MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
@@ -256,7 +256,7 @@ Public Class CompensateForm
     Private Sub btnReadAi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReadAi.Click
         tlsLabel.Text = ""
         Try
-        Dim xCommand() As Byte = System.Text.Encoding.ASCII.GetBytes("#FFRINP" & Chr(13))
+        Dim xCommand() As Byte = System.Text.Encoding.ASCII.GetBytes("#FFRINP" & vbCr)
         mHwConfig.CurrentChannel.ReceiveTimeout = 5000
         If Not mHwConfig.CurrentChannel.SendMessage(xCommand) Then
             MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")

@@ -106,7 +106,7 @@ Partial Public Class MainForm
         lStrByte += ConvByteToAscii(lByteArr)
         ' Frame is "#FF", the command, the channel and gain bytes, then "00" for the minimum raw
         ' value, ending with CR. The max button sends "01" instead.
-        lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFRDRW" + lStrByte + "00" + Chr(13))
+        lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFRDRW" + lStrByte + "00" + vbCr)
 
         ' The receive buffer is cleared before sending so that leftover bytes are not read as this
         ' reply.
@@ -153,7 +153,7 @@ Partial Public Class MainForm
 
         Array.Resize(lByteArr, 1)
         lStrByte += ConvByteToAscii(lByteArr)
-        lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFRDRW" + lStrByte + "01" + Chr(13))
+        lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFRDRW" + lStrByte + "01" + vbCr)
 
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         mHwConfig.CurrentChannel.ClearRevBuffer()
@@ -188,7 +188,7 @@ Partial Public Class MainForm
             lByteArr = BitConverter.GetBytes(cbxGain.SelectedIndex)
             Array.Resize(lByteArr, 1)
             lStrByte += ConvByteToAscii(lByteArr)
-            lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFZESP" + lStrByte + Chr(13))
+            lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFZESP" + lStrByte + vbCr)
 
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             mHwConfig.CurrentChannel.ClearRevBuffer()
@@ -218,7 +218,7 @@ Partial Public Class MainForm
             lByteArr = BitConverter.GetBytes(CType(txtMaxVal.Text, Single))
             lStrByte += ConvByteToAscii(lByteArr)
             ' The COTR frame carries channel, min and max, with no gain byte.
-            lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFCOTR" + lStrByte + Chr(13))
+            lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFCOTR" + lStrByte + vbCr)
 
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             mHwConfig.CurrentChannel.ClearRevBuffer()
@@ -250,7 +250,7 @@ Partial Public Class MainForm
         lStrByte = ConvByteToAscii(lByteArr)
         ' Only the channel is sent here, not gain. "0000" asks for the minimum voltage and "0001"
         ' for the maximum.
-        lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFRDVT" + lStrByte + "0000" + Chr(13))
+        lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFRDVT" + lStrByte + "0000" + vbCr)
 
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         mHwConfig.CurrentChannel.ClearRevBuffer()
@@ -281,7 +281,7 @@ Partial Public Class MainForm
         Array.Resize(lByteArr, 1)
 
         lStrByte = ConvByteToAscii(lByteArr)
-        lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFRDVT" + lStrByte + "0001" + Chr(13))
+        lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFRDVT" + lStrByte + "0001" + vbCr)
 
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         mHwConfig.CurrentChannel.ClearRevBuffer()
@@ -306,7 +306,7 @@ Partial Public Class MainForm
         Dim lByteArr As Byte()
         Dim lStrByte As String
 
-        lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFCBAR03" + Chr(13))
+        lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFCBAR03" + vbCr)
 
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         mHwConfig.CurrentChannel.ClearRevBuffer()
@@ -356,7 +356,7 @@ Partial Public Class MainForm
 
             progressBar.PerformStep()
 
-            lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFMCTL01" + Chr(13))
+            lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFMCTL01" + vbCr)
             bModemOn = True
 
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
@@ -431,7 +431,7 @@ Partial Public Class MainForm
             ' seconds. "CREG>ERROR" only updates the text and polling continues. After 10 tries
             ' the signal is read whatever the registration state.
             For i As Integer = 0 To 9
-                lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFCREG" + Chr(13))
+                lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFCREG" + vbCr)
 
                 mHwConfig.CurrentChannel.ReceiveTimeout = 1000
 
@@ -461,7 +461,7 @@ Partial Public Class MainForm
             Next
             progressBar.PerformStep()
 
-            lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFRSGL" + Chr(13))
+            lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFRSGL" + vbCr)
             mHwConfig.CurrentChannel.ReceiveTimeout = 5000
             If Not mHwConfig.CurrentChannel.SendMessage(lByteArr) Then
                 setDefaultCursor()
@@ -493,7 +493,7 @@ Partial Public Class MainForm
 
             ' Sent after the signal has been read. If any earlier step throws, the Catch sends
             ' this frame instead.
-            lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFMCTL00" + Chr(13))
+            lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFMCTL00" + vbCr)
             bModemOn = False
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If Not mHwConfig.CurrentChannel.SendMessage(lByteArr) Then
@@ -514,7 +514,7 @@ Partial Public Class MainForm
         Catch ex As Exception
             If bModemOn Then
                 mHwConfig.CurrentChannel.ReceiveTimeout = 1000
-                mHwConfig.CurrentChannel.SendMessage(System.Text.Encoding.ASCII.GetBytes("#FFMCTL00" + Chr(13)))
+                mHwConfig.CurrentChannel.SendMessage(System.Text.Encoding.ASCII.GetBytes("#FFMCTL00" + vbCr))
             End If
             MessageBox.Show(ex.Message, "Utility")
         Finally
@@ -534,7 +534,7 @@ Partial Public Class MainForm
         Dim lByteArr As Byte()
         Dim lByteResp() As Byte
 
-        lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFSVCR" + Chr(13))
+        lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFSVCR" + vbCr)
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         If Not mHwConfig.CurrentChannel.SendMessage(lByteArr) Then
             MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
@@ -572,7 +572,7 @@ Partial Public Class MainForm
 
         Dim lByteArr As Byte()
 
-        lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFSAPN" + Chr(13))
+        lByteArr = System.Text.Encoding.ASCII.GetBytes("#FFSAPN" + vbCr)
 
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         If Not mHwConfig.CurrentChannel.SendMessage(lByteArr) Then

@@ -389,7 +389,7 @@ Partial Public Class MainForm
         xAscii = ConvByteToAscii(xBuffer)
 
         ' Frames are ASCII: "#FF", a four-letter command, the payload, then a carriage return.
-        xBuffer = System.Text.Encoding.ASCII.GetBytes("#FFSTCL" & xAscii & Chr(&HD))
+        xBuffer = System.Text.Encoding.ASCII.GetBytes("#FFSTCL" & xAscii & vbCr)
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         mHwConfig.CurrentChannel.ClearRevBuffer()
         If Not mHwConfig.CurrentChannel.SendMessage(xBuffer) Then
@@ -402,7 +402,7 @@ Partial Public Class MainForm
         ' The button and the calibration group follow the module's reply to this read-back, not
         ' the reply to the set command. If that reply holds neither "GTCL>00" nor "GTCL>01", both
         ' stay as they were.
-        xToSend = System.Text.Encoding.ASCII.GetBytes("#FFGTCL" & Chr(&HD))
+        xToSend = System.Text.Encoding.ASCII.GetBytes("#FFGTCL" & vbCr)
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         mHwConfig.CurrentChannel.ClearRevBuffer()
         If Not mHwConfig.CurrentChannel.SendMessage(xToSend) Then
@@ -442,7 +442,7 @@ Partial Public Class MainForm
         Dim xStr As String
         xStr = txtWrSerial.Text
 
-        xBuffer = System.Text.Encoding.ASCII.GetBytes("#FFWSER" & xStr & Chr(&HD))
+        xBuffer = System.Text.Encoding.ASCII.GetBytes("#FFWSER" & xStr & vbCr)
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         If Not mHwConfig.CurrentChannel.SendMessage(xBuffer) Then
             MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
@@ -453,7 +453,7 @@ Partial Public Class MainForm
 
         ' The serial number is written first, then SVCR is sent. The success prompt appears only
         ' when its reply contains "SVCR>OK", and nothing is shown otherwise.
-        xBuffer = System.Text.Encoding.ASCII.GetBytes("#FFSVCR" & Chr(&HD))
+        xBuffer = System.Text.Encoding.ASCII.GetBytes("#FFSVCR" & vbCr)
         mHwConfig.CurrentChannel.ReceiveTimeout = 1000
         mHwConfig.CurrentChannel.ClearRevBuffer()
         If Not mHwConfig.CurrentChannel.SendMessage(xBuffer) Then

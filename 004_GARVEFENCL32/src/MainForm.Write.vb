@@ -437,10 +437,10 @@ Partial Public Class MainForm
         Try
 
             Dim cmdBuf2 As Byte()
-            ' Commands are sent as ASCII text ended by a carriage return (Chr(13)). Each one
+            ' Commands are sent as ASCII text ended by a carriage return (vbCr). Each one
             ' follows the same sequence: clear the receive buffer, set the timeout, send, then
             ' read the reply.
-            cmdBuf2 = System.Text.Encoding.ASCII.GetBytes("#FFRNUM" & Chr(13))
+            cmdBuf2 = System.Text.Encoding.ASCII.GetBytes("#FFRNUM" & vbCr)
             mHwConfig.CurrentChannel.ClearRevBuffer()
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             If mHwConfig.CurrentChannel.SendMessage(cmdBuf2) = False Then
@@ -477,7 +477,7 @@ Partial Public Class MainForm
                 If rstVal2 = DialogResult.Cancel Then Return
                 If rstVal2 = DialogResult.Yes Then
 
-                    cmdBuf2 = System.Text.Encoding.ASCII.GetBytes("#FFBIC2" & Chr(13))
+                    cmdBuf2 = System.Text.Encoding.ASCII.GetBytes("#FFBIC2" & vbCr)
                     mHwConfig.CurrentChannel.ReceiveTimeout = 1000
                     mHwConfig.CurrentChannel.ClearRevBuffer()
                     If mHwConfig.CurrentChannel.SendMessage(cmdBuf2) = False Then
@@ -546,7 +546,7 @@ Partial Public Class MainForm
             progressBar.Step = 16
             progressBar.PerformStep()
 
-            cmdBuf2 = System.Text.Encoding.ASCII.GetBytes("#FFSVCR" & Chr(13))
+            cmdBuf2 = System.Text.Encoding.ASCII.GetBytes("#FFSVCR" & vbCr)
             mHwConfig.CurrentChannel.ReceiveTimeout = 1000
             mHwConfig.CurrentChannel.ClearRevBuffer()
             If mHwConfig.CurrentChannel.SendMessage(cmdBuf2) = False Then Throw New Exception(mHwConfig.CurrentChannel.ErrMessage)

@@ -123,16 +123,16 @@ Public Class ModemForm
         Dim recBuf() As Byte
 
         If cbxCommand.Text.Contains("Synchronize current time") Then
-            ' Each command is sent as ASCII text ending in a carriage return (Chr(13)).
-            sendBuf = System.Text.Encoding.ASCII.GetBytes("#FFSNTM" & Chr(13))
+            ' Each command is sent as ASCII text ending in a carriage return (vbCr).
+            sendBuf = System.Text.Encoding.ASCII.GetBytes("#FFSNTM" & vbCr)
         ElseIf cbxCommand.Text.Contains("Download config file from server") Then
-            sendBuf = System.Text.Encoding.ASCII.GetBytes("#FFDCFG" & Chr(13))
+            sendBuf = System.Text.Encoding.ASCII.GetBytes("#FFDCFG" & vbCr)
         ElseIf cbxCommand.Text.Contains("Upload config file to server") Then
-            sendBuf = System.Text.Encoding.ASCII.GetBytes("#FFUCFG" & Chr(13))
+            sendBuf = System.Text.Encoding.ASCII.GetBytes("#FFUCFG" & vbCr)
         ElseIf cbxCommand.Text.Contains("Upload log file to server") Then
-            sendBuf = System.Text.Encoding.ASCII.GetBytes("#FFULOG" & Chr(13))
+            sendBuf = System.Text.Encoding.ASCII.GetBytes("#FFULOG" & vbCr)
         ElseIf cbxCommand.Text.Contains("Set up modem") Then
-            sendBuf = System.Text.Encoding.ASCII.GetBytes("#FFSAPN" & Chr(13))
+            sendBuf = System.Text.Encoding.ASCII.GetBytes("#FFSAPN" & vbCr)
         Else
             Exit Sub
         End If
