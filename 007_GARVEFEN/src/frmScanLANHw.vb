@@ -108,7 +108,7 @@ Public Class frmScanLANHw
         Me.Close()
     End Sub
 
-    Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnSelect.Click
+    Private Sub btnSelect_Click(sender As Object, e As EventArgs) Handles btnSelect.Click
         Const LAN_DELIMETER As String = "-"
         Dim bsh As bcScaningHw = New bcScaningHw
 
