@@ -237,7 +237,7 @@ Partial Public Class MainForm
             tmrShowSt.Enabled = True
         End If
 
-        regAddr = 512 + ai * 64 + 16
+        regAddr = 33280 + ai * 64 + 16
         If cbxAiType.SelectedIndex = 0 Then
             unitValue = "mA"
         ElseIf cbxAiType.SelectedIndex = 1 Then

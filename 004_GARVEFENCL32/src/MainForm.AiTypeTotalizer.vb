@@ -147,7 +147,7 @@ Partial Public Class MainForm
         End If
 
         'ai unit
-        regAddr = CType(512 + ch * 64 + 16, UInt16)
+        regAddr = CType(&H8200 + ch * 64 + 16, UInt16)
         If cbxAiType.SelectedIndex = 0 Then
             strAiUnit = "mA"
         ElseIf cbxAiType.SelectedIndex = 1 Then
