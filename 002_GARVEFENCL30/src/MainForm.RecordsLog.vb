@@ -145,7 +145,7 @@ Partial Public Class MainForm
             While (True)
                 Dim num2Save As Integer
 
-                If (num2Read > 37268) Then
+                If (num2Read > 32768) Then
                     num2Save = 32768
                 Else
                     num2Save = num2Read

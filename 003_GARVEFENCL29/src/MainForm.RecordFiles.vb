@@ -313,7 +313,7 @@ Partial Public Class MainForm
             Dim remain As Integer = total
             Do
                 Dim Start_Count As Integer = 0
-                If (remain > 37268) Then
+                If (remain > 32768) Then
                     Start_Count = 32768
                 Else
                     Start_Count = remain

@@ -83,7 +83,7 @@ Partial Public Class MainForm
             Do
                 recordsRequested = 0
                 'SBT only allows to read 32768 records at a time
-                If recordsLeft > 37268 Then
+                If recordsLeft > 32768 Then
                     recordsRequested = 32768
                 Else
                     recordsRequested = recordsLeft

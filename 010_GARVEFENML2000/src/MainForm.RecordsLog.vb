@@ -405,9 +405,9 @@ Partial Public Class MainForm
             objFileStream.Write(bytData, 0, writeLen)
 
             Do
-                ' When recNum is at most 37268, one request asks for all remaining records. Above
+                ' When recNum is at most 32768, one request asks for all remaining records. Above
                 ' that, a request asks for 32768.
-                If recNum > 37268 Then
+                If recNum > 32768 Then
                     recSize = 32768
                 Else
                     recSize = recNum
