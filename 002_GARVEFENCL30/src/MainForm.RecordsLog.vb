@@ -34,8 +34,10 @@ Partial Public Class MainForm
                     intDstSz += 4
                 ElseIf radDiStatuses(v).Checked = True Then
                     ' Each status input adds one bit to the same byte, bit 0 for input 0 and bit 1
-                    ' for input 1, so that byte of bytDst has to start at zero. The byte is
-                    ' counted in the returned size after the last status input.
+                    ' for input 1, so the first status input clears that byte of bytDst, which
+                    ' still holds the previous record. The byte is counted in the returned size
+                    ' after the last status input.
+                    If bytDI = 0 Then bytDst(intDstSz) = 0
                     If (BitConverter.ToSingle(vByte, intVByteIdx) = 0.0F) Then
                         bytDst(intDstSz) += 0 << bytDI
                     Else

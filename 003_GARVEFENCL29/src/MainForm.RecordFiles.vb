@@ -204,6 +204,8 @@ Partial Public Class MainForm
                 ElseIf (radDiStatuses(i).Checked = True) Then
                     fValue = 0
                     fValue = BitConverter.ToSingle(vByte, sSrc)
+                    ' The first status input clears the byte, which still holds the previous record.
+                    If sShift = 0 Then bytDst(sDst) = 0
                     If (fValue = 0) Then
                         bytDst(sDst) = CType(bytDst(sDst) + (0 << sShift), Byte)
                     Else

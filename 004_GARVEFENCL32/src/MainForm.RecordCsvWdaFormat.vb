@@ -457,7 +457,9 @@ Partial Public Class MainForm
 
                     ' A zero value leaves the bit clear and anything else sets it. statusBit counts
                     ' statuses already packed, so the first goes in bit 0. Example: DI0 on and DI1
-                    ' off gives 1. Bits are added, so this byte of bytDst must start at 0.
+                    ' off gives 1. Bits are added, so the first status clears this byte of bytDst,
+                    ' which still holds the previous record.
+                    If statusBit = 0 Then bytDst(dstPos) = 0
                     If BitConverter.ToSingle(vByte, srcPos) = 0 Then
                         bytDst(dstPos) += 0 << statusBit
                     Else

@@ -256,6 +256,12 @@ Public Class CL29Tests
         Dim lData() As Byte = File.ReadAllBytes(lWda)
         Assert.Equal(12, BitConverter.ToInt32(lData, lData.Length - 6))
         Assert.Equal(26.0F, BitConverter.ToSingle(lData, lData.Length - 22))
+        ' With both digital inputs as statuses (on and off in every record), every record's status byte is 1.
+        lForm.chkDi1.Checked = True : lForm.radDi1Status.Checked = True
+        lForm.chkDi2.Checked = True : lForm.radDi2Status.Checked = True
+        Assert.True(Run(lForm, "SaveFileWDA", lWda, lError, 12), lError)
+        lData = File.ReadAllBytes(lWda)
+        Assert.Equal(Enumerable.Repeat(CByte(1), 12), Enumerable.Range(0, 12).Select(Function(k) lData(lData.Length - 7 - 17 * k)))
         File.Delete(lCsv)
         File.Delete(lWda)
     End Sub

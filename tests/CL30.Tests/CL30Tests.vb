@@ -161,10 +161,14 @@ Public Class CL30Tests
                 Assert.True(Run(lForm, "SaveFileCSV", lCsv, lMsg, lTotal), lMsg)
                 Dim lLines() As String = File.ReadAllText(lCsv).Split({vbCr}, StringSplitOptions.RemoveEmptyEntries)
                 Assert.Equal(lTotal, lLines.Count(Function(l) l Like "##/##/####,##:##:##,*"))
+                ' With both digital inputs as statuses (on and off in every record), every record's status byte is 1.
+                lForm.chkDi1.Checked = True : lForm.radDi1Status.Checked = True
+                lForm.chkDi2.Checked = True : lForm.radDi2Status.Checked = True
                 Assert.True(Run(lForm, "SaveFileWDA", lWda, lMsg, lTotal), lMsg)
                 Dim lBytes() As Byte = File.ReadAllBytes(lWda)
                 Assert.Equal("WISCO", Encoding.ASCII.GetString(lBytes, 0, 5))
                 Assert.Equal(New Byte() {&HAA, &H55}, lBytes.Skip(lBytes.Length - 2).ToArray())
+                Assert.Equal(Enumerable.Repeat(CByte(1), lTotal), Enumerable.Range(0, lTotal).Select(Function(k) lBytes(lBytes.Length - 7 - 17 * k)))
                 File.Delete(lCsv)
                 File.Delete(lWda)
             End If
