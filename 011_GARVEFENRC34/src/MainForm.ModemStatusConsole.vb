@@ -68,8 +68,8 @@ Partial Public Class MainForm
         tmrStatus.Enabled = False
         tsStatus.Text = ""
 
-        ' The first failed read throws, which skips the remaining reads. The exception is
-        ' swallowed, and the form still updates from whatever data UpdateObjectData holds.
+        ' The first failed read throws, which skips the remaining reads. Its message is shown,
+        ' and the form keeps the values it showed before.
         Try
 
             If mHwConfig.DoRegProg("ReadModem", mSystem.MAC_Address) = False Then
@@ -89,6 +89,8 @@ Partial Public Class MainForm
             End If
 
         Catch ex
+            MessageBox.Show(ex.Message, mSystem.Model_Name)
+            Exit Sub
         End Try
 
         Me.Enabled = False

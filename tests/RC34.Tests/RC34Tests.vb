@@ -263,19 +263,19 @@ Public Class RC34Tests
     End Sub
 
     ''' <summary>
-    ''' A refresh that the module leaves unanswered still ends with the window usable.
+    ''' A refresh that the module leaves unanswered shows the error and ends with the window usable.
     ''' </summary>
     <Fact>
-    Public Sub NetworkRefresh_WithoutAnswer_LeavesTheWindowUsable()
+    Public Sub NetworkRefresh_WithoutAnswer_ShowsTheErrorAndLeavesTheWindowUsable()
         Dim lConfig As RC34Config = Reopen("RC34")
         Dim lForm As MainForm = lConfig.MainDisp
         lConfig.CurrentChannel.Disconnect()
         lConfig.CurrentChannel = New bcChannelUDP With {.IPAddress = "127.0.2.99", .PortNo = 8888}
         lForm.Show()
         lForm.tabMain.SelectedTab = lForm.tbData
-        lForm.btnRefresh.PerformClick()
+        Assert.Equal({"Read modem status: Receive timeout."}, Answering(lForm, "btnRefresh_Click"))
         Assert.True(lForm.Enabled)
-        Assert.Equal("Reading Status Completed.", lForm.tsStatus.Text)
+        Assert.Equal("", lForm.tsStatus.Text)
         lForm.Hide()
         lConfig.CurrentChannel.Disconnect()
     End Sub
