@@ -509,14 +509,14 @@ namespace httpClient
         {
             List<CmdAttribute> lst = new List<CmdAttribute>();
 
-            string group = string.Empty;
+            string group = GroupName + "," + GroupKey;
             string from = "UTIL";
             string to = model;
 
             lst.Add(new CmdAttribute("WISSERV", wisserv));
             lst.Add(new CmdAttribute("GROUP", group));
             lst.Add(new CmdAttribute("FROM", from));
-            lst.Add(new CmdAttribute("COMMAND", "GETMSG"));
+            lst.Add(new CmdAttribute("COMMAND", "PUTMSG"));
             lst.Add(new CmdAttribute("TO", to));
 
             string deviceCmd = getStringCmdList(lst);
