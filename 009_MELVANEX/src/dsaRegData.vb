@@ -79,7 +79,7 @@ Public Class dsaRegData
     End Sub
 
     Public Overrides Function CreateNewDataSet() As System.Data.DataSet
-        Dim xds As New DataSet
+        Dim xds As New DataSet(Me.GetType.ToString)
         xds.Tables.Add(CreateTable_Reg_Data())
         Return xds
     End Function
