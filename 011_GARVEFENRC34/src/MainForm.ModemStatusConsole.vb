@@ -295,7 +295,7 @@ Partial Public Class MainForm
             System.Text.Encoding.ASCII.GetBytes(str, 0, str.Length, src, 0)
             mLanPort.ReceiveTimeout = 5
             If mLanPort.SendMessage(src, mLanPort.IPAddress) = False Then
-                Throw New Exception(mHwConfig.ErrMessage)
+                MessageBox.Show(mLanPort.ErrMessage, mSystem.Model_Name)
             End If
         End If
 
@@ -379,16 +379,18 @@ Partial Public Class MainForm
         frame = PackCommand("#FFWRDI", "01")
 
         If mHwConfig.CurrentChannel.SendMessage(frame) = False Then
-            Throw New Exception(mHwConfig.ErrMessage)
+            MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, mSystem.Model_Name)
+            Return False
         End If
         dest = mHwConfig.CurrentChannel.GetByteData
         If dest Is Nothing = True Then
             Return False
         End If
-        ' A reply that lacks "WRDI>OK" throws. A missing reply returns False, which leaves it to
-        ' the caller to revert the checkbox.
+        ' A failed send or a reply that lacks "WRDI>OK" shows why and returns False, as a missing
+        ' reply does, which leaves it to the caller to revert the checkbox.
         If System.Text.Encoding.ASCII.GetString(dest).Contains("WRDI>OK") = False Then
-            Throw New Exception("Cannot enable advanced mode.")
+            MessageBox.Show("Cannot enable advanced mode.", mSystem.Model_Name)
+            Return False
         End If
         Return True
     End Function
@@ -400,14 +402,16 @@ Partial Public Class MainForm
         frame = PackCommand("#FFWRDI", "00")
 
         If mHwConfig.CurrentChannel.SendMessage(frame) = False Then
-            Throw New Exception(mHwConfig.ErrMessage)
+            MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, mSystem.Model_Name)
+            Return False
         End If
         dest = mHwConfig.CurrentChannel.GetByteData
         If dest Is Nothing = True Then
             Return False
         End If
         If System.Text.Encoding.ASCII.GetString(dest).Contains("WRDI>OK") = False Then
-            Throw New Exception("Cannot disable advanced mode.")
+            MessageBox.Show("Cannot disable advanced mode.", mSystem.Model_Name)
+            Return False
         End If
         Return True
     End Function
@@ -458,8 +462,7 @@ Partial Public Class MainForm
 
         chk = sender
         If chk.Checked = False Then
-            ' If the modem gives no reply, the box goes back to its previous state. A reply
-            ' without "WRDI>OK" throws instead.
+            ' If the module does not confirm the mode, the box goes back to its previous state.
             If DisableAdvancedMode() = False Then
                 chkAdvanced.Checked = True
                 Exit Sub
@@ -473,8 +476,7 @@ Partial Public Class MainForm
             chkAdvanced.Checked = True
             ' The LAN connection is opened only after the modem accepts the advanced-mode command.
             ' "AT" is then sent over it.
-            OpenConnection() 'And Init modem
-            SendCommand("AT" + ControlChars.Cr)
+            If OpenConnection() Then SendCommand("AT" + ControlChars.Cr) 'And Init modem
         End If
 
     End Sub

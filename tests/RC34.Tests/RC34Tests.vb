@@ -90,7 +90,7 @@ Public Class RC34Tests
     ''' Runs a handler while a timer answers its modal windows: a message box (Mono's MessageBoxForm)
     ''' is noted and confirmed, a file dialog gets xPath. Returns the texts of the boxes.
     ''' </summary>
-    Private Shared Function Answering(xForm As Object, xHandler As String, Optional xPath As String = Nothing) As List(Of String)
+    Private Shared Function Answering(xForm As Object, xHandler As String, Optional xPath As String = Nothing, Optional xSender As Object = Nothing) As List(Of String)
         Dim lBoxes As New List(Of String)
         Dim lTimer As New Timer With {.Interval = 100}
         AddHandler lTimer.Tick, Sub()
@@ -106,7 +106,7 @@ Public Class RC34Tests
         End Sub
         lTimer.Start()
         Try
-            Run(xForm, xHandler, Nothing, EventArgs.Empty)
+            Run(xForm, xHandler, xSender, EventArgs.Empty)
         Finally
             lTimer.Dispose()
         End Try
@@ -263,10 +263,11 @@ Public Class RC34Tests
     End Sub
 
     ''' <summary>
-    ''' A refresh that the module leaves unanswered shows the error and ends with the window usable.
+    ''' A refresh, the advanced mode and a modem command that the module leaves unanswered show the
+    ''' error and end with the window usable.
     ''' </summary>
     <Fact>
-    Public Sub NetworkRefresh_WithoutAnswer_ShowsTheErrorAndLeavesTheWindowUsable()
+    Public Sub RefreshAndModemConsole_WithoutAnswer_ShowTheErrorAndLeaveTheWindowUsable()
         Dim lConfig As RC34Config = Reopen("RC34")
         Dim lForm As MainForm = lConfig.MainDisp
         lConfig.CurrentChannel.Disconnect()
@@ -276,6 +277,16 @@ Public Class RC34Tests
         Assert.Equal({"Read modem status: Receive timeout."}, Answering(lForm, "btnRefresh_Click"))
         Assert.True(lForm.Enabled)
         Assert.Equal("", lForm.tsStatus.Text)
+
+        lForm.tabMain.SelectedTab = lForm.tpDiag
+        lForm.chkAdvanced.Checked = True
+        Assert.Equal({"Receive timeout."}, Answering(lForm, "chkAdvanced_Click", xSender:=lForm.chkAdvanced))
+        Assert.False(lForm.chkAdvanced.Checked)
+        lForm.txtLocIP1.Text = "127" : lForm.txtLocIP2.Text = "0" : lForm.txtLocIP3.Text = "2" : lForm.txtLocIP4.Text = "99"
+        Assert.True(Run(lForm, "OpenConnection"))
+        lForm.txtCmd.Text = "AT"
+        Assert.Equal({"Receive timeout."}, Answering(lForm, "btnSend_Click"))
+        Assert.True(lForm.Enabled)
         lForm.Hide()
         lConfig.CurrentChannel.Disconnect()
     End Sub
