@@ -350,18 +350,20 @@ Partial Public Class MainForm
 
         mSystem = CType(BscSystemInfo.DataSource, bcSystemInfo)
 
-        ' The status timer is paused while this handler uses the channel and is re-enabled at the
-        ' end.
+        ' The status timer is paused while this handler uses the channel and is re-enabled when it
+        ' ends, so the timer clears "Reading" after a failure too.
         tmrShowSt.Enabled = False
         tlsLabel.Text = "Reading"
 
         If IsNothing(mHwConfig.CurrentChannel) Then
             MessageBox.Show("USB Port is disconnected", mSystem.Model_Name)
+            tmrShowSt.Enabled = True
             Exit Sub
         End If
 
         If mHwConfig.CurrentChannel.Connected = False Then
             MessageBox.Show("USB Port is disconnected", mSystem.Model_Name)
+            tmrShowSt.Enabled = True
             Exit Sub
         End If
 
@@ -373,6 +375,7 @@ Partial Public Class MainForm
 
         If mHwConfig.CurrentChannel.SendMessage(sndByte) = False Then
             MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, mSystem.Model_Name)
+            tmrShowSt.Enabled = True
             Exit Sub
         End If
 
@@ -464,6 +467,7 @@ Partial Public Class MainForm
 
         If mHwConfig.CurrentChannel.SendMessage(sndByte) = False Then
             MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, mSystem.Model_Name)
+            tmrShowSt.Enabled = True
             Exit Sub
         End If
 
