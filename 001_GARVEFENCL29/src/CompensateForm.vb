@@ -406,7 +406,8 @@ Public Class CompensateForm
         If mHwConfig Is Nothing Then Return
 
         If mHwConfig.DoRegProg("ReadAIComp", "") = False Then
-            Throw New Exception(mHwConfig.ErrMessage)
+            MessageBox.Show(mHwConfig.ErrMessage, "Utility")
+            Return
         End If
 
         mHwConfig.UpdateObjectData()

@@ -391,9 +391,10 @@ Public Class CompensateForm
     Private Sub CompensateForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If mHwConfig Is Nothing Then Exit Sub
 
-        ' A failed read raises an exception out of Load.
+        ' A failed read shows the device's error, and the form keeps the values it held.
         If Not mHwConfig.DoRegProg("ReadAIComp", "") Then
-            Throw New Exception(mHwConfig.ErrMessage)
+            MessageBox.Show(mHwConfig.ErrMessage, "Utility")
+            Exit Sub
         End If
 
         ' Update New data to object class ( ScanCard class )

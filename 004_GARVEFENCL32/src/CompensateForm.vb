@@ -344,7 +344,8 @@ Public Class CompensateForm
     Private Sub CompensateForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If Not mHwConfig Is Nothing Then
             If Not mHwConfig.DoRegProg("ReadAIComp", "") Then
-                Throw New Exception(mHwConfig.ErrMessage)
+                MessageBox.Show(mHwConfig.ErrMessage, "Utility")
+                Return
             End If
             mHwConfig.UpdateObjectData()
             RefreshAllBindingSource()

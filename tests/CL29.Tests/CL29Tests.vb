@@ -284,6 +284,12 @@ Public Class CL29Tests
         lForm.brnWrCmp.PerformClick()
         Assert.Equal(0.25F, CType(ReadBack().GetPageDT("Analog_Info").Rows(1)("Zero_Compensate"), Single))
         Assert.Equal("50.00", lForm.txtAiValue.Text)
+        ' Opened again while the module does not answer, the form shows the error and keeps its values.
+        Dim lZero As String = lForm.txtZeroCmp.Text
+        mConfig.CurrentChannel.Disconnect()
+        mConfig.CurrentChannel = New bcChannelUDP With {.IPAddress = "127.0.2.99", .PortNo = 8888}
+        Assert.Equal({"Read AI compensation: Receive timeout."}, Answering(lForm, "CompensateForm_Load"))
+        Assert.Equal(lZero, lForm.txtZeroCmp.Text)
     End Sub
 
     <Fact>
