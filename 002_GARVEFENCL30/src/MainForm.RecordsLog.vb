@@ -269,7 +269,8 @@ Partial Public Class MainForm
                     ' sampleGapSecs shifted alongside. Each run of equal intervals goes to its own
                     ' file, whose header gets the run's interval and the time of its first record.
                     ' Any state that sees the last record (numRec + 1 = total) writes out what is
-                    ' still pending, because the loop ends right after it.
+                    ' still pending, because the loop ends right after it; a last record left in
+                    ' StartSamp is written after the Select.
                     Select Case stateRecord
                         Case StateRec.FirstSamp
                             ' set stateRecord
@@ -618,6 +619,45 @@ Partial Public Class MainForm
                                 End If
                             End If
                     End Select
+
+                    ' The last record is still pending when its state is StartSamp here: after a lone
+                    ' record or a pair whose intervals differ. It goes alone into a file of its own.
+                    If ((numRec + 1) = total) AndAlso (numRec > 0) AndAlso (stateRecord = StateRec.StartSamp) Then
+
+                        ' write Header 
+                        fStream = File.Open(strFileName, IO.FileMode.Create)
+                        numBufByte = CreateHeaderWDA(0, dtAllRec(2), bytFile)
+                        fStream.Write(bytFile, 0, numBufByte)
+                        numBufByte = 0
+
+                        numSaveRec = 0
+                        Array.Clear(bytFile, 0, bytFile.Length)
+                        ' add the record 
+                        numSaveRec += 1
+                        numBufByte += RecordToFile(ChnData(2), bytFile)
+                        fStream.Write(bytFile, 0, numBufByte)
+                        numBufByte = 0
+
+                        ' Add Empty Record
+                        If (numSaveRec = 1) Then
+                            numSaveRec += 1
+                            sngValue = Single.NaN
+                            For i = 7 To 27 Step 4
+                                Array.ConstrainedCopy(BitConverter.GetBytes(sngValue), 0, ChnData(0), i, 4)
+                            Next
+                            numBufByte += RecordToFile(ChnData(0), bytFile)
+                            fStream.Write(bytFile, 0, numBufByte)
+                            numBufByte = 0
+                        End If
+
+                        numBufByte = CloseHeaderWDA(numSaveRec, bytFile)
+                        fStream.Write(bytFile, 0, numBufByte)
+                        Array.Clear(bytFile, 0, bytFile.Length)
+                        numBufByte = 0
+                        ' Dispose stream
+                        fStream.Close()
+                        fStream = Nothing
+                    End If
 
                     ' Stream is disposed so that stop record
                     If (Not IsNothing(fStream)) Then

@@ -435,7 +435,7 @@ Partial Public Class MainForm
                     ' RepeatSamp keeps one file open and appends while the gap stays the same, and
                     ' CheckSamp follows a change. Each branch that reaches the last record (index
                     ' + 1 = total) writes out its pending slots itself, because no later pass
-                    ' will.
+                    ' will; a last record left in StartSamp is written after the Select.
                     Select Case (state)
                         Case StateRec.FirstSamp
                             state = StateRec.StartSamp
@@ -741,6 +741,44 @@ Partial Public Class MainForm
                             End If
 
                     End Select
+
+                    ' The last record is still pending when its state is StartSamp here: after a lone
+                    ' record or a pair whose intervals differ. It goes alone into a file of its own.
+                    If (index + 1) = total AndAlso index > 0 AndAlso state = StateRec.StartSamp Then
+                        stream = File.Open(strNewFileName, FileMode.Create)
+                        sSendSize = CreateHeaderWDA(0, vTimeSign(2), bytDst)
+                        stream.Write(bytDst, 0, sSendSize)
+                        sSendSize = 0
+
+                        recordsInFile = 0
+                        Array.Clear(bytDst, 0, bytDst.Length)
+                        recordsInFile += 1
+                        'For first value
+                        sSendSize += RecordToFile(bytSRecord(2), bytDst)
+                        stream.Write(bytDst, 0, sSendSize)
+                        sSendSize = 0
+
+                        If (recordsInFile = 1) Then
+                            recordsInFile += 1
+                            Dim fSingle As Single = Single.NaN
+                            For j As Integer = 7 To 27 Step 4
+                                bytRecord = BitConverter.GetBytes(fSingle)
+                                Array.ConstrainedCopy(bytRecord, 0, bytSRecord(0), j, 4)
+                            Next
+
+                            sSendSize += RecordToFile(bytSRecord(0), bytDst)
+                            stream.Write(bytDst, 0, sSendSize)
+                            sSendSize = 0
+                        End If
+
+                        sSendSize = CloseHeaderWDA(CType(recordsInFile, Integer), bytDst)
+                        stream.Write(bytDst, 0, sSendSize)
+                        Array.Clear(bytDst, 0, bytDst.Length)
+                        sSendSize = 0
+
+                        stream.Close()
+                        stream = Nothing
+                    End If
 
                     ' A stream is still open here only when the state is RepeatSamp. Branches that
                     ' finish a file close it and set it to Nothing, so the current record is

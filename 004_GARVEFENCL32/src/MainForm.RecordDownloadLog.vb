@@ -200,7 +200,8 @@ Partial Public Class MainForm
                     ' ConfirmSamp checks whether a run's second interval matches its first,
                     ' RepeatSamp extends an open run, and CheckSamp follows a run that has just
                     ' closed. Branches test current + 1 = total to write and close the final file
-                    ' on the last record.
+                    ' on the last record; a last record left in StartSamp is written after the
+                    ' Select.
                     Select Case StateMachine
                         Case StateRec.FirstSamp
                             StateMachine = StateRec.StartSamp
@@ -536,6 +537,49 @@ Partial Public Class MainForm
                                 End If
                             End If
                     End Select
+
+                    ' The last record is still pending when its state is StartSamp here: after a lone
+                    ' record or a pair whose intervals differ. It goes alone into a file of its own.
+                    If (current + 1 = total) AndAlso (current > 0) AndAlso (StateMachine = StateRec.StartSamp) Then
+                        SaveFile = File.Open(WdaFile, FileMode.Create)
+                        'Create Header
+                        TotalByte = CreateHeaderWDA(0, DateTimeField(2), dataBuf)
+                        SaveFile.Write(dataBuf, 0, TotalByte)
+                        TotalByte = 0
+
+                        'Record parameters
+                        totalCount = 0
+                        Array.Clear(dataBuf, 0, dataBuf.Length)
+                        totalCount += 1
+                        TotalByte += RecordToFile(DataReading(2), dataBuf)
+
+                        'write to file
+                        SaveFile.Write(dataBuf, 0, TotalByte)
+                        TotalByte = 0
+
+                        ' Same NaN filler as in FirstSamp.
+                        If (totalCount = 1) Then
+                            totalCount += 1
+                            Dim d As Single = Single.NaN
+                            For j As Integer = 7 To 27 Step 4
+                                Array.ConstrainedCopy(BitConverter.GetBytes(d), 0, DataReading(0), j, 4)
+                            Next j
+
+                            TotalByte += RecordToFile(DataReading(0), dataBuf)
+
+                            'write to file
+                            SaveFile.Write(dataBuf, 0, TotalByte)
+                            TotalByte = 0
+
+                        End If
+
+                        TotalByte = CloseHeaderWDA(totalCount, dataBuf)
+                        SaveFile.Write(dataBuf, 0, TotalByte)
+                        Array.Clear(dataBuf, 0, dataBuf.Length)
+                        TotalByte = 0
+                        SaveFile.Close()
+                        SaveFile = Nothing
+                    End If
 
                     ' SaveFile is open here only while a run is in progress. The current record is
                     ' appended unless a branch above already wrote and closed the file.
