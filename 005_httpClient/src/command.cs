@@ -1943,9 +1943,11 @@ namespace httpClient
             frmGUI.updateProgressbar(50);
             frmGUI.updateLbl("", "Connecting to server");
 
+            string reply = response;
             response = response.ToUpper();
 
-            // The reply was uppercased, so these tests ignore the server's case. A reply not
+            // The reply was uppercased, so these tests ignore the server's case. The fields are
+            // split from the reply as sent, so PATH and ATTACH keep their case. A reply not
             // naming GETMSG is rejected, and an ERROR:GETMSG reply is handed back to the caller as
             // text.
             if (response.Contains(":GETMSG") == false)
@@ -1976,7 +1978,7 @@ namespace httpClient
                 }
             }
 
-            string[] replyPieces = response.Split(spltStr, StringSplitOptions.None);
+            string[] replyPieces = reply.Split(spltStr, StringSplitOptions.None);
 
             string strMsgLength = replyPieces[0].Substring(replyPieces[0].IndexOf(',') + 1);
 
@@ -2042,7 +2044,7 @@ namespace httpClient
             }
 
             int attachSize = Convert.ToInt32(attachFields[1], 16);
-            int attachChecksum = Convert.ToInt32(attachFields[2], 16);
+            uint attachChecksum = Convert.ToUInt32(attachFields[2], 16);
 
             FileInfo info = null;
             try

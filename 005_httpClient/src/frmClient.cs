@@ -1741,11 +1741,11 @@ namespace httpClient
                 tmpMsg.Message = "Download failed.";
                 return tmpMsg;
             }
-            // Size and checksum arrive as hex text. Convert.ToInt32 with base 16 reads up to eight
-            // digits as a 32-bit two's-complement value, so "1F4" is 500 but "FFFFFFFF" is -1
-            // before widening to long. More than eight digits throws OverflowException.
+            // Size and checksum arrive as hex text of up to eight digits. The checksum is read as
+            // unsigned, so "FFFFFFFF" is 4294967295, as checksum32 gives it. More than eight digits
+            // throws OverflowException.
             long file_size = System.Convert.ToInt32(attachFields[2], 16);
-            long file_cs = System.Convert.ToInt32(attachFields[3], 16);
+            long file_cs = System.Convert.ToUInt32(attachFields[3], 16);
             System.IO.FileInfo TheFile = null;
             try
             {
@@ -1846,7 +1846,7 @@ namespace httpClient
                 return tmpMsg;
             }
             long file_size = System.Convert.ToInt32(attachFields[1], 16);
-            long file_cs = System.Convert.ToInt32(attachFields[2], 16);
+            long file_cs = System.Convert.ToUInt32(attachFields[2], 16);
             System.IO.FileInfo TheFile = null;
             try
             {
@@ -1962,7 +1962,7 @@ namespace httpClient
                 return tmpMsg;
             }
             long file_size = System.Convert.ToInt32(attachFields[2], 16);
-            long file_cs = System.Convert.ToInt32(attachFields[3], 16);
+            long file_cs = System.Convert.ToUInt32(attachFields[3], 16);
             System.IO.FileInfo TheFile = null;
             try
             {

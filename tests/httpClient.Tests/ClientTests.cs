@@ -218,6 +218,15 @@ public class ClientTests : IDisposable
         Assert.Equal("Downloading File Information.|Download complete.", mBoxes.Last());
         Assert.Equal(File.ReadAllBytes(log), File.ReadAllBytes(saved));
         Assert.DoesNotContain(Find<TreeView>(mClient, "trvDevInfo").Nodes[0].Nodes[1].Nodes.Cast<TreeNode>(), n => n.Text.EndsWith("Pending"));
+
+        // A log whose 32-bit checksum has its top bit set (8.5 MB of 0xFF) checks as well.
+        string big = Path.Combine(Path.GetDirectoryName(log), "day2.log");
+        File.WriteAllBytes(big, Enumerable.Repeat((byte)0xFF, 8500000).ToArray());
+        DevicePuts("CL32_0001", "UPLOAD LOGFILE", big);
+        Refresh("", "CL32_0001");
+        Select("Tank A", "INBOX", "UPLOAD LOGFILE: Pending", "ATTACH: day2.log");
+        DownloadTo(Path.Combine(Path.GetDirectoryName(log), "saved2.log"));
+        Assert.Equal("Downloading File Information.|Download complete.", mBoxes.Last());
     }
 
     [Fact]
