@@ -77,8 +77,8 @@ Partial Public Class MainForm
             MsgBox("Modem is error")
             Exit Sub
         End If
-        ' Set by any success line and never cleared by a later error, so the final notice says
-        ' "completely" if any step reported success.
+        ' Set by a success line and cleared by a later upload or server error, so the final notice
+        ' says "completely" only if no such error followed the last success.
         Dim isJobSuccessful As Boolean = False
         picModem.Image = My.Resources.Arrow
         Dim idx As Integer
@@ -164,34 +164,49 @@ Partial Public Class MainForm
                     isJobSuccessful = True
                 ElseIf strResp.Contains("NO DATA FROM SERVER") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strResp.Contains("PATH FILE IS NOT FOUND") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strResp.Contains("SERVER IS FORBIDDEN") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strResp.Contains("SERVER IS UNAVAILABLE") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strResp.Contains("REDIRECT ERROR") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strResp.Contains("SEND DATA FAIL") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strResp.Contains("SEND DATA TIME-OUT") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strResp.Contains("GROUP NAME IS WRONG") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strResp.Contains("GROUP KEY IS WRONG") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strResp.Contains("DEVICE IS NOT FOUND") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strResp.Contains("CHECK SUM ERROR") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strResp.Contains("TAG IS NOT MATCHED") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strResp.Contains("DOWNLOAD CONFIG FAIL") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strResp.Contains("HTTP ERROR") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strResp.Contains("SCRIPT ERROR") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 End If
                 ShowMessage(strResp)
             Else

@@ -172,8 +172,8 @@ Partial Public Class MainForm
 
                 ElseIf strData.Contains("SYNCHRONIZE TIME COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
-                    ' Once set, this flag is never cleared in the loop, so a later error line
-                    ' still leaves the job reported as complete.
+                    ' A later upload or server error line clears this flag again, so the job is
+                    ' then reported as failed.
                     isJobSuccessful = True
                 ElseIf strData.Contains("CREATE DEVICE COMPLETELY") Then
                     picStUp.Image = My.Resources.OK
@@ -196,34 +196,49 @@ Partial Public Class MainForm
 
                 ElseIf strData.Contains("NO DATA FROM SERVER") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strData.Contains("PATH FILE IS NOT FOUND") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strData.Contains("SERVER IS FORBIDDEN") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strData.Contains("SERVER IS UNAVAILABLE") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strData.Contains("REDIRECT ERROR") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strData.Contains("SEND DATA FAIL") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strData.Contains("SEND DATA TIME-OUT") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strData.Contains("GROUP NAME IS WRONG") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strData.Contains("GROUP KEY IS WRONG") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strData.Contains("DEVICE IS NOT FOUND") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strData.Contains("CHECK SUM ERROR") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strData.Contains("TAG IS NOT MATCHED") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strData.Contains("DOWNLOAD CONFIG FAIL") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strData.Contains("HTTP ERROR") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 ElseIf strData.Contains("SCRIPT ERROR") Then
                     picStUp.Image = My.Resources._Error
+                    isJobSuccessful = False
                 End If
 
                 ' Every line received is passed to ShowMessage, whether a phrase matched or not.

@@ -220,8 +220,9 @@ Partial Public Class MainForm
                         xTimeout = 10000
                     ElseIf xRes.Contains("SYNCHRONIZE TIME COMPLETELY") Then
                         picStUp.Image = My.Resources.OK
-                        ' Only the completion phrases set xComplete, which decides whether the
-                        ' final message says "completely" or "fail".
+                        ' Only the completion phrases set xComplete, and a later upload or server
+                        ' error clears it. It decides whether the final message says "completely"
+                        ' or "fail".
                         xComplete = True
                         xTimeout = 10000
                     ElseIf xRes.Contains("CREATE DEVICE COMPLETELY") Then
@@ -249,48 +250,63 @@ Partial Public Class MainForm
                         xTimeout = 10000
                     ElseIf xRes.Contains("NO DATA FROM SERVER") Then
                         picStUp.Image = My.Resources._Error
+                        xComplete = False
                         xTimeout = 10000
                     ElseIf xRes.Contains("PATH FILE IS NOT FOUND") Then
                         picStUp.Image = My.Resources._Error
+                        xComplete = False
                         xTimeout = 10000
                     ElseIf xRes.Contains("SERVER IS FORBIDDEN") Then
                         picStUp.Image = My.Resources._Error
+                        xComplete = False
                         xTimeout = 10000
                     ElseIf xRes.Contains("SERVER IS UNAVAILABLE") Then
                         picStUp.Image = My.Resources._Error
+                        xComplete = False
                         xTimeout = 10000
                     ElseIf xRes.Contains("REDIRECT ERROR") Then
                         picStUp.Image = My.Resources._Error
+                        xComplete = False
                         xTimeout = 10000
                     ElseIf xRes.Contains("SEND DATA FAIL") Then
                         picStUp.Image = My.Resources._Error
+                        xComplete = False
                         xTimeout = 10000
                     ElseIf xRes.Contains("SEND DATA TIME-OUT") Then
                         picStUp.Image = My.Resources._Error
+                        xComplete = False
                         xTimeout = 10000
                     ElseIf xRes.Contains("GROUP NAME IS WRONG") Then
                         picStUp.Image = My.Resources._Error
+                        xComplete = False
                         xTimeout = 10000
                     ElseIf xRes.Contains("GROUP KEY IS WRONG") Then
                         picStUp.Image = My.Resources._Error
+                        xComplete = False
                         xTimeout = 10000
                     ElseIf xRes.Contains("DEVICE IS NOT FOUND") Then
                         picStUp.Image = My.Resources._Error
+                        xComplete = False
                         xTimeout = 10000
                     ElseIf xRes.Contains("CHECK SUM ERROR") Then
                         picStUp.Image = My.Resources._Error
+                        xComplete = False
                         xTimeout = 10000
                     ElseIf xRes.Contains("TAG IS NOT MATCHED") Then
                         picStUp.Image = My.Resources._Error
+                        xComplete = False
                         xTimeout = 10000
                     ElseIf xRes.Contains("DOWNLOAD CONFIG FAIL") Then
                         picStUp.Image = My.Resources._Error
+                        xComplete = False
                         xTimeout = 10000
                     ElseIf xRes.Contains("HTTP ERROR") Then
                         picStUp.Image = My.Resources._Error
+                        xComplete = False
                         xTimeout = 10000
                     ElseIf xRes.Contains("SCRIPT ERROR") Then
                         picStUp.Image = My.Resources._Error
+                        xComplete = False
                         xTimeout = 10000
                     End If
 

@@ -260,34 +260,49 @@ Public Class ModemForm
                     bSuccess = True
                 ElseIf status.Contains("NO DATA FROM SERVER") Then
                     picStUp.Image = My.Resources._Error
+                    bSuccess = False
                 ElseIf status.Contains("PATH FILE IS NOT FOUND") Then
                     picStUp.Image = My.Resources._Error
+                    bSuccess = False
                 ElseIf status.Contains("SERVER IS FORBIDDEN") Then
                     picStUp.Image = My.Resources._Error
+                    bSuccess = False
                 ElseIf status.Contains("SERVER IS UNAVAILABLE") Then
                     picStUp.Image = My.Resources._Error
+                    bSuccess = False
                 ElseIf status.Contains("REDIRECT ERROR") Then
                     picStUp.Image = My.Resources._Error
+                    bSuccess = False
                 ElseIf status.Contains("SEND DATA FAIL") Then
                     picStUp.Image = My.Resources._Error
+                    bSuccess = False
                 ElseIf status.Contains("SEND DATA TIME-OUT") Then
                     picStUp.Image = My.Resources._Error
+                    bSuccess = False
                 ElseIf status.Contains("GROUP NAME IS WRONG") Then
                     picStUp.Image = My.Resources._Error
+                    bSuccess = False
                 ElseIf status.Contains("GROUP KEY IS WRONG") Then
                     picStUp.Image = My.Resources._Error
+                    bSuccess = False
                 ElseIf status.Contains("DEVICE IS NOT FOUND") Then
                     picStUp.Image = My.Resources._Error
+                    bSuccess = False
                 ElseIf status.Contains("CHECK SUM ERROR") Then
                     picStUp.Image = My.Resources._Error
+                    bSuccess = False
                 ElseIf status.Contains("TAG IS NOT MATCHED") Then
                     picStUp.Image = My.Resources._Error
+                    bSuccess = False
                 ElseIf status.Contains("DOWNLOAD CONFIG FAIL") Then
                     picStUp.Image = My.Resources._Error
+                    bSuccess = False
                 ElseIf status.Contains("HTTP ERROR") Then
                     picStUp.Image = My.Resources._Error
+                    bSuccess = False
                 ElseIf status.Contains("SCRIPT ERROR") Then
                     picStUp.Image = My.Resources._Error
+                    bSuccess = False
                 End If
                 ShowMessage(status)
             Else
