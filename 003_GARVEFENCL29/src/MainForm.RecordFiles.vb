@@ -848,27 +848,27 @@ Partial Public Class MainForm
                 MessageBox.Show("Save file error!", "Utility")
                 Exit Sub
             End If
-            'get number of records
-            strCmd = Encoding.ASCII.GetBytes("#FFRNUM" + vbCr)
-            mHwConfig.CurrentChannel.ReceiveTimeout = 1000
-            If mHwConfig.CurrentChannel.SendMessage(strCmd) = False Then
-                MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
-                Exit Sub
-            End If
-            strResultData = mHwConfig.CurrentChannel.GetByteData
-            asciiResult = Encoding.ASCII.GetString(strResultData)
-            If asciiResult.Contains("RNUM>") Then
-                ' The count is read from the 16 characters that follow RNUM> in the reply.
-                Dim vData() As Byte = ConvValueAsciiToByte(asciiResult.Substring(5, 16), 16)
-                nTotRecNo = BitConverter.ToUInt32(vData, 0)
-                If (nTotRecNo = 0) Then
-                    MessageBox.Show("Record data is empty", "Utility")
+            Try
+                'get number of records
+                strCmd = Encoding.ASCII.GetBytes("#FFRNUM" + vbCr)
+                mHwConfig.CurrentChannel.ReceiveTimeout = 1000
+                If mHwConfig.CurrentChannel.SendMessage(strCmd) = False Then
+                    MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
                     Exit Sub
                 End If
-            End If
+                strResultData = mHwConfig.CurrentChannel.GetByteData
+                asciiResult = Encoding.ASCII.GetString(strResultData)
+                If asciiResult.Contains("RNUM>") Then
+                    ' The count is read from the 16 characters that follow RNUM> in the reply.
+                    Dim vData() As Byte = ConvValueAsciiToByte(asciiResult.Substring(5, 16), 16)
+                    nTotRecNo = BitConverter.ToUInt32(vData, 0)
+                    If (nTotRecNo = 0) Then
+                        MessageBox.Show("Record data is empty", "Utility")
+                        Exit Sub
+                    End If
+                End If
 
-            Cursor = Cursors.WaitCursor
-            Try
+                Cursor = Cursors.WaitCursor
                 Me.svRec.Filter = "CSV Files (*.csv)|*.csv|WDA Files (*.wda)|*.wda"
                 If (svRec.ShowDialog = DialogResult.OK) Then
                     ' The format is chosen by a case-sensitive match on the file name, with .csv
@@ -894,7 +894,8 @@ Partial Public Class MainForm
             Catch ex As Exception
                 MessageBox.Show("Error! " & ex.Message, "Utility")
             Finally
-                ' Sent on every path through the Try, including errors and a cancelled dialog.
+                ' Sent on every path after CREC00 is answered, including an empty or unread count, errors
+                ' and a cancelled dialog.
                 strCmd = Encoding.ASCII.GetBytes("#FFCREC01" + vbCr)
                 mHwConfig.CurrentChannel.ReceiveTimeout = 1000
                 If mHwConfig.CurrentChannel.SendMessage(strCmd) = False Then

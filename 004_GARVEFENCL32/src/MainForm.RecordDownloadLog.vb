@@ -629,8 +629,8 @@ Partial Public Class MainForm
         End Try
     End Function
     ''' <summary>
-    ''' Sends CREC00, reads the record count and lets the user save as CSV or WDA. Once the Try is
-    ''' entered, CREC01 is sent in Finally whether the save succeeds, fails or is cancelled.
+    ''' Sends CREC00, reads the record count and lets the user save as CSV or WDA. Once CREC00 is
+    ''' answered, CREC01 is sent in Finally whether the count and the save succeed, fail or are cancelled.
     ''' </summary>
     Private Sub btnSvCsv_Click(ByVal sender As System.Object,
                                ByVal e As System.EventArgs) _
@@ -664,26 +664,26 @@ Partial Public Class MainForm
             GoTo RESTORE_TIME
         End If
 
-        cmds = System.Text.Encoding.ASCII.GetBytes("#FFRNUM" & vbCr)
-        mHwConfig.CurrentChannel.ReceiveTimeout = 1000
-        mHwConfig.CurrentChannel.ClearRevBuffer()
-        If Not mHwConfig.CurrentChannel.SendMessage(cmds) Then
-            MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
-            GoTo RESTORE_TIME
-        End If
-        resps = mHwConfig.CurrentChannel.GetByteData()
-        strResp = System.Text.Encoding.ASCII.GetString(resps)
-        If strResp.Contains("RNUM>") Then
-            ' The 16 characters after "RNUM>" are converted, and the first four resulting bytes
-            ' are read as the record count.
-            total_record = BitConverter.ToUInt32(ConvValueAsciiToByte(strResp.Substring(5, 16), 16), 0)
-            If (total_record = 0) Then
-                MessageBox.Show("Record data is empty", "Utility")
+        Try
+            cmds = System.Text.Encoding.ASCII.GetBytes("#FFRNUM" & vbCr)
+            mHwConfig.CurrentChannel.ReceiveTimeout = 1000
+            mHwConfig.CurrentChannel.ClearRevBuffer()
+            If Not mHwConfig.CurrentChannel.SendMessage(cmds) Then
+                MessageBox.Show(mHwConfig.CurrentChannel.ErrMessage, "Utility")
                 GoTo RESTORE_TIME
             End If
-        End If
+            resps = mHwConfig.CurrentChannel.GetByteData()
+            strResp = System.Text.Encoding.ASCII.GetString(resps)
+            If strResp.Contains("RNUM>") Then
+                ' The 16 characters after "RNUM>" are converted, and the first four resulting bytes
+                ' are read as the record count.
+                total_record = BitConverter.ToUInt32(ConvValueAsciiToByte(strResp.Substring(5, 16), 16), 0)
+                If (total_record = 0) Then
+                    MessageBox.Show("Record data is empty", "Utility")
+                    GoTo RESTORE_TIME
+                End If
+            End If
 
-        Try
             svRec.Filter = "CSV Files (*.csv)|*.csv|WDA Files (*.wda)|*.wda"
             If (svRec.ShowDialog() = Windows.Forms.DialogResult.OK) Then
                 ' The format is chosen by a case-sensitive substring test with ".csv" checked
@@ -721,7 +721,7 @@ Partial Public Class MainForm
             progressBar.Visible = False
             tlsLabel.Text = ""
         End Try
-' Failures before the Try jump here, so CREC01 is not sent on those paths.
+' A failed CREC00 jumps here, so CREC01 is not sent on that path.
 RESTORE_TIME:
         Me.Cursor = Cursors.Default
     End Sub
