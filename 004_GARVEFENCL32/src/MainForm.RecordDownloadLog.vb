@@ -630,7 +630,8 @@ Partial Public Class MainForm
     End Function
     ''' <summary>
     ''' Sends CREC00, reads the record count and lets the user save as CSV or WDA. Once CREC00 is
-    ''' answered, CREC01 is sent in Finally whether the count and the save succeed, fail or are cancelled.
+    ''' answered, CREC01 is sent in Finally whether the count and the save succeed, fail or are
+    ''' cancelled.
     ''' </summary>
     Private Sub btnSvCsv_Click(ByVal sender As System.Object,
                                ByVal e As System.EventArgs) _

@@ -474,7 +474,7 @@ Public Class CL32Tests
         Assert.Equal({"Do you want to clear all records?", "Clear all records successful"}, Answering(lForm, "btnClrRec_Click"))
         Assert.StartsWith("RNUM>00000000", Frame("RNUM"))
         Assert.Equal("0", lForm.txtNumRec.Text)
-        ' Save File then finds no record, and the module is let record again (CREC01).
+        ' Save File then finds no record and still lets the module record again (CREC01).
         Dim lSent As New SentFrames(mConfig.CurrentChannel)
         mConfig.CurrentChannel = lSent.GetTransparentProxy
         Assert.Equal({"Record data is empty"}, Answering(lForm, "btnSvCsv_Click"))
